@@ -304,6 +304,7 @@ Public Class IMDB
         Dim xmlDoc As XmlDocument = New XmlDocument()
         Dim nodTitle As XmlNode = xmlDoc.CreateElement("Title")
         Dim strHTML As String = ""
+        bolProcessCompleted = False
         ' Six progress steps are reported for a title retrieval.
         intTotalProcesses = 6
         intCurrentProcessNumber = 0
@@ -572,7 +573,7 @@ Public Class IMDB
                         ' The cast loop stops after 100 actors with a character, at the end of the
                         ' cast table, or when a name link falls outside it.
                         Do While bolCountComplete = False And intStarCount < 100 And intStartPosition > 0 And intStartPosition < _
-                            InStr(InStr(strFullCreditsHTML, "<table class=""cast"">"), strFullCreditsHTML, "</table>")
+                            InStr(InStr(strFullCreditsHTML, "<table class=""cast"">"), strFullCreditsHTML, "</table>") And InStr(intStartPosition, strFullCreditsHTML, "class=""nm""") > 0
                             Dim strStar As String = ""
                             ' The actor's name is the text of the first name link after the next
                             ' "nm" cell.
@@ -698,6 +699,7 @@ Public Class IMDB
 
                                 imgToSave.Save(strImageName, ImageFormat.Jpeg)
                                 imgToSave.Dispose()
+                                strmDownload.Close()
 
                                 arrReleaseFileTitles.Add(strImageName)
 
@@ -766,6 +768,7 @@ Public Class IMDB
         Dim xmlDoc As XmlDocument = New XmlDocument()
         Dim nodPerson As XmlNode = xmlDoc.CreateElement("Person")
         Dim strHTML As String = ""
+        bolProcessCompleted = False
         Try
             strHTML = Me.DownloadWebDataString("http://www.imdb.com/name/" & strIdentifier)
         Catch ex As Exception
@@ -852,6 +855,7 @@ Public Class IMDB
                                 Dim strImageName As String = strTemporaryStorage & strGUIDName & ".jpg"
                                 imgToSave.Save(strImageName, ImageFormat.Jpeg)
                                 imgToSave.Dispose()
+                                strmDownload.Close()
 
                                 arrReleaseFileTitles.Add(strImageName)
 
