@@ -13,7 +13,7 @@ Public Class BDPCX7000ES
     ''' <summary>
     ''' WithEvents wires the Handles methods below as soon as this field is assigned.
     ''' </summary>
-    Private WithEvents objBDP7000ES As Control = Nothing
+    Private WithEvents objBDP7000ES As TcpControl = Nothing
 
     Private strCurrentChangerName As String = Nothing
     Private strCurrentSlot As String = Nothing
@@ -106,7 +106,7 @@ Public Class BDPCX7000ES
                             Try
                                 ' The field is set before Open is checked. After a -6 here, later
                                 ' Initialize calls take the already-initialized branch.
-                                objBDP7000ES = New Control(intCom)
+                                objBDP7000ES = New TcpControl(CStr(regBelneBex.GetValue("IP")))
                                 If objBDP7000ES.Open = True Then
                                     Common.WriteLog("BDPCX7000ES.Initialize - Com Port Open", 255, "log.txt")
                                 Else
@@ -152,7 +152,7 @@ Public Class BDPCX7000ES
                     Common.WriteLog("BDPCX7000ES.LoadDisc - Power Set", 255, "log.txt")
                     ' Integer.Parse throws on a non-numeric slot. strCurrentSlot has already been
                     ' overwritten by then.
-                    If objBDP7000ES.DirectDiscSet(Integer.Parse(strSlot), Control.DiscDirectSetControl.Play, 0, 0) Then
+                    If objBDP7000ES.DirectDiscSet(Integer.Parse(strSlot), TcpControl.DiscDirectSetControl.Play, 0, 0) Then
                         Common.WriteLog("BDPCX7000ES.LoadDisc - Disc Loaded", 255, "log.txt")
                         ' Switching the display happens only after the disc load reports success.
                         PlayInvoked()
@@ -354,9 +354,9 @@ Public Class BDPCX7000ES
 #End Region
 
 #Region "Eventhandlers"
-    Private Sub StatusChanged(ByVal Status As Control.Status) Handles objBDP7000ES.StatusChanged
+    Private Sub StatusChanged(ByVal Status As TcpControl.Status) Handles objBDP7000ES.StatusChanged
         ' Both stop and power-off return the display to the PC input.
-        If (Status = Control.Status.Stop) Or (Status = Control.Status.PowerOff) Then
+        If (Status = TcpControl.Status.Stop) Or (Status = TcpControl.Status.PowerOff) Then
             StopInvoked()
         End If
     End Sub

@@ -829,7 +829,7 @@ Public Class TcpControl
 
                         RaiseEvent WriteChangerLog("BDPCX7000ES.DirectDiscSet - ACK received. Returning True")
                         bolRequestInProgress = False
-                        Return False
+                        Return True
                     Else
                         RaiseEvent WriteChangerLog("BDPCX7000ES.DirectDiscSet - ACK received. Returning True")
                         bolRequestInProgress = False
