@@ -4,9 +4,11 @@
 set -e
 cd "$(dirname "$0")"
 mkdir -p install
-for project in MyMoviesCommon 001_BelneBex/src 002_BelneBex/src 003_DenonAVR4310/src 007_imdb/src; do
+for project in MyMoviesCommon 001_BelneBex/src 002_BelneBex/src 003_DenonAVR4310/src 004_BelneBex/src 007_imdb/src; do
     cp -r "$project"/bin/Debug/net48/. install/
 done
+# The Media Center registration files of the add-ins
+cp 005_BelneBex/src/MyMoviesBackgroundService.xml 008_BelneBex/src/MyMovies.xml install/
 data=/usr/share
 for product in "My Movies" BelneBex; do
     mkdir -p "$data/$product/FileStorage/User Customization/Input Switchers"

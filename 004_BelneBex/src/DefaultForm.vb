@@ -83,7 +83,7 @@ Public Class DefaultForm
 
                     If Not objKey Is Nothing Then
                         Try
-                            objKey.SetValue("NoDriveAutoRun", intTemp)
+                            objKey.SetValue("NoDriveAutoRun", CInt(intTemp))
                             SetMyMoviesVariable("MyMovies-UAC-Task-Return", "Success")
                             End
                         Catch ex As Exception

@@ -460,7 +460,7 @@ Partial Public Class BelneBex_BackgroundService
                                 WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Check read of " & UACTask & " is '" & GetBelneBexVariable(UACTask).ToString & "'", Levels.Development)
 
                                 Dim UACRunex As New ProcessStartInfo
-                                UACRunex.FileName = GetInstallPath() & "BelneBex UAC.exe"
+                                UACRunex.FileName = GetInstallPath() & "My Movies UAC.exe"
                                 UACRunex.UseShellExecute = True
                                 UACRunex.CreateNoWindow = True
                                 UACRunex.WindowStyle = ProcessWindowStyle.Hidden
@@ -567,7 +567,7 @@ Partial Public Class BelneBex_BackgroundService
 
 
                         Dim UACRunex As New ProcessStartInfo
-                        UACRunex.FileName = GetInstallPath() & "BelneBex UAC.exe"
+                        UACRunex.FileName = GetInstallPath() & "My Movies UAC.exe"
                         UACRunex.UseShellExecute = True
                         UACRunex.CreateNoWindow = True
                         UACRunex.WindowStyle = ProcessWindowStyle.Hidden
@@ -650,7 +650,7 @@ Partial Public Class BelneBex_BackgroundService
                         SetBelneBexVariable(UACTask, "EnableAutorun")
 
                         Dim UACRunex As New ProcessStartInfo
-                        UACRunex.FileName = GetInstallPath() & "BelneBex UAC.exe"
+                        UACRunex.FileName = GetInstallPath() & "My Movies UAC.exe"
                         UACRunex.UseShellExecute = True
                         UACRunex.CreateNoWindow = True
                         UACRunex.WindowStyle = ProcessWindowStyle.Hidden
