@@ -3,8 +3,9 @@
 # and creates the data folders the code writes into.
 set -e
 cd "$(dirname "$0")"
+export MONO_IOMAP=all
 mkdir -p install
-for project in MyMoviesCommon 001_BelneBex/src 002_BelneBex/src 003_DenonAVR4310/src 004_BelneBex/src 007_imdb/src; do
+for project in MyMoviesCommon 001_BelneBex/src 002_BelneBex/src 003_DenonAVR4310/src 004_BelneBex/src 007_imdb/src stubs/SqlServer; do
     cp -r "$project"/bin/Debug/net48/. install/
 done
 # The Media Center registration files of the add-ins
@@ -30,3 +31,17 @@ for changer in "BelneBex:Sony BDP-CX7000ES" "My Movies:Sony DVP-CX777ES"; do
     regkey "software/${changer%%:*}/DVD Changers/Living Room" Type string "${changer#*:}" COM int 1 IP string 127.0.0.1 \
         Switcher string "Denon AVR-4310 TCP/IP" SwitcherIP string 127.0.0.1 SwitcherCOM int 23 ChangerInput string DVD PCInput string HDP
 done
+
+# The database: PostgreSQL behind the SQL Server stand-in (stubs/SqlServer), made anew with the
+# program's schema and the stand-in's T-SQL functions. The stand-in's provider is registered in
+# Mono's machine.config, and the settings name it and the connection.
+pg_ctlcluster "$(ls /etc/postgresql | head -1)" main start > /dev/null 2>&1 || true
+su postgres -c "psql -q" <<'SQL'
+DROP DATABASE IF EXISTS mymovies;
+DO $$ BEGIN IF NOT EXISTS (SELECT FROM pg_roles WHERE rolname = 'mymovies') THEN CREATE ROLE mymovies LOGIN PASSWORD 'mymovies'; END IF; END $$;
+CREATE DATABASE mymovies OWNER mymovies;
+SQL
+PGPASSWORD=mymovies psql -q -v ON_ERROR_STOP=1 -h 127.0.0.1 -U mymovies -d mymovies -f MyMoviesCommon/Schema.sql -f stubs/SqlServer/tsql.sql
+config=/etc/mono/4.5/machine.config
+grep -q 'invariant="SqlServerStandIn"' $config || sed -i 's|<DbProviderFactories>|&\n\t    <add name="SQL Server stand-in" invariant="SqlServerStandIn" description="SQL Server stand-in on PostgreSQL" type="SqlServerStandIn.SqlServerFactory, SqlServerStandIn" />|' $config
+csharp -r:install/MyMoviesCommon.dll -e 'MyMoviesCommon.Common.SetMachineConfiguration("DatabaseProvider", "SqlServerStandIn"); MyMoviesCommon.Common.SetMachineConfiguration("ConnectionString", "Data Source=127.0.0.1;Initial Catalog=mymovies;User ID=mymovies;Password=mymovies");'

@@ -1,10 +1,12 @@
+Imports System.Data.Common
 Imports System.IO
 Imports System.Xml
 
 Namespace MyMoviesCommon
 
     ''' <summary>
-    ''' The program's common functions: logging, the settings store, the shared variables and texts.
+    ''' The program's common functions: logging, the settings store, the shared variables, texts
+    ''' and the database's connection.
     ''' </summary>
     Public Module Common
 
@@ -101,6 +103,31 @@ Namespace MyMoviesCommon
             If nodString Is Nothing Then nodString = xmlStrings.SelectSingleNode("Strings/String[@Id='" & intId & "' and @Culture='1033']")
             If nodString Is Nothing Then Return ""
             Return If(bolText, nodString.InnerText.Replace(vbLf, vbCrLf), nodString.InnerText.Replace(vbLf, " "))
+        End Function
+
+        ''' <summary>
+        ''' The invariant name of the database's ADO.NET provider (machine setting DatabaseProvider).
+        ''' </summary>
+        Public Function GetDatabaseProviderName() As String
+            Return CStr(GetMachineConfiguration("DatabaseProvider", "", "System.Data.SqlClient"))
+        End Function
+
+        ''' <summary>
+        ''' The database's connection string (machine setting ConnectionString) with a connect timeout in
+        ''' seconds.
+        ''' </summary>
+        Public Function GetConnectionString(Optional ByVal intTimeout As Integer = 30, Optional ByVal objMode As Object = Nothing) As String
+            Return CStr(GetMachineConfiguration("ConnectionString", "", "")) & ";Connect Timeout=" & intTimeout
+        End Function
+
+        ''' <summary>
+        ''' The version of the database an open connection reaches.
+        ''' </summary>
+        Public Function GetDatabaseVersion(ByVal conn As DbConnection) As Integer
+            Using cmd As DbCommand = conn.CreateCommand()
+                cmd.CommandText = "SELECT intVersion FROM tblDatabaseVersion"
+                Return CInt(cmd.ExecuteScalar())
+            End Using
         End Function
 
         ''' <summary>
