@@ -32,6 +32,11 @@ for changer in "BelneBex:Sony BDP-CX7000ES" "My Movies:Sony DVP-CX777ES"; do
         Switcher string "Denon AVR-4310 TCP/IP" SwitcherIP string 127.0.0.1 SwitcherCOM int 23 ChangerInput string DVD PCInput string HDP
 done
 
+# The web service stand-in (stubs/WebService), which the programs' config files point at.
+pkill -f WebServiceStandIn.exe || true
+setsid nohup mono stubs/WebService/bin/Debug/net48/WebServiceStandIn.exe > /tmp/WebServiceStandIn.log 2>&1 < /dev/null &
+for try in $(seq 50); do (echo > /dev/tcp/127.0.0.1/8481) 2> /dev/null && break; sleep 0.1; done
+
 # The database: PostgreSQL behind the SQL Server stand-in (stubs/SqlServer), made anew with the
 # program's schema and the stand-in's T-SQL functions. The stand-in's provider is registered in
 # Mono's machine.config, and the settings name it and the connection.
