@@ -40,8 +40,10 @@ Public Class ChangerTests
         Dim objHandler As Changer = New BelneBex.BDPCX7000ES()
         Dim objReceived As New Threading.ManualResetEvent(False)
         Dim strType As String = Nothing
+        Dim objId As Object = Nothing
         AddHandler objHandler.LoadDiscIdReceived, Sub(intSlot, strIdType, objData)
                                                       strType = strIdType
+                                                      objId = objData
                                                       objReceived.Set()
                                                   End Sub
         Assert.Equal(0, objHandler.Initialize("Living Room"))
@@ -52,6 +54,9 @@ Public Class ChangerTests
             objDevices.Changer.AnnounceDiscId(3)
             Assert.True(objReceived.WaitOne(10000))
             Assert.Equal("AACS", strType)
+            Assert.Equal(DeviceStandIns.SonyChanger.DiscId(3), CType(objId, Byte()))
+            ' The table is filled just after the event is raised.
+            Assert.True(Threading.SpinWait.SpinUntil(Function() objHandler.ChangerContent.ContainsKey(3), 5000))
             Assert.Equal(DeviceStandIns.SonyChanger.DiscId(3), CType(objHandler.ChangerContent(3), Byte()))
         Finally
             objHandler.Close()
