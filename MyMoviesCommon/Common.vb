@@ -30,9 +30,7 @@ Namespace MyMoviesCommon
         ''' A machine setting from the settings store, or the default when it is not set.
         ''' </summary>
         Public Function GetMachineConfiguration(ByVal strName As String, Optional ByVal strSection As String = "", Optional ByVal objDefault As Object = Nothing) As Object
-            Dim nodSetting As XmlNode = FindSetting(LoadSettings(), "Machine", strSection, strName)
-            If nodSetting Is Nothing Then Return objDefault
-            Return nodSetting.InnerText
+            Return ReadSetting("Machine", strSection, strName, objDefault)
         End Function
 
         ''' <summary>
@@ -46,9 +44,7 @@ Namespace MyMoviesCommon
         ''' A user setting from the settings store, or the default when it is not set.
         ''' </summary>
         Public Function GetUserConfiguration(ByVal strName As String, Optional ByVal strSection As String = "", Optional ByVal objDefault As Object = Nothing, Optional ByVal strUserName As String = Nothing) As Object
-            Dim nodSetting As XmlNode = FindSetting(LoadSettings(), "User", strSection, strName)
-            If nodSetting Is Nothing Then Return objDefault
-            Return nodSetting.InnerText
+            Return ReadSetting("User", strSection, strName, objDefault)
         End Function
 
         ''' <summary>
@@ -62,9 +58,7 @@ Namespace MyMoviesCommon
         ''' A variable shared by the program's processes, or Nothing when it is not set.
         ''' </summary>
         Public Function GetMyMoviesVariable(ByVal strName As String) As String
-            Dim nodVariable As XmlNode = FindSetting(LoadSettings(), "Variable", "", strName)
-            If nodVariable Is Nothing Then Return Nothing
-            Return nodVariable.InnerText
+            Return CStr(ReadSetting("Variable", "", strName, Nothing))
         End Function
 
         ''' <summary>
@@ -140,6 +134,15 @@ Namespace MyMoviesCommon
         ''' <summary>
         ''' The settings store: one file that every process of the program reads and writes.
         ''' </summary>
+        ''' <summary>
+        ''' A value of the settings store, or the default when it is not set.
+        ''' </summary>
+        Private Function ReadSetting(ByVal strScope As String, ByVal strSection As String, ByVal strName As String, ByVal objDefault As Object) As Object
+            Dim nodSetting As XmlNode = FindSetting(LoadSettings(), strScope, strSection, strName)
+            If nodSetting Is Nothing Then Return objDefault
+            Return nodSetting.InnerText
+        End Function
+
         Private Function LoadSettings() As XmlDocument
             Dim xmlSettings As New XmlDocument()
             If File.Exists(GetDataPath() & "Settings.xml") Then
