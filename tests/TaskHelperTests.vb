@@ -48,12 +48,7 @@ Public Class TaskHelperTests
 
     <Fact>
     Public Sub NoTaskAnswersNoTask()
-        SetMyMoviesVariable("MyMovies-UAC-Task", Nothing)
-        SetMyMoviesVariable("MyMovies-UAC-Task-Return", "")
-        Using objProcess As Process = Process.Start(New ProcessStartInfo("mono", """" & strInstallPath & "My Movies UAC.exe""") With {.UseShellExecute = False})
-            objProcess.WaitForExit()
-        End Using
-        Assert.Equal("NoTask", GetMyMoviesVariable("MyMovies-UAC-Task-Return"))
+        Assert.Equal("NoTask", RunTask(Nothing))
     End Sub
 
     <Fact>
