@@ -5,11 +5,15 @@ set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 mkdir -p install
-for project in MyMoviesCommon 001_BelneBex/src 002_BelneBex/src 003_DenonAVR4310/src 004_BelneBex/src 007_imdb/src stubs/SqlServer; do
+for project in MyMoviesCommon 001_BelneBex/src 002_BelneBex/src 003_DenonAVR4310/src 004_BelneBex/src 007_imdb/src 008_BelneBex/src stubs/SqlServer stubs/MediaCenter/Host stubs/MediaCenter/RegisterMCEApp; do
     cp -r "$project"/bin/Debug/net48/. install/
 done
 # The Media Center registration files of the add-ins
-cp 005_BelneBex/src/MyMoviesBackgroundService.xml 008_BelneBex/src/MyMovies.xml install/
+cp 005_BelneBex/src/MyMoviesBackgroundService.xml 008_BelneBex/src/MyMovies.xml 008_BelneBex/src/MyMoviesCopyDiscHD.xml install/
+# The Media Center registration tool stand-in where 004 starts it, "<System folder>\..\eHome": the
+# System folder is "" under Mono, so that is /eHome.
+mkdir -p /eHome
+cp install/RegisterMCEApp.exe /eHome/
 data=/usr/share
 for product in "My Movies" BelneBex; do
     mkdir -p "$data/$product/FileStorage/User Customization/Input Switchers"
@@ -31,6 +35,9 @@ for changer in "BelneBex:Sony BDP-CX7000ES" "My Movies:Sony DVP-CX777ES"; do
     regkey "software/${changer%%:*}/DVD Changers/Living Room" Type string "${changer#*:}" COM int 1 IP string 127.0.0.1 \
         Switcher string "Denon AVR-4310 TCP/IP" SwitcherIP string 127.0.0.1 SwitcherCOM int 23 ChangerInput string DVD PCInput string HDP
 done
+# What the add-ins read of Windows and Media Center when they start (Windows 7, Media Center on a PC screen).
+regkey "software/microsoft/windows nt/currentversion" CurrentBuild string 7601 CurrentBuildNumber string 7601
+regkey "software/microsoft/windows/currentversion/media center/settings/displayservice" TvMode string Off
 
 # The web service stand-in (stubs/WebService), which the programs' config files point at.
 pkill -f WebServiceStandIn.exe || true
@@ -50,3 +57,5 @@ PGPASSWORD=mymovies psql -q -v ON_ERROR_STOP=1 -h 127.0.0.1 -U mymovies -d mymov
 config=/etc/mono/4.5/machine.config
 grep -q 'invariant="SqlServerStandIn"' $config || sed -i 's|<DbProviderFactories>|&\n\t    <add name="SQL Server stand-in" invariant="SqlServerStandIn" description="SQL Server stand-in on PostgreSQL" type="SqlServerStandIn.SqlServerFactory, SqlServerStandIn" />|' $config
 csharp -r:install/MyMoviesCommon.dll -e 'MyMoviesCommon.Common.SetMachineConfiguration("DatabaseProvider", "SqlServerStandIn"); MyMoviesCommon.Common.SetMachineConfiguration("ConnectionString", "Data Source=127.0.0.1;Initial Catalog=mymovies;User ID=mymovies;Password=mymovies");'
+# Common's own web service client (MyMoviesCommon/CommonWebService.vb) calls the stand-in.
+csharp -r:install/MyMoviesCommon.dll -e 'MyMoviesCommon.Common.SetMachineConfiguration("Url", "http://127.0.0.1:8481/WebServiceV3.asmx", "WebService");'

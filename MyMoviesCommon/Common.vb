@@ -1,6 +1,7 @@
 Imports System.Data.Common
 Imports System.IO
 Imports System.Xml
+Imports Microsoft.Win32
 
 Namespace MyMoviesCommon
 
@@ -50,9 +51,44 @@ Namespace MyMoviesCommon
         ''' <summary>
         ''' Stores a user setting in the settings store.
         ''' </summary>
-        Public Sub SetUserConfiguration(ByVal strName As String, ByVal objValue As Object, Optional ByVal strSection As String = "")
+        Public Sub SetUserConfiguration(ByVal strName As String, ByVal objValue As Object, Optional ByVal strSection As String = "", Optional ByVal bolAllUsers As Boolean = False, Optional ByVal strUserName As String = Nothing)
             SaveSetting("User", strSection, strName, objValue)
         End Sub
+
+        ''' <summary>
+        ''' A setting of the server the collection lies on (shared by every machine that uses it), or
+        ''' the default when it is not set.
+        ''' </summary>
+        Public Function GetServerConfiguration(ByVal strName As String, ByVal strDefault As String) As String
+            Return CStr(ReadSetting("Server", "", strName, strDefault))
+        End Function
+
+        ''' <summary>
+        ''' The file storage folder (covers, backdrops, photos, user customization), ending with a
+        ''' separator: machine setting FileStorage, by default FileStorage in the data folder.
+        ''' </summary>
+        Public Function GetFilePath() As String
+            Dim strPath As String = CStr(GetMachineConfiguration("FileStorage", "", GetDataPath() & "FileStorage\"))
+            If Not strPath.EndsWith("\") And Not strPath.EndsWith("/") Then strPath = strPath & "\"
+            Return strPath
+        End Function
+
+        ''' <summary>
+        ''' The folders listed under a registry key of a hive ("CurrentUser" or "LocalMachine"): the
+        ''' values whose names start with the given name (Folder0, Folder1, ...).
+        ''' </summary>
+        Public Function GetConfigurationFolderCollection(ByVal strKey As String, ByVal strHive As String, ByVal strValueName As String) As ArrayList
+            Dim aryFolders As New ArrayList
+            Dim objHive As RegistryKey = If(strHive = "LocalMachine", Registry.LocalMachine, Registry.CurrentUser)
+            Using objKey As RegistryKey = objHive.OpenSubKey(strKey)
+                If objKey IsNot Nothing Then
+                    For Each strValue As String In objKey.GetValueNames()
+                        If strValue.StartsWith(strValueName, StringComparison.OrdinalIgnoreCase) Then aryFolders.Add(CStr(objKey.GetValue(strValue)))
+                    Next
+                End If
+            End Using
+            Return aryFolders
+        End Function
 
         ''' <summary>
         ''' A variable shared by the program's processes, or Nothing when it is not set.
@@ -73,6 +109,14 @@ Namespace MyMoviesCommon
         ''' </summary>
         Public Function GetInstallPath() As String
             Return Path.GetDirectoryName(GetType(Common).Assembly.Location) & Path.DirectorySeparatorChar
+        End Function
+
+        ''' <summary>
+        ''' The value of a node's attribute, or the default when the node has no such attribute.
+        ''' </summary>
+        Public Function GetNodeAttribute(ByVal nodCurrent As XmlNode, ByVal strName As String, Optional ByVal strDefault As String = "") As String
+            Dim xmlAttribute As XmlAttribute = If(nodCurrent Is Nothing OrElse nodCurrent.Attributes Is Nothing, Nothing, nodCurrent.Attributes(strName))
+            Return If(xmlAttribute Is Nothing, strDefault, xmlAttribute.Value)
         End Function
 
         ''' <summary>
@@ -100,6 +144,105 @@ Namespace MyMoviesCommon
         End Function
 
         ''' <summary>
+        ''' The name of a list value (a genre, a country) in a language ("" is the user's language), from
+        ''' the lists file in the install folder; the value itself when the list has no such name.
+        ''' </summary>
+        Public Function LocalizationListString(ByVal strValue As String, Optional ByVal strCulture As String = "", Optional ByVal strList As String = "/genres/genre") As String
+            If strCulture = "" Then strCulture = CStr(GetUserConfiguration("Language", "", "1033"))
+            Dim xmlLists As New XmlDocument()
+            xmlLists.Load(GetInstallPath() & "Lists.xml")
+            For Each nodItem As XmlNode In xmlLists.SelectNodes("Lists" & strList)
+                If String.Equals(GetNodeAttribute(nodItem, "Name"), strValue, StringComparison.OrdinalIgnoreCase) Then
+                    For Each nodText As XmlNode In nodItem.ChildNodes
+                        If GetNodeAttribute(nodText, "Culture") = strCulture Then Return nodText.InnerText
+                    Next
+                End If
+            Next
+            Return strValue
+        End Function
+
+        ''' <summary>The text with its quotes doubled, for a quoted SQL literal.</summary>
+        Public Function SecureSQL(ByVal strText As String) As String
+            Return strText.Replace("'", "''")
+        End Function
+
+        ''' <summary>The text without the characters a file name cannot hold on any system.</summary>
+        Public Function SecureFileName(ByVal strText As String) As String
+            For Each chrInvalid As Char In "\/:*?""<>|" & New String(Path.GetInvalidFileNameChars())
+                strText = strText.Replace(chrInvalid, "")
+            Next
+            Return strText
+        End Function
+
+        ''' <summary>
+        ''' The parental limits of a user ("" for the machine's): the highest parental rating allowed for
+        ''' movies and for TV titles (8: no limit), whether unrated titles are blocked, and the categories
+        ''' that restrict, exclude and include titles (0: none). Machine settings, section Parental Controls.
+        ''' </summary>
+        Public Function GetParentalMaxAllowed(ByVal strUserName As String) As Integer
+            Return CInt(GetMachineConfiguration("MaxAllowed", "Parental Controls", 8))
+        End Function
+
+        Public Function GetParentalMaxTVAllowed(ByVal strUserName As String) As Integer
+            Return CInt(GetMachineConfiguration("MaxTVAllowed", "Parental Controls", 8))
+        End Function
+
+        Public Function GetParentalBlockUnrated(ByVal strUserName As String) As Boolean
+            Return CInt(GetMachineConfiguration("BlockUnrated", "Parental Controls", 0)) = 1
+        End Function
+
+        Public Function GetParentalCategoryRestriction(ByVal strUserName As String) As Integer
+            Return CInt(GetMachineConfiguration("CategoryRestriction", "Parental Controls", 0))
+        End Function
+
+        Public Function GetParentalCategoryExclude(ByVal strUserName As String) As Integer
+            Return CInt(GetMachineConfiguration("CategoryExclude", "Parental Controls", 0))
+        End Function
+
+        Public Function GetParentalCategoryInclude(ByVal strUserName As String) As Integer
+            Return CInt(GetMachineConfiguration("CategoryInclude", "Parental Controls", 0))
+        End Function
+
+        ''' <summary>
+        ''' Whether this is an installer's installation: the installer's name and key (machine settings,
+        ''' section Installer) must verify. Nothing here makes a key.
+        ''' </summary>
+        Public Function GrantedInstaller() As Boolean
+            If GrantedInstallerName() = "" Or GrantedInstallerKey() = "" Then Return False
+            Return New MD5Encryption().Verify("MmCSC-Installer-" & GrantedInstallerName() & "-MmCSC", GrantedInstallerKey())
+        End Function
+
+        Public Function GrantedInstallerName() As String
+            Return CStr(GetMachineConfiguration("Name", "Installer", ""))
+        End Function
+
+        Public Function GrantedInstallerKey() As String
+            Return CStr(GetMachineConfiguration("Key", "Installer", ""))
+        End Function
+
+        ''' <summary>The installer's logo for the about page, relative to the install folder; Nothing without one.</summary>
+        Public Function GrantedInstallerAboutPageLogo() As String
+            If Not GrantedInstaller() Then Return Nothing
+            Return CStr(GetMachineConfiguration("AboutPageLogo", "Installer", Nothing))
+        End Function
+
+        ''' <summary>The program's version, as major.minor.build.</summary>
+        Public Function GetVersion() As String
+            Return GetType(Common).Assembly.GetName().Version.ToString(3)
+        End Function
+
+        ''' <summary>Whether a barcode (EAN-13, UPC-A or EAN-8) has the right check digit.</summary>
+        Public Function ValidateBarCode(ByVal strBarCode As String) As Boolean
+            If Not strBarCode.All(Function(chrDigit) Char.IsDigit(chrDigit)) Or Not {8, 12, 13}.Contains(strBarCode.Length) Then Return False
+            Dim intSum As Integer = 0
+            For intDigit As Integer = 0 To strBarCode.Length - 2
+                ' From the right, the digit next to the check digit weighs 3, the next 1, and so on.
+                intSum += CInt(CStr(strBarCode(strBarCode.Length - 2 - intDigit))) * If(intDigit Mod 2 = 0, 3, 1)
+            Next
+            Return (10 - intSum Mod 10) Mod 10 = CInt(CStr(strBarCode(strBarCode.Length - 1)))
+        End Function
+
+        ''' <summary>
         ''' The invariant name of the database's ADO.NET provider (machine setting DatabaseProvider).
         ''' </summary>
         Public Function GetDatabaseProviderName() As String
@@ -123,6 +266,37 @@ Namespace MyMoviesCommon
                 Return CInt(cmd.ExecuteScalar())
             End Using
         End Function
+
+        ''' <summary>
+        ''' Removes a title and its records (discs, personal data, persons, categories, ...) through an
+        ''' open connection. With bolRecordChange the removal is queued for the online collection
+        ''' (tblCollectionChanges type 3) when the title is known there.
+        ''' </summary>
+        Public Sub DeleteTitle(ByVal intTitle As Integer, ByVal bolRecordChange As Boolean, ByVal conn As DbConnection)
+            Dim prmTitle As DbParameter
+            If bolRecordChange Then
+                Using cmdChange As DbCommand = conn.CreateCommand()
+                    cmdChange.CommandText = "INSERT INTO tblCollectionChanges (guid, guidTitle, intType) SELECT @guid, nvcWebServiceId, 3 FROM tblTitles WHERE intId = @intTitle AND nvcWebServiceId IS NOT NULL"
+                    prmTitle = cmdChange.CreateParameter()
+                    prmTitle.ParameterName = "@guid"
+                    prmTitle.Value = Guid.NewGuid().ToString()
+                    cmdChange.Parameters.Add(prmTitle)
+                    prmTitle = cmdChange.CreateParameter()
+                    prmTitle.ParameterName = "@intTitle"
+                    prmTitle.Value = intTitle
+                    cmdChange.Parameters.Add(prmTitle)
+                    BelneBex.Database.ExecuteNonQuery(cmdChange)
+                End Using
+            End If
+            Using cmdDelete As DbCommand = conn.CreateCommand()
+                cmdDelete.CommandText = "DELETE FROM tblTitles WHERE intId = @intTitle"
+                prmTitle = cmdDelete.CreateParameter()
+                prmTitle.ParameterName = "@intTitle"
+                prmTitle.Value = intTitle
+                cmdDelete.Parameters.Add(prmTitle)
+                BelneBex.Database.ExecuteNonQuery(cmdDelete)
+            End Using
+        End Sub
 
         ''' <summary>
         ''' The program's data folder under the common application data folder, ending with a separator.
@@ -195,6 +369,34 @@ Namespace MyMoviesCommon
             Next
             Return Nothing
         End Function
+
+        ''' <summary>
+        ''' The levels the parts log at, in WriteLog's scale (0 the most important, 255 the most detailed).
+        ''' </summary>
+        Public Enum DebugLevel
+            Notification = 1
+            full = 255
+        End Enum
+
+        Public Enum LogLevel
+            Normal = 255
+        End Enum
+
+        Public Enum LogType
+            Informational_Message = 255
+        End Enum
+
+        Public Enum LogOption
+            MC_log = 255
+        End Enum
+
+        ''' <summary>
+        ''' The kinds of database connection, each valued by the seconds it waits to connect
+        ''' (GetConnectionString's first argument).
+        ''' </summary>
+        Public Enum DatabaseMode
+            ReadWrite = 30
+        End Enum
 
     End Module
 

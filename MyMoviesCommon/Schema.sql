@@ -101,7 +101,7 @@ CREATE TABLE tblTitlePerson (
     nvcCharacter text
 );
 
--- Changes to upload to the online collection; intType 2 is a changed watched state.
+-- Changes to upload to the online collection; intType 2 is a changed watched state, 3 a removed title.
 CREATE TABLE tblCollectionChanges (guid text PRIMARY KEY, guidTitle text NOT NULL, intType integer NOT NULL);
 
 -- The titles a viewer may see:
@@ -145,3 +145,12 @@ RETURNS TABLE (intTitle integer, intPoints integer) LANGUAGE sql STABLE AS $$
     FROM fnGetTitles(p_owned, p_level, p_tvlevel, p_unrated, p_restrict, p_exclude, p_include, p_hideseries) g
     WHERE g.intTitle <> p_title
 $$;
+
+-- A title's media information (of its video file or disc), its audio tracks and its subtitles.
+CREATE TABLE tblTitleMediaInfo (
+    intTitle integer PRIMARY KEY REFERENCES tblTitles ON DELETE CASCADE,
+    nvcFileType text, nvcVideoFormat text, nvcFormat text, nvcAspectRatio text, nvcFPS text, intDimention integer
+);
+CREATE TABLE tblTitleAudioTracks (intTitle integer NOT NULL REFERENCES tblTitles ON DELETE CASCADE, intSort integer NOT NULL DEFAULT 0,
+    nvcType text, nvcCodec text, nvcFormat text, nvcLanguage text, nvcChannels text);
+CREATE TABLE tblTitleSubtitles (intTitle integer NOT NULL REFERENCES tblTitles ON DELETE CASCADE, intSort integer NOT NULL DEFAULT 0, nvcLanguage text);

@@ -247,7 +247,7 @@ Public Class DefaultForm
 
                                 If objItem = "movielibrary" Then
 
-                                    SetNodeAttribute(objItemNode, "addin", "MyMovies.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
+                                    SetNodeAttribute(objItemNode, "addin", "BelneBex.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
                                     SetNodeAttribute(objItemNode, "title", LocalizationString(50323, strCulture, False))
                                     SetNodeAttribute(objItemNode, "description", LocalizationString(50318, strCulture, False))
                                     SetNodeAttribute(objItemNode, "imageUrl", ".\Movies.png")
@@ -257,7 +257,7 @@ Public Class DefaultForm
 
                                 ElseIf objItem = "trailerlibrary" Then
 
-                                    SetNodeAttribute(objItemNode, "addin", "MyMovies.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
+                                    SetNodeAttribute(objItemNode, "addin", "BelneBex.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
                                     SetNodeAttribute(objItemNode, "title", LocalizationString(50324, strCulture, False))
                                     SetNodeAttribute(objItemNode, "description", LocalizationString(50319, strCulture, False))
                                     SetNodeAttribute(objItemNode, "imageUrl", ".\Trailers.png")
@@ -267,7 +267,7 @@ Public Class DefaultForm
 
                                 ElseIf objItem = "search" Then
 
-                                    SetNodeAttribute(objItemNode, "addin", "MyMovies.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
+                                    SetNodeAttribute(objItemNode, "addin", "BelneBex.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
                                     SetNodeAttribute(objItemNode, "title", LocalizationString(50325, strCulture, False))
                                     SetNodeAttribute(objItemNode, "description", LocalizationString(50320, strCulture, False))
                                     SetNodeAttribute(objItemNode, "imageUrl", ".\Search.png")
@@ -277,7 +277,7 @@ Public Class DefaultForm
 
                                 ElseIf objItem = "playdisc" Then
 
-                                    SetNodeAttribute(objItemNode, "addin", "MyMovies.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
+                                    SetNodeAttribute(objItemNode, "addin", "BelneBex.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
                                     SetNodeAttribute(objItemNode, "title", LocalizationString(50326, strCulture, False))
                                     SetNodeAttribute(objItemNode, "description", LocalizationString(50321, strCulture, False))
                                     SetNodeAttribute(objItemNode, "imageUrl", ".\PlayDisc.png")
@@ -292,7 +292,7 @@ Public Class DefaultForm
 
                                 ElseIf objItem = "copydisc" Then
 
-                                    SetNodeAttribute(objItemNode, "addin", "MyMovies.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
+                                    SetNodeAttribute(objItemNode, "addin", "BelneBex.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
                                     SetNodeAttribute(objItemNode, "title", LocalizationString(50327, strCulture, False))
                                     SetNodeAttribute(objItemNode, "description", LocalizationString(50322, strCulture, False))
                                     SetNodeAttribute(objItemNode, "imageUrl", ".\CopyDisc.png")
@@ -343,7 +343,7 @@ Public Class DefaultForm
 
                                 If objItem = "movielibrary" Then
 
-                                    SetNodeAttribute(objItemNode, "addin", "MyMovies.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
+                                    SetNodeAttribute(objItemNode, "addin", "BelneBex.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
                                     SetNodeAttribute(objItemNode, "title", LocalizationString(50323, strCulture, False))
                                     SetNodeAttribute(objItemNode, "description", LocalizationString(50318, strCulture, False))
                                     SetNodeAttribute(objItemNode, "imageUrl", ".\Movies.png")
@@ -353,7 +353,7 @@ Public Class DefaultForm
 
                                 ElseIf objItem = "trailerlibrary" Then
 
-                                    SetNodeAttribute(objItemNode, "addin", "MyMovies.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
+                                    SetNodeAttribute(objItemNode, "addin", "BelneBex.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
                                     SetNodeAttribute(objItemNode, "title", LocalizationString(50324, strCulture, False))
                                     SetNodeAttribute(objItemNode, "description", LocalizationString(50319, strCulture, False))
                                     SetNodeAttribute(objItemNode, "imageUrl", ".\Trailers.png")
@@ -364,7 +364,7 @@ Public Class DefaultForm
 
                                 ElseIf objItem = "search" Then
 
-                                    SetNodeAttribute(objItemNode, "addin", "MyMovies.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
+                                    SetNodeAttribute(objItemNode, "addin", "BelneBex.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
                                     SetNodeAttribute(objItemNode, "title", LocalizationString(50325, strCulture, False))
                                     SetNodeAttribute(objItemNode, "description", LocalizationString(50320, strCulture, False))
                                     SetNodeAttribute(objItemNode, "imageUrl", ".\Search.png")
@@ -374,7 +374,7 @@ Public Class DefaultForm
 
                                 ElseIf objItem = "playdisc" Then
 
-                                    SetNodeAttribute(objItemNode, "addin", "MyMovies.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
+                                    SetNodeAttribute(objItemNode, "addin", "BelneBex.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
                                     SetNodeAttribute(objItemNode, "title", LocalizationString(50326, strCulture, False))
                                     SetNodeAttribute(objItemNode, "description", LocalizationString(50321, strCulture, False))
                                     SetNodeAttribute(objItemNode, "imageUrl", ".\PlayDisc.png")
@@ -390,7 +390,7 @@ Public Class DefaultForm
 
                                 ElseIf objItem = "copydisc" Then
 
-                                    SetNodeAttribute(objItemNode, "addin", "MyMovies.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
+                                    SetNodeAttribute(objItemNode, "addin", "BelneBex.MyAddIn, MyMovies, Culture=Neutral, Version=3.2.7.0, PublicKeyToken=a1ebcdab681cfc9d")
                                     SetNodeAttribute(objItemNode, "title", LocalizationString(50327, strCulture, False))
                                     SetNodeAttribute(objItemNode, "description", LocalizationString(50322, strCulture, False))
                                     SetNodeAttribute(objItemNode, "imageUrl", ".\CopyDisc.png")

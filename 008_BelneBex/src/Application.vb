@@ -1116,7 +1116,7 @@ Public Class Application
                     rdrDatabase.Close()
                     Database.CloseConn(conDatabase)
 
-                    Dim objMovie As New MovieDatabaseItem(Me, intId, strMovieId, strSortTitle, strTitle, "", strType, intRuntime, intYear, intCertification, intRating, strCertificationCause, strCountry, intCollectionNumber, intCountSeriesBoxSet, False, -1, Nothing, "", False, strCover, Nothing, Nothing, Nothing, True, True, Nothing, False)
+                    Dim objMovie As New MovieDatabaseItem(Me, intId, strMovieId, strTitle, strSortTitle, strType, intYear, intRating, intRuntime, intCertification, strCertificationCause, strCountry, intCollectionNumber, intCountSeriesBoxSet, False, -1, Nothing, "", False, strCover, Nothing, Nothing, Nothing, True, True, Nothing, False)
 
                     ' The wait cursor is shown before queuing, and the details open on a later
                     ' tick.
@@ -1906,6 +1906,13 @@ Public Class Application
 #End Region
 
 #Region "Points"
+    Public Sub CheckForUpdate()
+        ' Like CheckPoints, on its own thread: the check waits before it asks the service.
+        Dim thrUpdate As New Thread(AddressOf objAutomaticUpdate.CheckForUpdate)
+        thrUpdate.Name = "CheckForUpdate"
+        thrUpdate.Start()
+    End Sub
+
     Public Sub CheckPoints()
         ' Runs UpdatePoints on a separate thread, so intUserPoints can change while a UI call
         ' is reading it.

@@ -85,7 +85,7 @@ Public Class CategoryCollection
                 ' Always False here, so no sort entry starts marked as current.
                 Dim bolIsCurrentSort As Boolean = False
                 Select Case enuSortOrder
-                    Case Global.MyMovies.CategoryCollection.SortOrderValue.Name : strSortOrderValue = LocalizationString(50418)
+                    Case Global.BelneBex.CategoryCollection.SortOrderValue.Name : strSortOrderValue = LocalizationString(50418)
                 End Select
 
                 Dim itmSort As New MenuItem(enuSortOrder, strSortOrderValue, bolIsCurrentSort)

@@ -45,10 +45,10 @@ Public Class GalleryItem
     ''' with DeferredInvoke, and this method reruns there and takes the first branch.
     ''' </summary>
     Private Sub FireTitleChanged()
-        If Application.IsApplicationThread Then
+        If Microsoft.MediaCenter.UI.Application.IsApplicationThread Then
             Me.FirePropertyChanged("Title")
         Else
-            Application.DeferredInvoke(AddressOf FireTitleChanged)
+            Microsoft.MediaCenter.UI.Application.DeferredInvoke(AddressOf FireTitleChanged)
         End If
     End Sub
 
@@ -67,10 +67,10 @@ Public Class GalleryItem
         End Set
     End Property
     Private Sub FireSortTitleChanged()
-        If Application.IsApplicationThread Then
+        If Microsoft.MediaCenter.UI.Application.IsApplicationThread Then
             Me.FirePropertyChanged("SortTitle")
         Else
-            Application.DeferredInvoke(AddressOf FireSortTitleChanged)
+            Microsoft.MediaCenter.UI.Application.DeferredInvoke(AddressOf FireSortTitleChanged)
         End If
     End Sub
 
@@ -84,10 +84,10 @@ Public Class GalleryItem
         End Set
     End Property
     Private Sub FireImageChanged()
-        If Application.IsApplicationThread Then
+        If Microsoft.MediaCenter.UI.Application.IsApplicationThread Then
             Me.FirePropertyChanged("Image")
         Else
-            Application.DeferredInvoke(AddressOf FireImageChanged)
+            Microsoft.MediaCenter.UI.Application.DeferredInvoke(AddressOf FireImageChanged)
         End If
     End Sub
 

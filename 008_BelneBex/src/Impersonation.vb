@@ -35,6 +35,14 @@ Public Class Impersonation
         objImpersonation = Nothing
     End Sub
 
+    ''' <summary>
+    ''' Impersonates the identity the add-in runs as, until Close.
+    ''' </summary>
+    Public Sub Open()
+        Common.WriteLog("MCML.Impersonation.Open", LogOption.MC_log)
+        objImpersonation = WindowsIdentity.GetCurrent().Impersonate()
+    End Sub
+
     Public Sub Close()
         Common.WriteLog("MCML.Impersonation.Close", LogOption.MC_log)
 

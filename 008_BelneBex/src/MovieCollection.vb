@@ -432,6 +432,19 @@ Partial Public Class MovieCollection
     End Get
   End Property
 
+  ''' <summary>
+  ''' The margins of the title written on the default image of a title without a cover: a tenth of the
+  ''' cover's width and height on each side. Kept until the view changes.
+  ''' </summary>
+  Public ReadOnly Property TextMargins(ByVal szCover As Microsoft.MediaCenter.UI.Size) As Microsoft.MediaCenter.UI.Inset
+    Get
+      If insDefaultImageTextMargins.Equals(Inset.Zero) Then
+        insDefaultImageTextMargins = New Inset(szCover.Width \ 10, szCover.Height \ 10, szCover.Width \ 10, szCover.Height \ 10)
+      End If
+      Return insDefaultImageTextMargins
+    End Get
+  End Property
+
   Public Property DisplayDiscsInDrives() As Boolean
     Get
       Return bolDisplayDiscsInDrives

@@ -1,7 +1,7 @@
 Imports MyMoviesCommon
 Imports Microsoft.VisualBasic
 Imports Microsoft.MediaCenter.UI
-Imports MyMovies.MediaCenterShared.PlayBack
+Imports BelneBex.MediaCenterShared.PlayBack
 
 Partial Public Class MovieDatabaseItem     'those items which are generally read from the database
     Inherits MovieItem
@@ -122,7 +122,7 @@ Partial Public Class MovieDatabaseItem     'those items which are generally read
                                 ' flag, so if every item is like that, all four flags stay True
                                 ' and this first branch is taken.
                                 If boolAllWillBeOffline Then
-                                    Return String.Format(Common.LocalizationString(50386, "", False), strOnline)
+                                    Return String.Format(Common.LocalizationString(50386, "", False), strOffline)
                                 ElseIf boolAllWillBeOnline Then
                                     Return String.Format(Common.LocalizationString(50385, "", False), strOnline)
                                 ElseIf boolAllWillBeInChanger Then

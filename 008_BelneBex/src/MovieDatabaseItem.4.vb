@@ -1,6 +1,5 @@
 #If Not SILVERLIGHT Then
 Imports System.Xml
-Imports System.Data
 Imports System.Data.Common
 Imports System.Math
 Imports Microsoft.MediaCenter.UI
@@ -9,19 +8,6 @@ Imports System.Security.Cryptography.Xml
 
 Partial Public Class MovieDatabaseItem
   Inherits MovieItem
-
-#Region "Globals"
-
-  Private objId As Object
-  Private intRuntime As Integer
-  Private intParentalRating As Integer
-  Private strCountry As String
-  Private aryGenres As ArrayList
-  Private aryDirectors As ArrayList
-  Private aryTopActors As ArrayList
-  Private bolQuickInfoLoaded As Boolean
-
-#End Region
 
 
   ''' <summary>

@@ -1,7 +1,7 @@
 Imports Microsoft.MediaCenter
 Imports Microsoft.MediaCenter.Hosting
 Imports Microsoft.MediaCenter.UI
-Imports MyMovies.MediaCenterShared
+Imports BelneBex.MediaCenterShared
 Imports MyMoviesCommon
 Imports System.Data.Common
 Imports System.Data.Odbc
@@ -28,7 +28,7 @@ Partial Public Class MovieDatabaseItem
                 mndPlayOptions = New MenuData
 
                 'Hook up cancel button to go back to the movie details page
-                mndPlayOptions.CancelCommand = New Microsoft.MediaCenter.UI.Command(Me, AddressOf Cancel)
+                mndPlayOptions.CancelCommand = New Microsoft.MediaCenter.UI.Command(Me, AddressOf PlayCancel)
 
                 'Check for discs, first check to see if the disc is in the drive, but only if enabled
                 If Not IsDiscInDrive() Then
@@ -79,7 +79,7 @@ Partial Public Class MovieDatabaseItem
                 End If
 
                 'Create menu item for cancel button
-                mndPlayOptions.SharedItems.Add(New MenuItem(Nothing, Common.LocalizationString(50024, "", False), New Microsoft.MediaCenter.UI.Command(Me, AddressOf Cancel)))
+                mndPlayOptions.SharedItems.Add(New MenuItem(Nothing, Common.LocalizationString(50024, "", False), New Microsoft.MediaCenter.UI.Command(Me, AddressOf PlayCancel)))
                 ' Set only after the menu is complete. If an exception occurs earlier, the
                 ' flag stays False and the next call builds a fresh MenuData.
                 bolDiscsLoaded = True
@@ -87,6 +87,46 @@ Partial Public Class MovieDatabaseItem
         Catch excError As Exception
             Application.Current.CaughtException(excError)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Loads, once, what the details pages show: the quick info (synopsis, genres, ...), the cast and
+    ''' the crew, the titles of a series or box set, and the discs to play.
+    ''' </summary>
+    Friend Sub LoadDetails()
+        If bolDetailsLoaded Then Return
+        PerformLoadQuickInfo()
+        colActors = New PersonCollection
+        colCrew = New PersonCollection
+        For Each colPersons As PersonCollection In {colActors, colCrew}
+            colPersons.PersonTypes = If(colPersons Is colActors, PersonCollection.PersonRole.Actor, PersonCollection.PersonRole.Crew)
+            If IsDiscInDrive Then
+                colPersons.Filter = PersonCollection.FilterType.Disc
+                colPersons.FilterValue = Common.GetDiscId(Id.ToString, "")
+            Else
+                colPersons.Filter = PersonCollection.FilterType.Title
+                colPersons.FilterValue = CInt(objId)
+            End If
+            colPersons.Load()
+        Next
+        If intSeriesBoxSetItems > 0 Then
+            colSeriesBoxTitles = New MovieCollection
+            colSeriesBoxTitles.ParentalLevel = Application.Current.ParentalLevel
+            colSeriesBoxTitles.ParentalTVLevel = Application.Current.ParentalTVLevel
+            colSeriesBoxTitles.BlockUnrated = Application.Current.ParentalBlockUnrated
+            colSeriesBoxTitles.ParentalCategoryRestrict = Application.Current.ParentalCategoryRestriction
+            colSeriesBoxTitles.ParentalCategoryExclude = Application.Current.ParentalCategoryExclude
+            colSeriesBoxTitles.ParentalCategoryInclude = Application.Current.ParentalCategoryInclude
+            colSeriesBoxTitles.Filter = MovieCollection.FilterType.SeriesBoxSets
+            colSeriesBoxTitles.FilterValue = CInt(objId)
+            ' Its titles, the holder among them, open as titles and not as series again.
+            colSeriesBoxTitles.SeriesBoxSet = True
+            colSeriesBoxTitles.IncludeSeriesBoxSetItems = True
+            colSeriesBoxTitles.DisplayDiscsInDrives = False
+            colSeriesBoxTitles.Load()
+        End If
+        LoadDiscs()
+        bolDetailsLoaded = True
     End Sub
 
 #Region "Remove Title"

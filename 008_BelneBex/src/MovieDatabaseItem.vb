@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports System.IO
 Imports Microsoft.MediaCenter
 Imports Microsoft.MediaCenter.UI
-Imports MyMovies.MediaCenterShared.PlayBack
+Imports BelneBex.MediaCenterShared.PlayBack
 Imports MyMovies.WebServices
 
 Partial Public Class MovieDatabaseItem
@@ -181,10 +181,6 @@ Partial Public Class MovieDatabaseItem
 
     End Sub
 
-    Private Sub ItemInvoked(sender As Object, e As EventArgs) Handles MyBase.Invoked
-        ' Do nothing...
-    End Sub
-
     ''' <summary>
     ''' If the item was opened as a series box-set
     ''' </summary>
@@ -204,10 +200,10 @@ Partial Public Class MovieDatabaseItem
         ' Property change notices must be raised on the application thread. From another thread
         ' the notice is queued through DeferredInvoke, so listeners see it after the setter has
         ' returned.
-        If Application.IsApplicationThread Then
+        If Microsoft.MediaCenter.UI.Application.IsApplicationThread Then
             FirePropertyChanged("OpenedAsSeriesBoxSet")
         Else
-            Application.DeferredInvoke(AddressOf FireOpenedAsSeriesBoxSetChangedOnApplicationThread)
+            Microsoft.MediaCenter.UI.Application.DeferredInvoke(AddressOf FireOpenedAsSeriesBoxSetChanged)
         End If
     End Sub
 

@@ -2,7 +2,6 @@ Option Strict On
 Option Explicit On
 
 Imports System
-Imports System.Data
 Imports System.Data.Common
 Imports System.Collections.Generic
 Imports Microsoft.MediaCenter.UI

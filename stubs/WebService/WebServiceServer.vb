@@ -1,7 +1,10 @@
 ' Stand-in for the program's SOAP web service (not the real service): an HTTP server on 127.0.0.1
 ' that answers the methods the programs call, each computed from webservice.xml, in the namespace of
 ' the request. Handshake tokens made with the programs' salts are kept and confirmed; searches need
-' one. Every licence method refuses.
+' one. Every licence method refuses. A GET of an image address named in webservice.xml (covers,
+' backdrops, photos) answers a blank JPEG. Every user has 0 points; only a test gives a user some,
+' with the test-only request GET /test/points?user=NAME&contribution=N&purchased=N (kept until the
+' stand-in stops).
 Imports System.Net
 Imports System.Xml
 Imports System.Xml.Linq
@@ -17,6 +20,7 @@ Public Class WebServiceServer
     Private ReadOnly xdcData As XDocument
     Private ReadOnly objListener As New HttpListener()
     Private ReadOnly lstHandShakes As New List(Of String)
+    Private ReadOnly dicPoints As New Dictionary(Of String, Integer())
     Public ReadOnly Reports As New List(Of String)
 
     Public Sub New(ByVal strDataFile As String, ByVal intPort As Integer)
@@ -41,6 +45,10 @@ Public Class WebServiceServer
             Return
         End Try
         objListener.BeginGetContext(AddressOf Received, Nothing)
+        If objContext.Request.HttpMethod = "GET" Then
+            Fetched(objContext)
+            Return
+        End If
         Dim xmlRequest As New XmlDocument()
         xmlRequest.Load(objContext.Request.InputStream)
         Dim nodCall As XmlNode = xmlRequest.SelectSingleNode("/*[local-name()='Envelope']/*[local-name()='Body']/*")
@@ -55,6 +63,29 @@ Public Class WebServiceServer
             New XElement(xnsSoap + "Body", New XElement(xnsCall + (nodCall.LocalName & "Response"), New XElement(xnsCall + (nodCall.LocalName & "Result"), xelResponse)))))
         Dim bytAnswer() As Byte = Text.Encoding.UTF8.GetBytes(xdcAnswer.ToString(SaveOptions.DisableFormatting))
         objContext.Response.ContentType = "text/xml; charset=utf-8"
+        objContext.Response.OutputStream.Write(bytAnswer, 0, bytAnswer.Length)
+        objContext.Response.Close()
+    End Sub
+
+    ''' <summary>A GET: the test-only points request, or an image named in the data file.</summary>
+    Private Sub Fetched(ByVal objContext As HttpListenerContext)
+        Dim objRequest As HttpListenerRequest = objContext.Request
+        Dim bytAnswer() As Byte = {}
+        If objRequest.Url.AbsolutePath = "/test/points" Then
+            SyncLock dicPoints
+                dicPoints(objRequest.QueryString("user")) = {CInt(objRequest.QueryString("contribution")), CInt(objRequest.QueryString("purchased"))}
+            End SyncLock
+            bytAnswer = Text.Encoding.UTF8.GetBytes("ok")
+        ElseIf objRequest.Url.AbsolutePath.EndsWith(".jpg") AndAlso xdcData.Descendants().Attributes().Any(Function(x) x.Value = objRequest.Url.AbsoluteUri) Then
+            Using bmpImage As New Drawing.Bitmap(160, 90), memImage As New IO.MemoryStream()
+                Drawing.Graphics.FromImage(bmpImage).Clear(Drawing.Color.White)
+                bmpImage.Save(memImage, Drawing.Imaging.ImageFormat.Jpeg)
+                bytAnswer = memImage.ToArray()
+            End Using
+            objContext.Response.ContentType = "image/jpeg"
+        Else
+            objContext.Response.StatusCode = 404
+        End If
         objContext.Response.OutputStream.Write(bytAnswer, 0, bytAnswer.Length)
         objContext.Response.Close()
     End Sub
@@ -120,6 +151,37 @@ Public Class WebServiceServer
                 Dim xelTitle As XElement = xdcData.Root.Elements("title").FirstOrDefault(Function(x) x.@id = dicArguments("Id"))
                 If xelTitle Is Nothing Then Return Response("none")
                 Return Response("ok", New XElement("Title", New XElement("DataChanged", xelTitle.@datachanged), New XElement("CoverChanged", xelTitle.@coverchanged)))
+            Case "LoginV2"
+                Dim xelUser As XElement = xdcData.Root.Elements("user").FirstOrDefault(Function(x) x.@name = dicArguments("UserName") AndAlso x.@password = dicArguments("Password"))
+                If xelUser Is Nothing Then Return Response("invalid")
+                Dim aryPoints() As Integer = {0, 0}
+                SyncLock dicPoints
+                    If dicPoints.ContainsKey(xelUser.@name) Then aryPoints = dicPoints(xelUser.@name)
+                End SyncLock
+                Return Response("ok", New XElement("User", New XElement("UserName", xelUser.@name), New XElement("ContributionPoints", aryPoints(0)), New XElement("PurchasedPoints", aryPoints(1))))
+            Case "SearchBackdrop"
+                Dim xelBackdrop As XElement = xdcData.Root.Elements("backdrop").Where(Function(x) x.@movieid = dicArguments("MovieGuid") OrElse (dicArguments("IMDBId") <> "" AndAlso x.@imdb = dicArguments("IMDBId"))).
+                    OrderBy(Function(x) x.@type <> dicArguments("Priority1Type")).FirstOrDefault()
+                If xelBackdrop Is Nothing Then Return Response("none")
+                Return Response("ok", New XElement("Backdrop", New XElement("MovieId", xelBackdrop.@movieid), New XElement("Type", xelBackdrop.@type),
+                    New XElement("Url", xelBackdrop.@url), New XElement("Changed", xelBackdrop.@changed)))
+            Case "LoadTitleV3"
+                Dim xelTitle As XElement = xdcData.Root.Elements("title").FirstOrDefault(Function(x) x.@id = dicArguments("Id"))
+                If xelTitle Is Nothing Then Return Response("none")
+                Return Response("ok", New XElement("Title", New XElement("WebServiceId", xelTitle.@id), New XElement("LocalTitle", xelTitle.@title),
+                    New XElement("OriginalTitle", xelTitle.@originaltitle), New XElement("SortTitle", xelTitle.@sorttitle), New XElement("Edition", xelTitle.@edition),
+                    New XElement("Type", xelTitle.@type), New XElement("ProductionYear", xelTitle.@year), New XElement("Rating", xelTitle.@rating), New XElement("RunningTime", xelTitle.@runtime),
+                    New XElement("ParentalRating", New XAttribute("Adult", xelTitle.@adult = "1"), New XElement("Value", xelTitle.@parentalrating), New XElement("Description", xelTitle.@parentaldescription)),
+                    New XElement("Country", xelTitle.@country), New XElement("ReleaseDate", xelTitle.@releasedate), New XElement("Description", xelTitle.@description),
+                    New XElement("IMDB", xelTitle.@imdb), New XElement("MovieData", New XAttribute("MovieId", xelTitle.@movieid)), New XElement("Covers", New XElement("Front", xelTitle.@thumbnail)),
+                    New XElement("Persons", xelTitle.Elements("person").Select(Function(x) New XElement("Person", New XAttribute("Type", x.@type), New XElement("Name", x.@name), New XElement("Role", x.@role)))),
+                    New XElement("Genres", xelTitle.Elements("genre").Select(Function(x) New XElement("Genre", x.Value))),
+                    New XElement("DataChanged", xelTitle.@datachanged), New XElement("CoverChanged", xelTitle.@coverchanged)))
+            Case "LoadPerson"
+                Dim xelPerson As XElement = xdcData.Root.Elements("person").FirstOrDefault(Function(x) x.@name = dicArguments("PersonName"))
+                If xelPerson Is Nothing Then Return Response("none")
+                Return Response("ok", New XElement("Person", New XElement("Name", xelPerson.@name), New XElement("Biography", xelPerson.@biography), New XElement("Photo", xelPerson.@photo),
+                    New XElement("DataChanged", xelPerson.@datachanged), New XElement("PhotoChanged", xelPerson.@photochanged)))
             Case "CheckPersonDates"
                 Dim xelPerson As XElement = xdcData.Root.Elements("person").FirstOrDefault(Function(x) x.@name = dicArguments("PersonName"))
                 If xelPerson Is Nothing Then Return Response("none")
