@@ -7,7 +7,8 @@ dotnet build MyMovies.sln -nologo -v q
 export MONO_IOMAP=all
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 set +e
-xvfb-run -a mono "$runner" tests/bin/Debug/net48/MyMovies.Tests.dll -noshadow -xml tests/bin/results.xml
+# No reset of the X server when its last client leaves: the add-in hosts come and go during the tests.
+xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" mono "$runner" tests/bin/Debug/net48/MyMovies.Tests.dll -noshadow -xml tests/bin/results.xml
 status=$?
 set -e
 passed=$(grep -o 'passed="[0-9]*"' tests/bin/results.xml | head -1 | tr -dc 0-9)

@@ -8,6 +8,7 @@ Imports Xunit
 ''' The title functions of the schema, called as the program's queries call them, through the
 ''' configured provider. Each test works in a transaction that is rolled back.
 ''' </summary>
+<Collection("Database")>
 Public Class DatabaseTests
     Implements IDisposable
 

@@ -133,8 +133,10 @@ Public Class TaskHelperTests
     End Sub
 
     <Fact>
-    Public Sub RegisterMCELocalisesTheRegistrationFilesAndRemovesTheCopyPrompt()
+    Public Sub RegisterMCELocalisesAndRegistersTheRegistrationFilesAndRemovesTheCopyPrompt()
         Const strHandler As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Media Center\AutoPlayHandlers\Handlers\MyMoviesCopyDisc"
+        Dim strRegistrations As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Media Center", "Registrations.xml")
+        If File.Exists(strRegistrations) Then File.Delete(strRegistrations)
         SetRegistryValue(Registry.LocalMachine, strHandler, "Action", "Copy")
         Assert.Equal("Success", RunTask("RegisterMCE", "Language", "1031"))
         Dim xmlMovies As New XmlDocument()
@@ -144,6 +146,10 @@ Public Class TaskHelperTests
         xmlService.Load(strInstallPath & "MyMoviesBackgroundService.xml")
         Assert.Equal("Überwacht Discs, Wechsler und die Filmbibliothek im Hintergrund", xmlService.SelectSingleNode("application/entrypoint/@description").Value)
         Assert.Null(Registry.LocalMachine.OpenSubKey(strHandler))
+        ' Media Center's registrations (its registration tool's store) now hold the add-in.
+        Dim xmlRegistrations As New XmlDocument()
+        xmlRegistrations.Load(strRegistrations)
+        Assert.Equal("BelneBex.MyAddIn, MyMovies", xmlRegistrations.SelectSingleNode("registrations/application[@id='{8cab995a-5eef-4ea3-8b77-5c2e1c537c71}']/entrypoint[@context='Movies']/@addin").Value)
     End Sub
 
 End Class

@@ -88,9 +88,11 @@ Public Class StandInCommand
 
     ''' <summary>
     ''' Turns each "SELECT TOP n" and "SELECT TOP (n)" into a LIMIT n at the end of its own query: at the
-    ''' closing parenthesis of the subquery it stands in, or at the end of the statement.
+    ''' closing parenthesis of the subquery it stands in, or at the end of the statement. LIKE becomes
+    ''' ILIKE, as SQL Server compares text without regard to case.
     ''' </summary>
     Public Shared Function Translate(ByVal strSql As String) As String
+        strSql = Regex.Replace(strSql, "\bLIKE\b", "ILIKE", RegexOptions.IgnoreCase)
         Dim objTop As New Regex("\bSELECT\s+TOP\s*(\(\s*(\d+)\s*\)|(\d+))\s*", RegexOptions.IgnoreCase)
         Dim objMatch As Match = objTop.Match(strSql)
         Do While objMatch.Success
