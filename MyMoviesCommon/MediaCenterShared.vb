@@ -47,13 +47,17 @@ Namespace BelneBex.MediaCenterShared
         End Property
 
         ''' <summary>
-        ''' Plays a disc folder (VIDEO_TS, BDMV, HVDVD_TS), a video file or a stream, full screen when asked.
+        ''' Plays a DVD (its VIDEO_TS folder, or a folder that holds one), another disc folder or video
+        ''' file, or a stream, full screen when asked.
         ''' </summary>
         Public Function PlayMedia(ByVal strPath As String, ByVal intStartPosition As Integer, ByVal bolFullScreen As Boolean, ByVal bolAddToQueue As Boolean) As Boolean
             Common.WriteLog("PlayControl.PlayMedia - '" & strPath & "'", 255, "log.txt")
             If ShowCursor IsNot Nothing Then ShowCursor()
             Dim objEnvironment As MediaCenterEnvironment = AddInHost.Current.MediaCenterEnvironment
             Dim bolPlaying As Boolean
+            If Not strPath.TrimEnd("\"c, "/"c).EndsWith("VIDEO_TS", StringComparison.OrdinalIgnoreCase) AndAlso Directory.Exists(strPath.TrimEnd("\"c, "/"c) & "\VIDEO_TS") Then
+                strPath = strPath.TrimEnd("\"c, "/"c) & "\VIDEO_TS"
+            End If
             If strPath.TrimEnd("\"c, "/"c).EndsWith("VIDEO_TS", StringComparison.OrdinalIgnoreCase) Then
                 bolPlaying = objEnvironment.PlayMedia(MediaType.Dvd, "DVD://" & strPath.Replace("\", "/"), bolAddToQueue)
             Else
@@ -72,6 +76,12 @@ Namespace BelneBex.MediaCenterShared
     ''' a changer (loaded by the changer's handler), or a dialog that says where the disc is.
     ''' </summary>
     Public Class PlayBack
+
+        ''' <summary>
+        ''' The handler of the changer that plays: it stays open while the changer plays, for it follows
+        ''' the playing (it switches the receiver back when the changer stops).
+        ''' </summary>
+        Private Shared objPlayingChanger As Changer
 
         ''' <summary>
         ''' A disc or file to play. Location types: 0 a disc in a drive, 1 a folder, 2 a file, 3 offline
@@ -184,16 +194,15 @@ Namespace BelneBex.MediaCenterShared
                 Return
             End If
             If PlayControl.ShowCursor IsNot Nothing Then PlayControl.ShowCursor()
-            Try
-                If objHandler.Initialize(strChanger) <> 0 OrElse objHandler.LoadDisc(strSlot) <> 0 Then
-                    objEnvironment.Dialog(objHandler.LastError, strTitle, DialogButtons.Ok, 0, True)
-                ElseIf PlayControl.MarkWatched IsNot Nothing Then
-                    PlayControl.MarkWatched()
-                End If
-            Finally
-                objHandler.Close()
-                If PlayControl.HideCursor IsNot Nothing Then PlayControl.HideCursor()
-            End Try
+            If objPlayingChanger IsNot Nothing Then objPlayingChanger.Close()
+            objPlayingChanger = objHandler
+            Dim bolLoaded As Boolean = objHandler.Initialize(strChanger) = 0 AndAlso objHandler.LoadDisc(strSlot) = 0
+            If PlayControl.HideCursor IsNot Nothing Then PlayControl.HideCursor()
+            If Not bolLoaded Then
+                objEnvironment.Dialog(objHandler.LastError, strTitle, DialogButtons.Ok, 0, True)
+            ElseIf PlayControl.MarkWatched IsNot Nothing Then
+                PlayControl.MarkWatched()
+            End If
         End Sub
 
         ''' <summary>The changer handlers in the install folder, and the one that handles the changer's Type.</summary>

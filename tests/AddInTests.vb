@@ -1,19 +1,28 @@
 Imports System.Data.Common
 Imports System.IO
+Imports System.Net
 Imports System.Text.RegularExpressions
 Imports BelneBex
 Imports MyMoviesCommon
 Imports Xunit
 
+' The add-in's tests commit rows and settings that the other tests would see.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
-''' The rows the add-in's tries browse: titles (one above parental level 6, a series of two), persons
-''' (two of them in two titles), genres, categories and a filter; and the settings of a signed-in user
-''' with the update checks off. All are taken out again at the end.
+''' The rows the add-in's tries browse: titles (one above parental level 6, a series of two, a disc in a
+''' folder, one offline and in the changer, one in a slot the changer lacks), persons (two of them in two titles), genres,
+''' categories and a filter; and the settings of a signed-in user with the update checks off. All are
+''' taken out again at the end.
 ''' </summary>
 Public Class AddInFixture
     Implements IDisposable
 
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+
     Public Sub New()
+        Directory.CreateDirectory(Path.Combine(Folder, "Heat", "VIDEO_TS"))
+        File.WriteAllText(Path.Combine(Folder, "Heat", "VIDEO_TS", "VIDEO_TS.IFO"), "DVD")
         Execute("INSERT INTO tblTitles (intId, nvcLocalTitle, nvcSortTitle, intProductionYear, intRating, intCertification, intRuntime, ntxDescription) VALUES " &
                 "(801, 'The Matrix', 'Matrix, The', 1999, 8, 5, 136, 'A hacker learns the truth.'), (802, 'Heat', 'Heat', 1995, 7, 6, 170, 'A crime saga.'), " &
                 "(803, 'Finding Nemo', 'Finding Nemo', 2003, 9, 1, 100, 'A fish is lost.'), (804, 'John Wick', 'John Wick', 2014, 8, 7, 101, 'A dog is avenged.'), " &
@@ -21,7 +30,8 @@ Public Class AddInFixture
         Execute("INSERT INTO tblTitlePersonal (intTitle, intCollectionNumber, bitWatched, datAdded) VALUES (801, 1, 1, '2020-01-01'), (802, 2, 0, '2021-01-01'), " &
                 "(803, 3, 0, '2022-01-01'), (804, 4, 0, '2026-12-01'), (805, 5, 0, '2019-01-01'), (806, 6, 0, '2019-01-02')")
         Execute("INSERT INTO tblTitleSeries (intTitle, intTitleSerie) VALUES (805, 801), (805, 806)")
-        Execute("INSERT INTO tblDiscs (intTitle, intLocation, nvcLocation) VALUES (801, 3, 'Shelf A'), (802, 1, '/media/Heat'), (804, 3, 'Shelf B')")
+        Execute("INSERT INTO tblDiscs (intTitle, intLocation, nvcLocation, nvcSlot) VALUES (801, 3, 'Shelf A', NULL), (801, 4, 'Living Room', '2'), (802, 1, @nvcLocation, NULL), (804, 4, 'Living Room', '401')",
+                "@nvcLocation", Path.Combine(Folder, "Heat"))
         Execute("INSERT INTO tblGenres (intId, nvcName) VALUES (801, 'Action'), (802, 'Animation'), (803, 'Crime')")
         Execute("INSERT INTO tblTitleGenre (intTitle, intGenre) VALUES (801, 801), (802, 801), (802, 803), (803, 802), (804, 801), (806, 801)")
         Execute("INSERT INTO tblCategories (intId, nvcName) VALUES (801, 'Kids'), (802, 'Favourites')")
@@ -36,26 +46,50 @@ Public Class AddInFixture
         Common.SetUserConfiguration("AutomaticPreReleaseUpdates", 0, "MCML Interface")
     End Sub
 
-    Public Shared Sub Execute(ByVal strSql As String)
+    Public Shared Sub Execute(ByVal strSql As String, ByVal ParamArray aryParameters() As Object)
         Dim conn As DbConnection = DbProviderFactories.GetFactory(Common.GetDatabaseProviderName()).CreateConnection()
         conn.ConnectionString = Common.GetConnectionString(5, Nothing)
         Database.OpenConn(conn)
         Using cmd As DbCommand = conn.CreateCommand()
             cmd.CommandText = strSql
+            For intParameter As Integer = 0 To aryParameters.Length - 1 Step 2
+                Dim objParameter As DbParameter = cmd.CreateParameter()
+                objParameter.ParameterName = CStr(aryParameters(intParameter))
+                objParameter.Value = aryParameters(intParameter + 1)
+                cmd.Parameters.Add(objParameter)
+            Next
             Database.ExecuteNonQuery(cmd)
         End Using
         Database.CloseConn(conn)
     End Sub
 
+    Public Shared Function Query(ByVal strSql As String) As String
+        Dim conn As DbConnection = DbProviderFactories.GetFactory(Common.GetDatabaseProviderName()).CreateConnection()
+        conn.ConnectionString = Common.GetConnectionString(5, Nothing)
+        Database.OpenConn(conn)
+        Using cmd As DbCommand = conn.CreateCommand()
+            cmd.CommandText = strSql
+            Dim lstRows As New List(Of String)
+            Using rdrRows As DbDataReader = Database.ExecuteReader(cmd)
+                Do While rdrRows.Read()
+                    lstRows.Add(String.Join(" ", Enumerable.Range(0, rdrRows.FieldCount).Select(Function(intColumn) rdrRows.GetValue(intColumn).ToString())))
+                Loop
+            End Using
+            Database.CloseConn(conn)
+            Return String.Join(vbLf, lstRows)
+        End Using
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Execute("DELETE FROM tblFilters WHERE intId > 800; DELETE FROM tblTitles WHERE intId > 800; DELETE FROM tblPersons WHERE intId > 800; " &
-                "DELETE FROM tblGenres WHERE intId > 800; DELETE FROM tblCategories WHERE intId > 800")
+                "DELETE FROM tblGenres WHERE intId > 800; DELETE FROM tblCategories WHERE intId > 800; DELETE FROM tblCollectionChanges")
         For Each strSetting As String In {"UserName", "Password"}
             Common.SetMachineConfiguration(strSetting, Nothing, "WebService")
         Next
         For Each strSetting As String In {"AutomaticReleaseUpdates", "AutomaticPreReleaseUpdates"}
             Common.SetUserConfiguration(strSetting, Nothing, "MCML Interface")
         Next
+        Directory.Delete(Folder, True)
     End Sub
 
 End Class
@@ -63,28 +97,77 @@ End Class
 ''' <summary>
 ''' The Media Center add-in (008) as the Media Center stand-in starts it from the install folder's
 ''' registration file: each test types what the absent pages would do and reads what the host prints.
+''' The changer handler that plays a disc in a changer reaches the device stand-ins.
 ''' </summary>
-<Collection("Database")>
+<Collection("Devices")>
 Public Class AddInTests
     Implements IClassFixture(Of AddInFixture)
 
     Private Shared ReadOnly strInstallPath As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "install"))
+    Private ReadOnly objData As AddInFixture
+    Private ReadOnly objDevices As DeviceFixture
 
-    Public Sub New(ByVal fixture As AddInFixture)
+    Public Sub New(ByVal fixture As AddInFixture, ByVal devices As DeviceFixture)
+        objData = fixture
+        objDevices = devices
     End Sub
 
-    ''' <summary>Starts an entry point in the host, types the lines, and returns what the host printed.</summary>
-    Private Shared Function RunHost(ByVal strEntryPoint As String, ParamArray aryLines() As String) As String
-        Dim psiHost As New ProcessStartInfo("mono", """" & Path.Combine(strInstallPath, "MediaCenterHost.exe") & """ """ & Path.Combine(strInstallPath, "MyMovies.xml") & """ " & strEntryPoint) With {
-            .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True}
-        Using prcHost As Process = Process.Start(psiHost)
+    ''' <summary>The host on an entry point of the add-in, with what it printed so far; ended when disposed.</summary>
+    Private NotInheritable Class Host
+        Implements IDisposable
+
+        Private ReadOnly prcHost As Process
+        Private ReadOnly sbOutput As New Text.StringBuilder
+
+        Public Sub New(ByVal strEntryPoint As String)
+            prcHost = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(strInstallPath, "MediaCenterHost.exe") & """ """ & Path.Combine(strInstallPath, "MyMovies.xml") & """ " & strEntryPoint) With {
+                .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+            AddHandler prcHost.OutputDataReceived, Sub(sender, e)
+                                                       SyncLock sbOutput
+                                                           If e.Data IsNot Nothing Then sbOutput.Append(e.Data & vbLf)
+                                                       End SyncLock
+                                                   End Sub
+            prcHost.BeginOutputReadLine()
+        End Sub
+
+        ''' <summary>Types lines, as the user would.</summary>
+        Public Sub Type(ParamArray aryLines() As String)
             For Each strLine As String In aryLines
                 prcHost.StandardInput.WriteLine(strLine)
             Next
+        End Sub
+
+        ''' <summary>Waits up to 30 seconds until the host has printed a text.</summary>
+        Public Sub WaitFor(ByVal strText As String)
+            Assert.True(Threading.SpinWait.SpinUntil(Function() Output.Contains(strText), 30000), "The host did not print: " & strText & vbLf & Output)
+        End Sub
+
+        Public ReadOnly Property Output As String
+            Get
+                SyncLock sbOutput
+                    Return sbOutput.ToString()
+                End SyncLock
+            End Get
+        End Property
+
+        ''' <summary>Ends the input, waits for the host to end, and returns all it printed.</summary>
+        Public Function Close() As String
             prcHost.StandardInput.Close()
-            Dim strOutput As String = prcHost.StandardOutput.ReadToEnd()
             prcHost.WaitForExit()
-            Return strOutput.Replace(vbCr, "")
+            Return Output
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            If Not prcHost.HasExited Then prcHost.Kill()
+            prcHost.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>Starts an entry point in the host, types the lines, and returns what the host printed.</summary>
+    Private Shared Function RunHost(ByVal strEntryPoint As String, ParamArray aryLines() As String) As String
+        Using objHost As New Host(strEntryPoint)
+            objHost.Type(aryLines)
+            Return objHost.Close()
         End Using
     End Function
 
@@ -107,6 +190,14 @@ Public Class AddInTests
         Return lstLists
     End Function
 
+    Private Shared Function DialogLine(ByVal strCaption As String, ByVal strText As String) As String
+        Return "[Dialog] " & strCaption & ": " & strText
+    End Function
+
+    Private Shared Function Text(ByVal intText As Integer) As String
+        Return Common.LocalizationString(intText)
+    End Function
+
     <Fact>
     Public Sub StartWithMoviesOpensTheMovieListOrTheCategoriesByTheListType()
         Dim strOutput As String = RunHost("Movies", "MovieCollection.Items")
@@ -125,7 +216,7 @@ Public Class AddInTests
         Common.SetMachineConfiguration("UserName", Nothing, "WebService")
         Try
             Dim strOutput As String = RunHost("Movies", "Ok")
-            Assert.Contains("[Dialog] " & Common.LocalizationString(50008) & ": " & Common.LocalizationString(50009), strOutput)
+            Assert.Contains(DialogLine(Text(50008), Text(50009)), strOutput)
             Assert.DoesNotContain("[Page]", strOutput)
         Finally
             Common.SetMachineConfiguration("UserName", "demo", "WebService")
@@ -137,7 +228,7 @@ Public Class AddInTests
         AddInFixture.Execute("UPDATE tblDatabaseVersion SET intVersion = intVersion + 1")
         Try
             Dim strOutput As String = RunHost("Movies", "Ok")
-            Assert.Contains("[Dialog] " & Common.LocalizationString(50014) & ": " & Common.LocalizationString(50015), strOutput)
+            Assert.Contains(DialogLine(Text(50014), Text(50015)), strOutput)
             Assert.DoesNotContain("[Page]", strOutput)
         Finally
             AddInFixture.Execute("UPDATE tblDatabaseVersion SET intVersion = intVersion - 1")
@@ -193,11 +284,11 @@ Public Class AddInTests
         Dim strOutput As String = RunHost("Movies", "MovieCollection.Items[1].Invoke()", "MovieObject.Location", "MovieObject.Actors.Items", "MovieObject.Crew.Items",
                                           "MovieObject.VisiblePages.Options", "Application.GoBack()", "MovieCollection.Items[3].Invoke()", "MovieCollection.Items")
         Assert.Contains("[Page] resx://MyMovies/MyMovies.Resources/MovieDetailsSlim", strOutput)
-        Assert.Contains(vbLf & String.Format(Common.LocalizationString(50376), "/media/Heat") & vbLf, strOutput)
+        Assert.Contains(vbLf & String.Format(Text(50376), Path.Combine(objData.Folder, "Heat")) & vbLf, strOutput)
         Dim lstLists As List(Of String()) = Lists(strOutput)
         Assert.Equal({"Al Pacino"}, lstLists(0))
         Assert.Equal({"Michael Mann"}, lstLists(1))
-        Assert.Equal({50058, 50059, 50060, 50063}.Select(Function(intText) Common.LocalizationString(intText)), lstLists(2))
+        Assert.Equal({50058, 50059, 50060, 50063}.Select(Function(intText) Text(intText)), lstLists(2))
         Assert.Equal({"The Matrix Reloaded", "The Matrix Trilogy", "The Matrix"}, lstLists(3))
         Common.SetUserConfiguration("MovieDetailsView", "Detailed", "MCML Interface")
         Try
@@ -217,7 +308,7 @@ Public Class AddInTests
         Assert.Equal({"The Matrix Trilogy"}, lstLists(0))
         Assert.Equal({"Michael Mann"}, lstLists(1))
         Assert.Contains("[Page] resx://MyMovies/MyMovies.Resources/PersonDetails", strOutput)
-        Assert.EndsWith(Common.LocalizationString(50183) & vbLf & "(no items)" & vbLf, strOutput)
+        Assert.EndsWith(Text(50183) & vbLf & "(no items)" & vbLf, strOutput)
     End Sub
 
     <Fact>
@@ -249,5 +340,187 @@ Public Class AddInTests
         Assert.EndsWith("[Closed]" & vbLf & "Nothing" & vbLf & "No page is shown." & vbLf, strOutput)
     End Sub
 
-End Class
+    <Fact>
+    Public Sub PlayingATitlePlaysItsDiscOrOffersItsDiscsOrSaysWhereItIs()
+        SyncLock objDevices.Receiver.Inputs
+            objDevices.Receiver.Inputs.Clear()
+        End SyncLock
+        Dim strOutput As String = RunHost("Movies", "MovieCollection.Items[1].Invoke()", "MovieObject.Play()", "Application.GoBack()",
+                                          "MovieCollection.Items[3].Invoke()", "MovieCollection.Items[2].Invoke()", "MovieObject.Play()", "MovieObject.ShowPlayMenu", "MovieObject.PlayOptions.UniqueItems",
+                                          "MovieObject.PlayOptions.UniqueItems[0].Command.Invoke()", "Ok", "MovieObject.PlayOptions.UniqueItems[1].Command.Invoke()")
+        Assert.Contains("[PlayMedia] Dvd DVD://" & Path.Combine(objData.Folder, "Heat", "VIDEO_TS"), strOutput)
+        Assert.Contains(vbLf & "True" & vbLf, strOutput)
+        Assert.Equal({String.Format(Text(50387), 1), String.Format(Text(50387), 2)}, Lists(strOutput)(0))
+        Assert.Contains(DialogLine("The Matrix", String.Format(Text(50389), "The Matrix", 1, "Shelf A")), strOutput)
+        ' The second disc lies in the changer: its handler loads the slot, and the receiver switches to the changer.
+        SyncLock objDevices.Receiver.Inputs
+            Assert.Equal({"DVD"}, objDevices.Receiver.Inputs)
+        End SyncLock
+        ' A slot the changer lacks: its handler's error; no disc at all: the no-disc dialog.
+        Dim strNoDisc As String = RunHost("Movies", "MovieCollection.Items[2].Invoke()", "MovieObject.Play()", "Ok", "Application.GoBack()",
+                                          "MovieCollection.Items[0].Invoke()", "MovieObject.Play()", "Ok")
+        Assert.Contains("[Dialog] John Wick: Disc change failed", strNoDisc)
+        Assert.Contains(DialogLine(Text(50065), Text(50066)), strNoDisc)
+        Assert.DoesNotContain("[PlayMedia]", strNoDisc)
+    End Sub
 
+    <Fact>
+    Public Sub DiscsInTheDrivesPlayFromTheDrive()
+        For Each strDisc As String In {"DVD\VIDEO_TS\VIDEO_TS.IFO", "BD\BDMV\index.bdmv", "HD\HVDVD_TS\HV000I01.XPL"}
+            Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(objData.Folder, strDisc.Replace("\", "/"))))
+            File.WriteAllText(Path.Combine(objData.Folder, strDisc.Replace("\", "/")), strDisc)
+        Next
+        Directory.CreateDirectory(Path.Combine(objData.Folder, "Empty"))
+        Common.SetMachineConfiguration("DiscDrives", String.Join("|", {"DVD", "Empty", "BD", "HD"}.Select(Function(strDrive) Path.Combine(objData.Folder, strDrive))))
+        Try
+            Dim strOutput As String = RunHost("Movies", "MovieCollection.Items", "MovieCollection.Items[0].Invoke()", "MovieObject.Play()", "Application.GoBack()",
+                                              "MovieCollection.Items[1].Invoke()", "MovieObject.Play()", "Application.GoBack()", "MovieCollection.Items[2].Invoke()", "MovieObject.Play()")
+            Assert.Equal({"DVD (" & objData.Folder & "/DVD/)", "BD (" & objData.Folder & "/BD/)", "HD (" & objData.Folder & "/HD/)", "Finding Nemo"}, Lists(strOutput)(0).Take(4))
+            Assert.Contains("[PlayMedia] Dvd DVD://" & objData.Folder & "/DVD/VIDEO_TS" & vbLf, strOutput)
+            Assert.Contains("[PlayMedia] Video " & objData.Folder & "/BD/BDMV" & vbLf, strOutput)
+            Assert.Contains("[PlayMedia] Video " & objData.Folder & "/HD/HVDVD_TS" & vbLf, strOutput)
+            ' Play Disc plays the first drive with a disc, and none of the others.
+            Dim strPlayDisc As String = RunHost("PlayDisc")
+            Assert.Equal(1, Regex.Matches(strPlayDisc, "\[PlayMedia\]").Count)
+            Assert.Contains("[PlayMedia] Dvd DVD://" & objData.Folder & "/DVD//VIDEO_TS", strPlayDisc)
+            Common.SetMachineConfiguration("DiscDrives", Path.Combine(objData.Folder, "Empty"))
+            Assert.Contains(DialogLine(Text(50027), Text(50028)), RunHost("PlayDisc", "Ok"))
+        Finally
+            Common.SetMachineConfiguration("DiscDrives", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MarkingATitleWatchedAndBackRecordsTheChange()
+        AddInFixture.Execute("INSERT INTO tblTitles (intId, nvcLocalTitle, nvcWebServiceId) VALUES (807, 'A Old Film', '1003'); INSERT INTO tblTitlePersonal (intTitle) VALUES (807)")
+        Try
+            Dim strOutput As String = RunHost("Movies", "MovieCollection.Items[0].Invoke()", "MovieObject.MarkWatched()", "MovieObject.Watched", "MovieObject.SwitchWatched()", "MovieObject.Watched")
+            Assert.Contains("True" & vbLf & "Nothing" & vbLf & "False" & vbLf, strOutput)
+            Assert.Equal("0", AddInFixture.Query("SELECT bitWatched FROM tblTitlePersonal WHERE intTitle = 807"))
+            Assert.Equal("1003 2" & vbLf & "1003 2", AddInFixture.Query("SELECT guidTitle, intType FROM tblCollectionChanges"))
+            RunHost("Movies", "MovieCollection.Items[0].Invoke()", "MovieObject.SwitchWatched()")
+            Assert.Equal("1", AddInFixture.Query("SELECT bitWatched FROM tblTitlePersonal WHERE intTitle = 807"))
+        Finally
+            AddInFixture.Execute("DELETE FROM tblTitles WHERE intId = 807; DELETE FROM tblCollectionChanges")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RemovingATitleRemovesItsRecordsAndOnRequestItsFolders()
+        Dim strFolder As String = Path.Combine(objData.Folder, "Old Film")
+        Dim strOlderFolder As String = Path.Combine(objData.Folder, "Older Film")
+        Directory.CreateDirectory(strFolder)
+        Directory.CreateDirectory(strOlderFolder)
+        AddInFixture.Execute("INSERT INTO tblTitles (intId, nvcLocalTitle) VALUES (807, 'A Old Film'), (808, 'A Older Film'); INSERT INTO tblTitlePersonal (intTitle) VALUES (807), (808); " &
+                             "INSERT INTO tblDiscs (intTitle, intLocation, nvcLocation) VALUES (807, 1, @nvcOld), (808, 1, @nvcOlder)", "@nvcOld", strFolder, "@nvcOlder", strOlderFolder)
+        Try
+            Dim strOutput As String = RunHost("Movies", "MovieCollection.Items[0].Invoke()", "MovieObject.RemoveTitle()", Text(10238),
+                                              "MovieObject.RemoveTitle()", Text(10236), "MovieCollection.Items")
+            Assert.Contains("[Dialog] " & Text(10240) & ": " & Text(10239), strOutput)
+            Assert.Equal({"A Older Film", "Finding Nemo"}, Lists(strOutput)(0).Take(2))
+            Assert.True(Directory.Exists(strFolder))
+            RunHost("Movies", "MovieCollection.Items[0].Invoke()", "MovieObject.RemoveTitle()", Text(10237))
+            Assert.False(Directory.Exists(strOlderFolder))
+            Assert.Equal("", AddInFixture.Query("SELECT intId FROM tblTitles WHERE intId IN (807, 808)"))
+        Finally
+            AddInFixture.Execute("DELETE FROM tblTitles WHERE intId IN (807, 808); DELETE FROM tblCollectionChanges")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TrailersListOpenAndPlayFromTheWebServiceButNotOffline()
+        Dim strOutput As String = RunHost("Trailers", "MovieTrailerCollection.Items", "MovieTrailerCollection.Items[1].Invoke()", "MovieObject.DescriptionText", "MovieObject.Play()",
+                                          "Application.Search(""MovieTrailers"", ""matrix"")", "Application.SearchResults.SharedItems")
+        Assert.Contains("[Page] resx://MyMovies/MyMovies.Resources/MovieTrailers", strOutput)
+        Dim lstLists As List(Of String()) = Lists(strOutput)
+        Assert.Equal({"The Matrix Resurrections", "Heat"}, lstLists(0))
+        Assert.Contains("[Page] resx://MyMovies/MyMovies.Resources/MovieTrailerDetailsSlim", strOutput)
+        Assert.Contains(vbLf & "A crime saga." & vbLf, strOutput)
+        Assert.Contains("[PlayMedia] Video http://127.0.0.1:8481/trailers/502.mp4", strOutput)
+        Assert.Equal({"The Matrix Resurrections"}, lstLists(1))
+        Common.SetUserConfiguration("OfflineMode", 1, "MCML Interface")
+        Try
+            Dim strOffline As String = RunHost("Trailers", "Ok")
+            Assert.Contains(DialogLine(Text(50025), Text(50026)), strOffline)
+            Assert.DoesNotContain("[Page]", strOffline)
+        Finally
+            Common.SetUserConfiguration("OfflineMode", Nothing, "MCML Interface")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ViewsThatNeedPointsAreRefusedWithTheUsersTotalUntilTheUserHasThem()
+        Dim strOutput As String = RunHost("Movies", "MovieCollection.ViewOptions.UniqueItems[1].Command.Invoke()", "Ok", "MovieCollection.View",
+                                          "MovieCollection.Items[1].Invoke()", "MovieObject.NoSimilarTitlesText", "Application.GoToCopyDisc(Nothing, Nothing)", "Ok")
+        Assert.Contains(DialogLine(String.Format(Text(50454), 500), String.Format(Text(50455), 0)), strOutput)
+        Assert.Contains(vbLf & "CoverStrip" & vbLf, strOutput)
+        Assert.Contains(vbLf & String.Format(Text(50457), 0) & vbLf, strOutput)
+        Assert.Contains(DialogLine(String.Format(Text(50454), 1250), String.Format(Text(50453), 0)), strOutput)
+        ' From behind the check: the web service stand-in gives the user points.
+        Using wbcClient As New WebClient()
+            wbcClient.DownloadString("http://127.0.0.1:8481/test/points?user=demo&contribution=2000&purchased=1000")
+        End Using
+        Try
+            Using objHost As New Host("Movies")
+                objHost.Type("MovieCollection.ViewOptions.UniqueItems[1].Command.Invoke()", "Ok", "MovieCollection.View", "MovieCollection.Items[1].Invoke()", "MovieObject.SimilarTitles.Items")
+                objHost.WaitFor("CoversAndDetails" & vbLf)
+                ' The similar titles load on a thread of their own: they are read again until they are there.
+                For intRead As Integer = 1 To 50
+                    If Threading.SpinWait.SpinUntil(Function() objHost.Output.Contains("[0] John Wick"), 200) Then Exit For
+                    objHost.Type("MovieObject.SimilarTitles.Items")
+                Next
+                objHost.Type("Application.GoToCopyDisc(Nothing, Nothing)", "Ok")
+                Dim strPoints As String = objHost.Close()
+                Assert.Contains("[0] John Wick", strPoints)
+                Assert.DoesNotContain(String.Format(Text(50454), 500), strPoints)
+                Assert.Contains(DialogLine(Text(50000), Text(50001)), strPoints)
+            End Using
+        Finally
+            Using wbcClient As New WebClient()
+                wbcClient.DownloadString("http://127.0.0.1:8481/test/points?user=demo&contribution=0&purchased=0")
+            End Using
+            For Each strSetting As String In {"ContributionPoints", "PurchasedPoints"}
+                Common.SetMachineConfiguration(strSetting, Nothing, "WebService")
+            Next
+            For Each strSetting As String In {"MovieOverview", "NavigationViewWarning"}
+                Common.SetUserConfiguration(strSetting, Nothing, "MCML Interface")
+            Next
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ANewerReleaseIsOfferedDownloadedAndStarted()
+        Common.SetUserConfiguration("AutomaticReleaseUpdates", Nothing, "MCML Interface")
+        Dim strUpdate As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "My Movies", "Temp", "My Movies 3.3-Update", "MyMovies-3.3.exe")
+        If File.Exists(strUpdate) Then File.Delete(strUpdate)
+        Try
+            Using objHost As New Host("Movies")
+                objHost.WaitFor(DialogLine(Text(50451), String.Format(Text(50452), "My Movies 3.3")))
+                objHost.Type("Yes")
+                objHost.WaitFor(DialogLine(Text(50432), Text(50433)))
+                objHost.Type("Ok")
+                objHost.WaitFor(DialogLine(Text(50434), Text(50435)))
+                objHost.Type("Ok")
+                Assert.EndsWith("[Closed]" & vbLf, objHost.Close())
+                Assert.True(File.Exists(strUpdate))
+            End Using
+        Finally
+            Common.SetUserConfiguration("AutomaticReleaseUpdates", 0, "MCML Interface")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ACaughtErrorIsLoggedAndReported()
+        Common.SetUserConfiguration("LastAddedAmount", "many", "MCML Interface")
+        Try
+            RunHost("Movies", "Application.GoToMovies(""LastAdded"", 0, ""AddedDate"")")
+            Using wbcClient As New WebClient()
+                Assert.Contains("ReportExceptionV2: Conversion from string ""many""", wbcClient.DownloadString("http://127.0.0.1:8481/test/reports"))
+            End Using
+            Assert.Contains("MCML.CaughtException - Conversion from string ""many""", File.ReadAllText(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "My Movies", "Logs", "log.txt")))
+        Finally
+            Common.SetUserConfiguration("LastAddedAmount", Nothing, "MCML Interface")
+        End Try
+    End Sub
+
+End Class

@@ -321,6 +321,8 @@ Public Class MyAddIn
                                                     Common.WriteLog("MCML.Launch.Launch." & Thread.CurrentThread.Name & " - AutoPlay key not found", 255, "log.txt")
                                                 End If
                                             End If
+                                            ' The first drive with a disc is played; the drives after it are left alone.
+                                            Exit For
                                         End If
                                     Else
                                         Common.WriteLog("MCML.Launch.Launch." & Thread.CurrentThread.Name & " - Drive '" & strCurrentDrive & "' is mounted, ignoring it", 255, "log.txt")

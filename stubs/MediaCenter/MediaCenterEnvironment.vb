@@ -199,9 +199,10 @@ Namespace Microsoft.MediaCenter
             Next
             Dim enuResult As DialogResult
             SyncLock Answers
+                ' Open before it is shown, so that a line typed as soon as it shows answers it.
+                bolDialogOpen = True
                 Console.WriteLine("[Dialog] " & caption & ": " & text)
                 Console.WriteLine("  buttons: " & String.Join("  ", lstLabels.Select(Function(s, i) (i + 1) & "=" & s)))
-                bolDialogOpen = True
                 Do
                     Dim strAnswer As String = Answers.Take().Trim()
                     Dim intIndex As Integer = lstLabels.FindIndex(Function(s) String.Equals(s, strAnswer, StringComparison.OrdinalIgnoreCase))

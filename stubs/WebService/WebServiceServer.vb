@@ -2,9 +2,10 @@
 ' that answers the methods the programs call, each computed from webservice.xml, in the namespace of
 ' the request. Handshake tokens made with the programs' salts are kept and confirmed; searches need
 ' one. Every licence method refuses. A GET of an image address named in webservice.xml (covers,
-' backdrops, photos) answers a blank JPEG. Every user has 0 points; only a test gives a user some,
-' with the test-only request GET /test/points?user=NAME&contribution=N&purchased=N (kept until the
-' stand-in stops).
+' backdrops, photos) answers a blank JPEG, and a release's download address this program itself, which
+' stands in for the release's installer (Program.vb). Every user has 0 points; only a test gives a user
+' some, with the test-only request GET /test/points?user=NAME&contribution=N&purchased=N (kept until the
+' stand-in stops). GET /test/reports answers the exception and disc reports received, a line each.
 Imports System.Net
 Imports System.Xml
 Imports System.Xml.Linq
@@ -76,6 +77,12 @@ Public Class WebServiceServer
                 dicPoints(objRequest.QueryString("user")) = {CInt(objRequest.QueryString("contribution")), CInt(objRequest.QueryString("purchased"))}
             End SyncLock
             bytAnswer = Text.Encoding.UTF8.GetBytes("ok")
+        ElseIf objRequest.Url.AbsolutePath = "/test/reports" Then
+            SyncLock Reports
+                bytAnswer = Text.Encoding.UTF8.GetBytes(String.Join(vbLf, Reports))
+            End SyncLock
+        ElseIf xdcData.Root.Elements("release").Any(Function(x) x.@downloadurl = objRequest.Url.AbsoluteUri) Then
+            bytAnswer = IO.File.ReadAllBytes(Reflection.Assembly.GetExecutingAssembly().Location)
         ElseIf objRequest.Url.AbsolutePath.EndsWith(".jpg") AndAlso xdcData.Descendants().Attributes().Any(Function(x) x.Value = objRequest.Url.AbsoluteUri) Then
             Using bmpImage As New Drawing.Bitmap(160, 90), memImage As New IO.MemoryStream()
                 Drawing.Graphics.FromImage(bmpImage).Clear(Drawing.Color.White)
