@@ -5,7 +5,7 @@ set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 mkdir -p install
-for project in MyMoviesCommon 001_BelneBex/src 002_BelneBex/src 003_DenonAVR4310/src 004_BelneBex/src 007_imdb/src 008_BelneBex/src stubs/SqlServer stubs/MediaCenter/Host stubs/MediaCenter/RegisterMCEApp; do
+for project in MyMoviesCommon 001_BelneBex/src 002_BelneBex/src 003_DenonAVR4310/src 004_BelneBex/src 005_BelneBex/src 007_imdb/src 008_BelneBex/src stubs/SqlServer stubs/MediaCenter/Host stubs/MediaCenter/RegisterMCEApp; do
     cp -r "$project"/bin/Debug/net48/. install/
 done
 # The Media Center registration files of the add-ins
@@ -56,6 +56,6 @@ SQL
 PGPASSWORD=mymovies psql -q -v ON_ERROR_STOP=1 -h 127.0.0.1 -U mymovies -d mymovies -f MyMoviesCommon/Schema.sql -f stubs/SqlServer/tsql.sql
 config=/etc/mono/4.5/machine.config
 grep -q 'invariant="SqlServerStandIn"' $config || sed -i 's|<DbProviderFactories>|&\n\t    <add name="SQL Server stand-in" invariant="SqlServerStandIn" description="SQL Server stand-in on PostgreSQL" type="SqlServerStandIn.SqlServerFactory, SqlServerStandIn" />|' $config
-csharp -r:install/MyMoviesCommon.dll -e 'MyMoviesCommon.Common.SetMachineConfiguration("DatabaseProvider", "SqlServerStandIn"); MyMoviesCommon.Common.SetMachineConfiguration("ConnectionString", "Data Source=127.0.0.1;Initial Catalog=mymovies;User ID=mymovies;Password=mymovies");'
+csharp -r:install/MyMoviesCommon.dll -e 'MyMoviesCommon.Common.SetMachineConfiguration("DatabaseProvider", "SqlServerStandIn"); MyMoviesCommon.Common.SetMachineConfiguration("ConnectionString", "Data Source=127.0.0.1;Initial Catalog=mymovies;User ID=mymovies;Password=mymovies");  MyMoviesCommon.Common.SetMachineConfiguration("InstallationType", "Standalone");'
 # Common's own web service client (MyMoviesCommon/CommonWebService.vb) calls the stand-in.
 csharp -r:install/MyMoviesCommon.dll -e 'MyMoviesCommon.Common.SetMachineConfiguration("Url", "http://127.0.0.1:8481/WebServiceV3.asmx", "WebService");'

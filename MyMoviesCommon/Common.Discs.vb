@@ -17,6 +17,12 @@ Namespace MyMoviesCommon
         ''' setting DiscDrives (a "|"-joined list of folders that act as drives).
         ''' </summary>
         Public Function DVDDrives() As String
+            WriteLog("Common.DVDDrives - '" & String.Join("|", DiscDrives()) & "'.", 255, "log.txt")
+            Return String.Join("|", DiscDrives())
+        End Function
+
+        ''' <summary>The disc drives' roots, as DVDDrives joins them.</summary>
+        Public Function DiscDrives() As List(Of String)
             Dim lstDrives As New List(Of String)
             For Each objDrive As DriveInfo In DriveInfo.GetDrives()
                 If objDrive.DriveType = DriveType.CDRom Then lstDrives.Add(DriveRoot(objDrive.RootDirectory.FullName))
@@ -24,8 +30,27 @@ Namespace MyMoviesCommon
             For Each strFolder As String In CStr(GetMachineConfiguration("DiscDrives", "", "")).Split("|"c)
                 If strFolder <> "" Then lstDrives.Add(DriveRoot(strFolder))
             Next
-            WriteLog("Common.DVDDrives - '" & String.Join("|", lstDrives) & "'.", 255, "log.txt")
-            Return String.Join("|", lstDrives)
+            Return lstDrives
+        End Function
+
+        ''' <summary>
+        ''' The disc drives' configurations: the settings DriveLetter0, OperationMode0, DriveLetter1, ... of
+        ''' the section named by the key's last part (machine settings for "LocalMachine", else user
+        ''' settings); an unknown mode is Unknown.
+        ''' </summary>
+        Public Function GetDiscDriveConfigurationCollection(ByVal strKey As String, ByVal strHive As String) As List(Of DiscDriveConfiguration)
+            Dim strSection As String = strKey.Substring(strKey.LastIndexOf("\"c) + 1)
+            Dim lstConfiguration As New List(Of DiscDriveConfiguration)
+            Dim intDrive As Integer = 0
+            Do
+                Dim objDriveLetter As Object = If(strHive = "LocalMachine", GetMachineConfiguration("DriveLetter" & intDrive, strSection), GetUserConfiguration("DriveLetter" & intDrive, strSection))
+                If objDriveLetter Is Nothing Then Return lstConfiguration
+                Dim strMode As String = CStr(If(strHive = "LocalMachine", GetMachineConfiguration("OperationMode" & intDrive, strSection, ""), GetUserConfiguration("OperationMode" & intDrive, strSection, "")))
+                Dim enuMode As DiscDriveOperationMode = DiscDriveOperationMode.Unknown
+                [Enum].TryParse(strMode, enuMode)
+                lstConfiguration.Add(New DiscDriveConfiguration With {.DriveLetter = CStr(objDriveLetter), .OperationMode = enuMode})
+                intDrive += 1
+            Loop
         End Function
 
         ''' <summary>
@@ -175,6 +200,21 @@ Namespace MyMoviesCommon
         End Function
 
     End Module
+
+    ''' <summary>What the program does with a disc inserted in a drive.</summary>
+    Public Enum DiscDriveOperationMode
+        Unknown
+        Manual
+        BelneBexPlayback
+        Prompt
+        Automatic
+    End Enum
+
+    ''' <summary>A disc drive's root (such as "D:\") and its mode.</summary>
+    Public Class DiscDriveConfiguration
+        Public Property DriveLetter As String
+        Public Property OperationMode As DiscDriveOperationMode
+    End Class
 
     ''' <summary>
     ''' A DVD's online id, the id the web service looks DVDs up by.

@@ -307,6 +307,18 @@ Namespace MyMoviesCommon
             End Try
         End Function
 
+        ''' <summary>Whether the licence service confirms a licence key for this machine.</summary>
+        Private Function ConfirmLicense(ByVal strLicenseKey As String) As Boolean
+            Try
+                Dim wsService As New CommonWebService()
+                Dim strHandShake As String = CreateWebServiceHandShake(wsService)
+                Return strHandShake IsNot Nothing AndAlso GetNodeAttribute(wsService.ConfirmLicense(strHandShake, strLicenseKey, Environment.MachineName), "status") = "ok"
+            Catch ex As Exception
+                WriteLog("Common.ConfirmLicense - Error: " & ex.Message, 255, "log.txt")
+                Return False
+            End Try
+        End Function
+
         ''' <summary>
         ''' A new handshake token (MD5 of salt, a new GUID and salt), or Nothing when the service did not
         ''' accept it.

@@ -16,10 +16,10 @@ Namespace MyMoviesCommon
         ''' <summary>
         ''' Appends a dated line to the named log file in the program's log folder when the level is
         ''' within the configured log level (machine setting LogLevel; 0 is the most important, 255
-        ''' the most detailed).
+        ''' the most detailed), or always when it is forced.
         ''' </summary>
-        Public Sub WriteLog(ByVal strLog As String, Optional ByVal intLevel As Integer = 0, Optional ByVal strFile As String = "log.txt")
-            If intLevel > CInt(GetMachineConfiguration("LogLevel", "", 255)) Then Return
+        Public Sub WriteLog(ByVal strLog As String, Optional ByVal intLevel As Integer = 0, Optional ByVal strFile As String = "log.txt", Optional ByVal bolForced As Boolean = False)
+            If Not bolForced And intLevel > CInt(GetMachineConfiguration("LogLevel", "", 255)) Then Return
             SyncLock objLogLock
                 Using swLog As New StreamWriter(New FileStream(GetDataPath() & "Logs\" & strFile, FileMode.Append, FileAccess.Write, FileShare.ReadWrite))
                     swLog.WriteLine(Now.ToString("yyyy-MM-dd HH:mm:ss.fff") & " - " & strLog)
@@ -37,7 +37,7 @@ Namespace MyMoviesCommon
         ''' <summary>
         ''' Stores a machine setting in the settings store.
         ''' </summary>
-        Public Sub SetMachineConfiguration(ByVal strName As String, ByVal objValue As Object, Optional ByVal strSection As String = "")
+        Public Sub SetMachineConfiguration(ByVal strName As String, ByVal objValue As Object, Optional ByVal strSection As String = "", Optional ByVal bolAllUsers As Boolean = False)
             SaveSetting("Machine", strSection, strName, objValue)
         End Sub
 
@@ -51,7 +51,7 @@ Namespace MyMoviesCommon
         ''' <summary>
         ''' Stores a user setting in the settings store.
         ''' </summary>
-        Public Sub SetUserConfiguration(ByVal strName As String, ByVal objValue As Object, Optional ByVal strSection As String = "", Optional ByVal bolAllUsers As Boolean = False, Optional ByVal strUserName As String = Nothing)
+        Public Sub SetUserConfiguration(ByVal strName As String, ByVal objValue As Object, Optional ByVal strSection As String = "", Optional ByVal bolAllUsers As Boolean = False, Optional ByVal strUserName As String = Nothing, Optional ByVal bolNow As Boolean = False)
             SaveSetting("User", strSection, strName, objValue)
         End Sub
 
@@ -167,9 +167,10 @@ Namespace MyMoviesCommon
         End Function
 
         ''' <summary>The text without the characters a file name cannot hold on any system.</summary>
-        Public Function SecureFileName(ByVal strText As String) As String
+        Public Function SecureFileName(ByVal strText As String, Optional ByVal strReplacement As String = "", Optional ByVal bolKeepFolders As Boolean = False) As String
             For Each chrInvalid As Char In "\/:*?""<>|" & New String(Path.GetInvalidFileNameChars())
-                strText = strText.Replace(chrInvalid, "")
+                If bolKeepFolders And (chrInvalid = "\"c Or chrInvalid = "/"c) Then Continue For
+                strText = strText.Replace(chrInvalid, strReplacement)
             Next
             Return strText
         End Function
@@ -220,6 +221,89 @@ Namespace MyMoviesCommon
             Return CStr(GetMachineConfiguration("Key", "Installer", ""))
         End Function
 
+        Public Function GrantedInstallerLicenseKey() As String
+            Return CStr(GetMachineConfiguration("LicenseKey", "Installer", ""))
+        End Function
+
+        ''' <summary>The product's name in dialogs: the installer's, else the program's own.</summary>
+        Public Function GrantedInstallerProductName() As String
+            Return If(GrantedInstaller(), CStr(GetMachineConfiguration("ProductName", "Installer", "My Movies")), "My Movies")
+        End Function
+
+        ''' <summary>The image of the product's dialogs, relative to the install folder.</summary>
+        Public Function GrantedInstallerWindowsMediaCenterImage() As String
+            Return If(GrantedInstaller(), CStr(GetMachineConfiguration("WindowsMediaCenterImage", "Installer", "MyMovies.png")), "MyMovies.png")
+        End Function
+
+        ''' <summary>
+        ''' Whether the installation is activated: its licence and activation keys must be stored, and the
+        ''' licence service must confirm them for this machine.
+        ''' </summary>
+        Public Function IsActivated(ByVal bolKeysRequired As Boolean, ByVal bolConfirmOnline As Boolean) As Boolean
+            Dim strLicenseKey As String = CStr(GetMachineConfiguration("LicenseKey", "", ""))
+            If bolKeysRequired And (strLicenseKey = "" Or CStr(GetMachineConfiguration("ActivationKey", "", "")) = "") Then Return False
+            Return ConfirmLicense(strLicenseKey)
+        End Function
+
+        ''' <summary>
+        ''' Starts the tray program from the install folder unless it runs already; False when it cannot
+        ''' be started.
+        ''' </summary>
+        Public Function EnsureTrayApplication() As Boolean
+            For Each prcRunning As Process In Process.GetProcesses()
+                Try
+                    If prcRunning.ProcessName = "My Movies Tray" OrElse prcRunning.StartInfo.Arguments.Contains("My Movies Tray.exe") Then Return True
+                Catch ex As Exception
+                    ' A process that ended meanwhile.
+                End Try
+            Next
+            If Not File.Exists(GetInstallPath() & "My Movies Tray.exe") Then Return False
+            Try
+                Process.Start(New ProcessStartInfo(GetInstallPath() & "My Movies Tray.exe") With {.UseShellExecute = True})
+                Return True
+            Catch ex As Exception
+                WriteLog("Common.EnsureTrayApplication - '" & ex.Message & "'", 0, "log.txt")
+                Return False
+            End Try
+        End Function
+
+        ''' <summary>Writes the user settings that are not set yet: the language of the user's system.</summary>
+        Public Sub CreateDefaultUserSettings()
+            If GetUserConfiguration("Language", "", Nothing) Is Nothing Then SetUserConfiguration("Language", Globalization.CultureInfo.CurrentUICulture.LCID.ToString())
+        End Sub
+
+        ''' <summary>
+        ''' Sets the machine's country (setting Country) from the system's region, unless it is set: empty
+        ''' for the countries whose data is in English (United States, United Kingdom) or when no region
+        ''' is known.
+        ''' </summary>
+        Public Sub ConfigureCountry()
+            If GetMachineConfiguration("Country", "", Nothing) IsNot Nothing Then Return
+            Dim strCountry As String = ""
+            If Not Globalization.CultureInfo.CurrentCulture.IsNeutralCulture AndAlso Globalization.CultureInfo.CurrentCulture.LCID <> Globalization.CultureInfo.InvariantCulture.LCID Then
+                Dim objRegion As New Globalization.RegionInfo(Globalization.CultureInfo.CurrentCulture.LCID)
+                If objRegion.TwoLetterISORegionName <> "US" And objRegion.TwoLetterISORegionName <> "GB" Then strCountry = objRegion.EnglishName
+            End If
+            SetMachineConfiguration("Country", strCountry)
+        End Sub
+
+        ''' <summary>Whether Windows' autorun is off for disc drives (the cdrom service, or the policy for CD-ROM drives).</summary>
+        Public Function IsAutorunDisabled() As Boolean
+            Using objService As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services\cdrom")
+                If objService IsNot Nothing AndAlso CInt(objService.GetValue("AutoRun", 1)) = 0 Then Return True
+            End Using
+            For Each objHive As RegistryKey In {Registry.CurrentUser, Registry.LocalMachine}
+                Using objPolicy As RegistryKey = objHive.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Policies\Explorer")
+                    If objPolicy IsNot Nothing AndAlso objPolicy.GetValue("NoDriveTypeAutoRun") IsNot Nothing AndAlso AutoRunValues.getAutoRunValues(CInt(objPolicy.GetValue("NoDriveTypeAutoRun"))).CdromDrives Then Return True
+                End Using
+            Next
+            Return False
+        End Function
+
+        ''' <summary>The shared variable that names the task helper's task, and its task that turns Media Center's own disc autoplay off.</summary>
+        Public Const UACTask As String = "MyMovies-UAC-Task"
+        Public Const UACTaskDisableWMCAutoPlay As String = "DisableWMCAutoPlay"
+
         ''' <summary>The installer's logo for the about page, relative to the install folder; Nothing without one.</summary>
         Public Function GrantedInstallerAboutPageLogo() As String
             If Not GrantedInstaller() Then Return Nothing
@@ -255,6 +339,14 @@ Namespace MyMoviesCommon
         ''' </summary>
         Public Function GetConnectionString(Optional ByVal intTimeout As Integer = 30, Optional ByVal objMode As Object = Nothing) As String
             Return CStr(GetMachineConfiguration("ConnectionString", "", "")) & ";Connect Timeout=" & intTimeout
+        End Function
+
+        ''' <summary>The oldest program version (as a database version) that may use the database.</summary>
+        Public Function GetRequiredClientDatabaseVersion(ByVal conn As DbConnection) As Integer
+            Using cmd As DbCommand = conn.CreateCommand()
+                cmd.CommandText = "SELECT intRequiredClientVersion FROM tblDatabaseVersion"
+                Return CInt(cmd.ExecuteScalar())
+            End Using
         End Function
 
         ''' <summary>
@@ -306,9 +398,6 @@ Namespace MyMoviesCommon
         End Function
 
         ''' <summary>
-        ''' The settings store: one file that every process of the program reads and writes.
-        ''' </summary>
-        ''' <summary>
         ''' A value of the settings store, or the default when it is not set.
         ''' </summary>
         Private Function ReadSetting(ByVal strScope As String, ByVal strSection As String, ByVal strName As String, ByVal objDefault As Object) As Object
@@ -317,6 +406,9 @@ Namespace MyMoviesCommon
             Return nodSetting.InnerText
         End Function
 
+        ''' <summary>
+        ''' The settings store: one file that every process of the program reads and writes.
+        ''' </summary>
         Private Function LoadSettings() As XmlDocument
             Dim xmlSettings As New XmlDocument()
             If File.Exists(GetDataPath() & "Settings.xml") Then
@@ -339,6 +431,9 @@ Namespace MyMoviesCommon
                 Try
                     fsLock = New FileStream(strFile & ".lock", FileMode.CreateNew, FileAccess.Write, FileShare.None, 1, FileOptions.DeleteOnClose)
                 Catch ex As IOException
+                    ' A write takes milliseconds: an older lock is one a process left when it was ended.
+                    Dim fiLock As New FileInfo(strFile & ".lock")
+                    If fiLock.Exists AndAlso DateTime.UtcNow - fiLock.LastWriteTimeUtc > TimeSpan.FromSeconds(10) Then fiLock.Delete()
                     Threading.Thread.Sleep(10)
                 End Try
             Loop
@@ -374,8 +469,14 @@ Namespace MyMoviesCommon
         ''' The levels the parts log at, in WriteLog's scale (0 the most important, 255 the most detailed).
         ''' </summary>
         Public Enum DebugLevel
+            Critical = 0
             Notification = 1
             full = 255
+        End Enum
+
+        Public Enum Levels
+            User = 1
+            Development = 255
         End Enum
 
         Public Enum LogLevel

@@ -45,6 +45,16 @@ Namespace MyMoviesCommon
             Return CType(Me.Invoke("SearchDiscV2", New Object() {HandShake, UserName, Password, DiscId, OnlineId, Country, IncludeEnglish, IncludeAdult, Locale})(0), System.Xml.XmlNode)
         End Function
 
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("https://webservice.belnebex.example/WebServiceV3.aspx/SearchTitleV4", RequestNamespace:="https://webservice.belnebex.example/WebServiceV3.aspx", ResponseNamespace:="https://webservice.belnebex.example/WebServiceV3.aspx", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>
+        Public Function SearchTitleV4(ByVal HandShake As String, ByVal UserName As String, ByVal Password As String, ByVal Title As String, ByVal Country As String, ByVal DateFrom As Date, ByVal DateTo As Date, ByVal Results As Integer, ByVal Type As String, ByVal Strict As Integer, ByVal IncludeEnglish As Boolean, ByVal IncludeAdult As Boolean, ByVal Locale As Integer) As System.Xml.XmlNode
+            Return CType(Me.Invoke("SearchTitleV4", New Object() {HandShake, UserName, Password, Title, Country, DateFrom, DateTo, Results, Type, Strict, IncludeEnglish, IncludeAdult, Locale})(0), System.Xml.XmlNode)
+        End Function
+
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("https://webservice.example/WebServiceV3.aspx/ConfirmLicense", RequestNamespace:="https://webservice.example/WebServiceV3.aspx", ResponseNamespace:="https://webservice.example/WebServiceV3.aspx", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>
+        Public Function ConfirmLicense(ByVal HandShake As String, ByVal LicenseKey As String, ByVal MachineId As String) As System.Xml.XmlNode
+            Return CType(Me.Invoke("ConfirmLicense", New Object() {HandShake, LicenseKey, MachineId})(0), System.Xml.XmlNode)
+        End Function
+
     End Class
 
 End Namespace

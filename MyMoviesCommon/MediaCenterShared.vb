@@ -71,6 +71,23 @@ Namespace BelneBex.MediaCenterShared
 
     End Class
 
+    ''' <summary>Media Center's settings that the add-ins read.</summary>
+    Public Class MediaCenterCommon
+
+        ''' <summary>
+        ''' Whether Media Center's own AutoPlay is off for an inserted DVD: its AutoPlay handlers for a DVD's
+        ''' arrival hold none but the program's own.
+        ''' </summary>
+        Public Shared ReadOnly Property AutoPlayHandlersDisabled As Boolean
+            Get
+                Using objHandlers As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Media Center\AutoPlayHandlers\EventHandlers\PlayDVDMovieOnArrival")
+                    Return objHandlers Is Nothing OrElse objHandlers.GetValueNames().All(Function(strHandler) strHandler.StartsWith("MyMovies"))
+                End Using
+            End Get
+        End Property
+
+    End Class
+
     ''' <summary>
     ''' A title's discs as play options, and the playing of the one chosen: from its folder or file, from
     ''' a changer (loaded by the changer's handler), or a dialog that says where the disc is.

@@ -1,7 +1,7 @@
--- The program's database: its tables, the version Database.intCurrentDatabaseVersion expects, and the
--- title functions the queries use. Flags ("bit") are smallint 0/1.
+-- The program's database: its tables, the version Database.intCurrentDatabaseVersion expects (and the oldest
+-- program version that may use it), and the title functions the queries use. Flags ("bit") are smallint 0/1.
 
-CREATE TABLE tblDatabaseVersion (intVersion integer NOT NULL);
+CREATE TABLE tblDatabaseVersion (intVersion integer NOT NULL, intRequiredClientVersion integer NOT NULL DEFAULT 1);
 INSERT INTO tblDatabaseVersion (intVersion) VALUES (1);
 
 CREATE TABLE tblTypes (intId serial PRIMARY KEY, nvcName text NOT NULL);
@@ -154,3 +154,15 @@ CREATE TABLE tblTitleMediaInfo (
 CREATE TABLE tblTitleAudioTracks (intTitle integer NOT NULL REFERENCES tblTitles ON DELETE CASCADE, intSort integer NOT NULL DEFAULT 0,
     nvcType text, nvcCodec text, nvcFormat text, nvcLanguage text, nvcChannels text);
 CREATE TABLE tblTitleSubtitles (intTitle integer NOT NULL REFERENCES tblTitles ON DELETE CASCADE, intSort integer NOT NULL DEFAULT 0, nvcLanguage text);
+
+-- The events of the titles (CreateTitleEvent): intEvent what happened (1 added), intType of which kind (3 owned,
+-- 4 a changer's disc), with a value, details and the time.
+CREATE TABLE tblTitleEvents (
+    intId serial PRIMARY KEY,
+    intTitle integer NOT NULL REFERENCES tblTitles ON DELETE CASCADE,
+    intEvent integer NOT NULL,
+    intType integer NOT NULL,
+    intValue integer NOT NULL DEFAULT 0,
+    nvcDetails text NOT NULL DEFAULT '',
+    datEvent timestamp NOT NULL DEFAULT now()
+);

@@ -47,6 +47,10 @@ Public Class AddInFixture
     End Sub
 
     Public Shared Sub Execute(ByVal strSql As String, ByVal ParamArray aryParameters() As Object)
+        Query(strSql, aryParameters)
+    End Sub
+
+    Public Shared Function Query(ByVal strSql As String, ByVal ParamArray aryParameters() As Object) As String
         Dim conn As DbConnection = DbProviderFactories.GetFactory(Common.GetDatabaseProviderName()).CreateConnection()
         conn.ConnectionString = Common.GetConnectionString(5, Nothing)
         Database.OpenConn(conn)
@@ -58,17 +62,6 @@ Public Class AddInFixture
                 objParameter.Value = aryParameters(intParameter + 1)
                 cmd.Parameters.Add(objParameter)
             Next
-            Database.ExecuteNonQuery(cmd)
-        End Using
-        Database.CloseConn(conn)
-    End Sub
-
-    Public Shared Function Query(ByVal strSql As String) As String
-        Dim conn As DbConnection = DbProviderFactories.GetFactory(Common.GetDatabaseProviderName()).CreateConnection()
-        conn.ConnectionString = Common.GetConnectionString(5, Nothing)
-        Database.OpenConn(conn)
-        Using cmd As DbCommand = conn.CreateCommand()
-            cmd.CommandText = strSql
             Dim lstRows As New List(Of String)
             Using rdrRows As DbDataReader = Database.ExecuteReader(cmd)
                 Do While rdrRows.Read()
@@ -112,15 +105,15 @@ Public Class AddInTests
         objDevices = devices
     End Sub
 
-    ''' <summary>The host on an entry point of the add-in, with what it printed so far; ended when disposed.</summary>
-    Private NotInheritable Class Host
+    ''' <summary>The host on an entry point of the add-in (or of another registration file), with what it printed so far; ended when disposed.</summary>
+    Friend NotInheritable Class Host
         Implements IDisposable
 
         Private ReadOnly prcHost As Process
         Private ReadOnly sbOutput As New Text.StringBuilder
 
-        Public Sub New(ByVal strEntryPoint As String)
-            prcHost = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(strInstallPath, "MediaCenterHost.exe") & """ """ & Path.Combine(strInstallPath, "MyMovies.xml") & """ " & strEntryPoint) With {
+        Public Sub New(ByVal strEntryPoint As String, Optional ByVal strRegistration As String = "MyMovies.xml")
+            prcHost = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(strInstallPath, "MediaCenterHost.exe") & """ """ & Path.Combine(strInstallPath, strRegistration) & """ " & strEntryPoint) With {
                 .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
             AddHandler prcHost.OutputDataReceived, Sub(sender, e)
                                                        SyncLock sbOutput

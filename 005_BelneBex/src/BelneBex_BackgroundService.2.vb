@@ -7,7 +7,6 @@ Imports System.Timers
 Imports System.Threading
 Imports System.Windows.Forms
 Imports System.Collections
-Imports System.Data
 Imports System.Diagnostics.Process
 Imports System.Text
 Imports System.IO
@@ -28,10 +27,8 @@ Partial Public Class BelneBex_BackgroundService
     Implements Microsoft.MediaCenter.Hosting.IAddInEntryPoint
 
     Partial Private Class ThreadDefault
-        ' Add-in host
-        Public objHost As AddInHost
         ' Refresh rate check timer
-        Private tmrCheckRefreshRate As System.Timers.Timer
+        Private tmrCheckRefreshRate As New System.Timers.Timer
 
         ''' <summary>
         ''' Handles one disc insertion end to end and blocks while it runs: the readiness polling
@@ -182,7 +179,7 @@ Partial Public Class BelneBex_BackgroundService
                     ' Get the belnebex.xml file from the cache if the disc was read successfully
                     If Not strDiscId Is Nothing Then
                         ' Check if the belnebex.xml file not already exists in the cache
-                        If Not File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\BelneBex\DvdInfoCache\" & strDiscId & "\belnebex.xml") Then
+                        If Not File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\My Movies\DvdInfoCache\" & strDiscId & "\mymovies.xml") Then
                             ' Store the disc to the cache
                             Try
                                 ' Write to the log file
@@ -205,14 +202,14 @@ Partial Public Class BelneBex_BackgroundService
                         End If
 
                         ' Get the details if the xml file exists
-                        If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\BelneBex\DvdInfoCache\" & strDiscId & "\belnebex.xml") Then
+                        If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\My Movies\DvdInfoCache\" & strDiscId & "\mymovies.xml") Then
                             ' Write to the log file
                             Common.WriteLog("AddIn.DiscInserted - Data exists in cache. The file '" & Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\BelneBex\DvdInfoCache\" & strDiscId & "\belnebex.xml' exist.", 255, "log.txt", True)
 
                             ' Create a new xml document
                             Dim doc As New XmlDocument
                             ' Load the nfo file
-                            doc.Load(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\BelneBex\DvdInfoCache\" & strDiscId & "\belnebex.xml")
+                            doc.Load(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\My Movies\DvdInfoCache\" & strDiscId & "\mymovies.xml")
 
                             ' Check whether the xml file is encrypted
                             If Not doc.GetElementsByTagName("EncryptedData")(0) Is Nothing Then
@@ -271,12 +268,12 @@ Partial Public Class BelneBex_BackgroundService
                                             ' Replace swaps every ".jpg" in the name and is
                                             ' case-sensitive, so "FRONT.JPG" is only looked up
                                             ' unchanged.
-                                            If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\BelneBex\DvdInfoCache\" & strDiscId & "\bigthumb" & strCoverFileName.Replace(".jpg", ".png")) Then
-                                                strFrontImage = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\BelneBex\DvdInfoCache\" & strDiscId & "\bigthumb" & strCoverFileName.Replace(".jpg", ".png")
-                                            ElseIf File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\BelneBex\DvdInfoCache\" & strDiscId & "\bigthumb" & strCoverFileName) Then
+                                            If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\My Movies\DvdInfoCache\" & strDiscId & "\med" & strCoverFileName.Replace(".jpg", ".png")) Then
+                                                strFrontImage = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\My Movies\DvdInfoCache\" & strDiscId & "\med" & strCoverFileName.Replace(".jpg", ".png")
+                                            ElseIf File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\My Movies\DvdInfoCache\" & strDiscId & "\med" & strCoverFileName) Then
                                                 ' If neither file exists, strFrontImage stays
                                                 ' Nothing and the default image is used.
-                                                strFrontImage = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\BelneBex\DvdInfoCache\" & strDiscId & "\bigthumb" & strCoverFileName
+                                                strFrontImage = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\My Movies\DvdInfoCache\" & strDiscId & "\med" & strCoverFileName
                                             End If
                                         End If
                                     End If
@@ -380,9 +377,9 @@ Partial Public Class BelneBex_BackgroundService
 
                                                 ' Setup the play disc/copy disc dialog
                                                 Dim dialogOptions As New ArrayList
-                                                ' The handling below treats 100 as Play Disc and 101
-                                                ' as Copy Disc. Any other result, including -1, is
-                                                ' handled as Cancel.
+                                                ' The custom buttons answer 100, 101 and 102 in this
+                                                ' order: 101 is Play Disc and 102 Copy Disc. Any other
+                                                ' result, including -1, is handled as Cancel.
                                                 dialogOptions.Add(Common.LocalizationString(52579, "", False)) ' Cancel
                                                 dialogOptions.Add(Common.LocalizationString(52580, "", False)) ' Play Disc
                                                 dialogOptions.Add(Common.LocalizationString(52581, "", False)) ' Copy Disc
@@ -407,7 +404,7 @@ Partial Public Class BelneBex_BackgroundService
                                                     intResponse = objHost.MediaCenterEnvironment.Dialog(String.Format(Common.LocalizationString(52578, "", False), Common.GetVolumeName(strDrive), strDrive), "BelneBex", dialogOptions, 0, True, Common.GetInstallPath() & Common.GrantedInstallerWindowsMediaCenterImage(), Nothing)
                                                 End If
 
-                                                If intResponse = 100 Then ' Play Disc
+                                                If intResponse = 101 Then ' Play Disc
                                                     ' Write to the log file
                                                     Common.WriteLog("AddIn.DiscInserted - User responded 'Play Disc'.", 255, "log.txt", True)
 
@@ -417,8 +414,8 @@ Partial Public Class BelneBex_BackgroundService
                                                     ' For example, "D:\" gives "PDIDD".
                                                     objParams.Add("PDID" & strDrive.Substring(0, 1))
 
-                                                    objHost.MediaCenterEnvironment.LaunchEntryPoint(New Guid("{07002340-f744-4df2-a829-969f40f7ab83}"), New Guid("{c820956c-5258-4202-a5bf-466aff76b30b}"), objParams.ToArray())
-                                                ElseIf intResponse = 101 Then  ' Copy Disc
+                                                    objHost.MediaCenterEnvironment.LaunchEntryPoint(New Guid("{8cab995a-5eef-4ea3-8b77-5c2e1c537c71}"), New Guid("{b7602e3a-4bb8-4b77-b025-64a76fa47d33}"), objParams.ToArray())
+                                                ElseIf intResponse = 102 Then  ' Copy Disc
                                                     ' Write to the log file
                                                     Common.WriteLog("AddIn.DiscInserted - User responded 'Copy Disc'.", 255, "log.txt", True)
 
@@ -537,7 +534,7 @@ Partial Public Class BelneBex_BackgroundService
                             intResponse = objHost.MediaCenterEnvironment.Dialog(String.Format(strDialogText, Common.GetVolumeName(strDrive), strDrive), "BelneBex", dialogOptions, 0, True, Common.GetInstallPath() & Common.GrantedInstallerWindowsMediaCenterImage(), Nothing)
                         End If
 
-                        If intResponse = 100 Then ' Play Disc
+                        If intResponse = 101 And dialogOptions.Count = 3 Then ' Play Disc
                             ' Write to the log file
                             Common.WriteLog("AddIn.DiscInserted - User responded 'Play Disc'.", 255, "log.txt", True)
 
@@ -546,8 +543,8 @@ Partial Public Class BelneBex_BackgroundService
                             ' Only the first character of the drive is passed. For example, "D:\"
                             ' gives "PDIDD".
                             objParams.Add("PDID" & strDrive.Substring(0, 1))
-                            objHost.MediaCenterEnvironment.LaunchEntryPoint(New Guid("{07002340-f744-4df2-a829-969f40f7ab83}"), New Guid("{c820956c-5258-4202-a5bf-466aff76b30b}"), objParams.ToArray())
-                        ElseIf intResponse = 101 Then  ' Copy Disc
+                            objHost.MediaCenterEnvironment.LaunchEntryPoint(New Guid("{8cab995a-5eef-4ea3-8b77-5c2e1c537c71}"), New Guid("{b7602e3a-4bb8-4b77-b025-64a76fa47d33}"), objParams.ToArray())
+                        ElseIf intResponse = 99 + dialogOptions.Count Then  ' Copy Disc, the last button
                             ' Write to the log file
                             Common.WriteLog("AddIn.DiscInserted - User responded 'Copy Disc'.", 255, "log.txt", True)
 

@@ -168,7 +168,8 @@ Partial Public Class BelneBex_BackgroundService
                 WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Server Found.", Levels.Development)
                 'Open the database connection
 
-                Dim objConn As New SqlClient.SqlConnection(GetConnectionString(30))
+                Dim objConn As System.Data.Common.DbConnection = System.Data.Common.DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection()
+                objConn.ConnectionString = GetConnectionString(30)
 
                 Try
                     WriteLog("AddIn.Launch- Open objConn", Levels.Development)
@@ -293,7 +294,7 @@ Partial Public Class BelneBex_BackgroundService
                             ' Country must be configured before it is read on the next line.
                             ConfigureCountry()
 
-                            If GetMachineConfiguration("AcceptEnglish") Is Nothing Then
+                            If GetMachineConfiguration("AcceptUSorUK") Is Nothing Then
                                 Dim strCountry As String = GetMachineConfiguration("Country", , "")
                                 ' An empty Country means no country was detected. The user is then
                                 ' offered US or UK data instead, and a yes stores Country as an
@@ -451,13 +452,13 @@ Partial Public Class BelneBex_BackgroundService
 
                                 ' The helper reads its task from this variable, so it must be
                                 ' written before the process starts.
-                                SetBelneBexVariable(UACTask, UACTaskDisableWMCAutoPlay)
+                                SetMyMoviesVariable(UACTask, UACTaskDisableWMCAutoPlay)
 
                                 ' Wait for registry update
                                 Thread.Sleep(200)
 
                                 WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - " & UACTask & " set to '" & UACTaskDisableWMCAutoPlay & "'", Levels.Development)
-                                WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Check read of " & UACTask & " is '" & GetBelneBexVariable(UACTask).ToString & "'", Levels.Development)
+                                WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Check read of " & UACTask & " is '" & GetMyMoviesVariable(UACTask).ToString & "'", Levels.Development)
 
                                 Dim UACRunex As New ProcessStartInfo
                                 UACRunex.FileName = GetInstallPath() & "My Movies UAC.exe"
@@ -468,7 +469,7 @@ Partial Public Class BelneBex_BackgroundService
                                 WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Starting UAC process", Levels.Development)
                                 ' Clear the helper's result before starting it, so a value left by
                                 ' an earlier run is not read as this run's outcome.
-                                SetBelneBexVariable("BelneBex-UAC-Task-Return", "")
+                                SetMyMoviesVariable("MyMovies-UAC-Task-Return", "")
 
                                 Dim blnError As Boolean = False
                                 Try
@@ -492,11 +493,11 @@ Partial Public Class BelneBex_BackgroundService
                                 ' dialogs.
                                 Dim blnSuccess As Boolean = True
 
-                                If GetBelneBexVariable("BelneBex-UAC-Task-Return") IsNot Nothing Then
-                                    If GetBelneBexVariable("BelneBex-UAC-Task-Return") = "Success" Then
+                                If GetMyMoviesVariable("MyMovies-UAC-Task-Return") IsNot Nothing Then
+                                    If GetMyMoviesVariable("MyMovies-UAC-Task-Return") = "Success" Then
                                         blnSuccess = False
                                     Else
-                                        WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - UAC process did not return well, the error was '" & GetBelneBexVariable("BelneBex-UAC-Task-Return") & "'", Levels.Development)
+                                        WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - UAC process did not return well, the error was '" & GetMyMoviesVariable("MyMovies-UAC-Task-Return") & "'", Levels.Development)
                                     End If
                                 Else
                                     WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - UAC process did not return a proccess status", Levels.Development)
@@ -557,13 +558,13 @@ Partial Public Class BelneBex_BackgroundService
 
                     If objHost.MediaCenterEnvironment.Dialog(strMessage, strCaption, DialogButtons.Yes Or DialogButtons.No, 0, True) = DialogResult.Yes Then
 
-                        SetBelneBexVariable(UACTask, UACTaskDisableWMCAutoPlay)
+                        SetMyMoviesVariable(UACTask, UACTaskDisableWMCAutoPlay)
 
                         ' Wait for registry update
                         Thread.Sleep(200)
 
                         WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - " & UACTask & " set to '" & UACTaskDisableWMCAutoPlay & "'", Levels.Development)
-                        WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Check read of " & UACTask & " is '" & GetBelneBexVariable(UACTask).ToString & "'", Levels.Development)
+                        WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Check read of " & UACTask & " is '" & GetMyMoviesVariable(UACTask).ToString & "'", Levels.Development)
 
 
                         Dim UACRunex As New ProcessStartInfo
@@ -575,7 +576,7 @@ Partial Public Class BelneBex_BackgroundService
                         WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Starting UAC process", Levels.Development)
                         ' Clear the helper's result before starting it, so a value left by an
                         ' earlier run is not read as this run's outcome.
-                        SetBelneBexVariable("BelneBex-UAC-Task-Return", "")
+                        SetMyMoviesVariable("MyMovies-UAC-Task-Return", "")
 
                         Dim blnError As Boolean = False
                         Try
@@ -596,11 +597,11 @@ Partial Public Class BelneBex_BackgroundService
                         ' exactly "Success" to BelneBex-UAC-Task-Return.
                         Dim blnSuccess As Boolean = True
 
-                        If GetBelneBexVariable("BelneBex-UAC-Task-Return") IsNot Nothing Then
-                            If GetBelneBexVariable("BelneBex-UAC-Task-Return") = "Success" Then
+                        If GetMyMoviesVariable("MyMovies-UAC-Task-Return") IsNot Nothing Then
+                            If GetMyMoviesVariable("MyMovies-UAC-Task-Return") = "Success" Then
                                 blnSuccess = False
                             Else
-                                WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - UAC process did not return well, the error was '" & GetBelneBexVariable("BelneBex-UAC-Task-Return") & "'", Levels.Development)
+                                WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - UAC process did not return well, the error was '" & GetMyMoviesVariable("MyMovies-UAC-Task-Return") & "'", Levels.Development)
                             End If
                         Else
                             WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - UAC process did not return a proccess status", Levels.Development)
@@ -647,7 +648,7 @@ Partial Public Class BelneBex_BackgroundService
 
                         ' The helper reads its task from this variable, so it must be written
                         ' before the process starts.
-                        SetBelneBexVariable(UACTask, "EnableAutorun")
+                        SetMyMoviesVariable(UACTask, "EnableAutorun")
 
                         Dim UACRunex As New ProcessStartInfo
                         UACRunex.FileName = GetInstallPath() & "My Movies UAC.exe"
@@ -657,7 +658,7 @@ Partial Public Class BelneBex_BackgroundService
 
                         ' Clear the helper's result before starting it, so a value left by an
                         ' earlier run is not read as this run's outcome.
-                        SetBelneBexVariable("BelneBex-UAC-Task-Return", "")
+                        SetMyMoviesVariable("MyMovies-UAC-Task-Return", "")
 
                         Dim blnError As Boolean = False
                         Try
@@ -679,8 +680,8 @@ Partial Public Class BelneBex_BackgroundService
                         ' checks and timers still follow.
                         Dim blnSuccess As Boolean = True
 
-                        If GetBelneBexVariable("BelneBex-UAC-Task-Return") IsNot Nothing Then
-                            If GetBelneBexVariable("BelneBex-UAC-Task-Return") = "Success" Then
+                        If GetMyMoviesVariable("MyMovies-UAC-Task-Return") IsNot Nothing Then
+                            If GetMyMoviesVariable("MyMovies-UAC-Task-Return") = "Success" Then
                                 blnSuccess = False
                             End If
                         End If

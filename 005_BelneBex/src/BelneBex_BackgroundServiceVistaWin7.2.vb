@@ -5,7 +5,7 @@ Imports System.Runtime.Remoting.Messaging
 Imports Microsoft.MediaCenter
 Imports Microsoft.MediaCenter.Hosting
 
-Partial Public Class BelneBex_BackgroundServiceVistaWin7
+Partial Public Class BelneBex_BackgroundService
     Inherits MarshalByRefObject
     Implements IAddInModule
     Implements IAddInEntryPoint

@@ -1,4 +1,3 @@
-Imports System.Data
 Imports System.Data.SqlClient
 Imports System.Threading
 Imports Microsoft.Win32
@@ -15,7 +14,7 @@ Imports System.Runtime.Remoting.Channels
 Imports System.Runtime.Remoting.Channels.Tcp
 Imports System.Security.Cryptography
 
-Partial Public Class BelneBex_BackgroundServiceVistaWin7
+Partial Public Class BelneBex_BackgroundService
     Inherits MarshalByRefObject
     Implements Microsoft.MediaCenter.Hosting.IAddInModule
     Implements Microsoft.MediaCenter.Hosting.IAddInEntryPoint

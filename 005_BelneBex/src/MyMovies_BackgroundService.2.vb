@@ -51,7 +51,7 @@ Imports System.Net.Mail
 Imports System.Threading.Timer
 Imports System.Management
 
-Partial Public Class MyMovies_BackgroundService
+Partial Public Class BelneBex_BackgroundService
 	Inherits MarshalByRefObject
 	Implements IAddInModule, IAddInEntryPoint
 
@@ -70,14 +70,15 @@ Partial Public Class MyMovies_BackgroundService
 			If Not objHost.MediaCenterEnvironment.MediaChangers Is Nothing Then
 				Common.WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - Attached Media Changers found: " & objHost.MediaCenterEnvironment.MediaChangers.Count, 255, "log.txt")
 
-				Dim objConn As SqlConnection
-				objConn = New SqlConnection(Common.GetConnectionString(30))
+				Dim objConn As System.Data.Common.DbConnection
+				objConn = System.Data.Common.DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection()
+				objConn.ConnectionString = Common.GetConnectionString(30)
 
 				'Collect all discs that need to be added to the database (or ignored if in the database allready)
 				Dim objEmptyList As New ArrayList()
 				Dim objCurrentList As New ArrayList()
-				Dim objSqlCmd As SqlCommand
-				Dim objSqlR As SqlDataReader
+				Dim objSqlCmd As Object
+				Dim objSqlR As System.Data.Common.DbDataReader
 				Dim intThisChanger As Integer
 				Dim objChanger As Microsoft.MediaCenter.MediaChanger
 				Dim objDriveDiscData As Collection(Of DiscData)
@@ -784,7 +785,7 @@ Partial Public Class MyMovies_BackgroundService
 								Dim strManualLookupCountry As String
 								Dim bolAcceptEnglish As Boolean
 								strManualLookupCountry = GetMachineConfiguration("Country", "", "")
-								bolAcceptEnglish = CType(GetMachineConfiguration("AcceptEnglish", "", Boolean.FalseString), Boolean)
+								bolAcceptEnglish = CType(GetMachineConfiguration("AcceptUSorUK", "", Boolean.FalseString), Boolean)
 								Dim xmlNodeListTitlesFound As XmlNode = Nothing
 								' Any exception is swallowed. xmlNodeListTitlesFound then stays
 								' Nothing and the disc is added by volume label below.

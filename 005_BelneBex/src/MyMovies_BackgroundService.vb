@@ -9,7 +9,7 @@ Imports System.Management
 Imports Microsoft.MediaCenter
 Imports MyMovies.MyMoviesCommon
 
-Partial Public Class MyMovies_BackgroundService
+Partial Public Class BelneBex_BackgroundService
     Inherits System.MarshalByRefObject
 
     Partial Private Class ThreadDefault

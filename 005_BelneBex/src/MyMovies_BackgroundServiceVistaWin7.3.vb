@@ -10,7 +10,7 @@ Imports MediaCenterLanguageCustomizations
 Imports System.Collections.Generic
 Imports MyMovies.MediaChangers
 
-Partial Public Class MyMovies_BackgroundServiceVistaWin7
+Partial Public Class BelneBex_BackgroundService
     Inherits MarshalByRefObject
     Implements IAddInEntryPoint, IAddInModule
 
@@ -18,48 +18,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
 
     Partial Private Class ThreadDefault
 
-#Region "Class Variables"
-
-        'Variables to handle monitoring of Library for confirmation
-        Private intMonitoringAdded As Integer
-        ''' <summary>
-        ''' Counted since the last summary dialog and reset when reported.
-        ''' </summary>
-        Private intMonitoringDeleted As Integer
-        Private datMonitoringLastChange As Date
-        ''' <summary>
-        ''' The interval is 10 s while changes wait to be reported and 60 s otherwise.
-        ''' </summary>
-        Private tmrCheckLibrary As System.Timers.Timer
-
-        ''' <summary>
-        ''' Set once the user declines the rescan prompt.
-        ''' </summary>
-        Private bolRescanRequestIgnored As Boolean
-        Private bolUpdateLocationsWhenAvailable As Boolean
-        ''' <summary>
-        ''' Number of empty changer slots compared against EmptySlots() on each pass.
-        ''' </summary>
-        Private intEmptySlots As Integer
-
-        Dim objMonitoring As FolderMonitoring
-        Dim aryMonitoredFolders As ArrayList
-
-#End Region
-
 #Region "Event calls"
-
-        Private Sub CheckLibraryTimer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
-            ' No pass starts while a rescan is running. The timer keeps its current setting
-            ' until a later pass runs.
-            If bolRescanInProgress Then Exit Sub
-            Dim objScanFiles As New Thread(AddressOf ThreadCheckLibraryTimer_Elapsed)
-            ' The pass runs on its own thread, so the dialogs it shows do not hold the timer's
-            ' thread.
-            objScanFiles.Priority = ThreadPriority.Highest
-            objScanFiles.Name = "CheckLibraryTimer"
-            objScanFiles.Start()
-        End Sub
 
         Private Sub CreatedItem(ByVal strPath As String, ByVal intTitle As Integer, ByVal strType As String, ByVal strTitle As String, ByVal strBarcode As String, ByVal strDiscName As String, ByVal strCountry As String, ByVal intIdentificationType As Integer, ByVal intAddedTo As Integer, ByVal strDetails As String)
             WriteLog("CollectionManagement.CreatedItem - Title added '" & strTitle & "'", 255, "log.txt")
@@ -217,7 +176,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                     objMonitoring = New FolderMonitoring
                     objMonitoring.OperatingMode = GetUserConfiguration("FolderMonitoringOperatingType", "Background Service", "Strict", Nothing)
                     objMonitoring.DataCountry = GetUserConfiguration("Country", "", "", Nothing)
-                    objMonitoring.DataAcceptUSorUK = GetUserConfiguration("AcceptUSOrUK", "", Boolean.FalseString, Nothing)
+                    objMonitoring.DataAcceptUSorUK = GetMachineConfiguration("AcceptUSOrUK", "", Boolean.FalseString)
                     objMonitoring.UserLanguage = GetUserConfiguration("Language", "", "1033", Nothing)
 
                     objMonitoring.CreatedItem = New FolderMonitoring.CreatedItemDelegate(AddressOf CreatedItem)

@@ -11,7 +11,7 @@ Imports System.Xml.Serialization
 Imports System.Threading
 Imports MSR.LSTG.Configuration
 
-Partial Public Class MyMovies_BackgroundServiceVistaWin7
+Partial Public Class BelneBex_BackgroundService
   Inherits MarshalByRefObject
   Implements IAddInModule
   Implements IAddInEntryPoint

@@ -11,14 +11,12 @@ Imports System.Threading.Thread
 Imports System.Web.Services
 Imports System.Xml
 
-Partial Public Class MyMovies_BackgroundServiceVistaWin7
+Partial Public Class BelneBex_BackgroundService
     Inherits System.MarshalByRefObject
     Implements Microsoft.MediaCenter.Hosting.IAddInModule
     Implements Microsoft.MediaCenter.Hosting.IAddInEntryPoint
 
     Partial Private Class ThreadDefault
-
-        Private strWebServiceHandShake As String
 
         Private Sub EnsureWebServiceHandShake(ByVal wscWebService As WebService.BackgroundService.WebServiceV3, Optional ByVal intTimeout As Integer = 0)
             Common.WriteLog("AddIn.EnsureWebServiceHandShake." & strUserName & "." & CurrentThread.Name & ".", 255, "log.txt")

@@ -16,7 +16,7 @@ Imports System.Runtime.Remoting.Channels.Tcp
 Imports System.Runtime.Remoting.Messaging
 Imports System.Runtime.Serialization.Formatters
 
-Partial Public Class BelneBex_BackgroundServiceVistaWin7
+Partial Public Class BelneBex_BackgroundService
     <Serializable> _
     Partial Private Class ThreadDefault
 

@@ -1,6 +1,6 @@
 Imports Microsoft.MediaCenter.Hosting
 
-Partial Public Class MyMovies_BackgroundService
+Partial Public Class BelneBex_BackgroundService
     Inherits MarshalByRefObject
     Implements IAddInModule
     Implements IAddInEntryPoint
@@ -18,14 +18,16 @@ Partial Public Class MyMovies_BackgroundService
 
             Common.WriteLog("AddIn.MediaChangerFirewire_MakeDiscsUnavailable." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - " & strDiscId)
 
-            Dim objConn As New SqlClient.SqlConnection(Common.GetConnectionString(30))
+            Dim objConn As System.Data.Common.DbConnection = System.Data.Common.DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection()
+            objConn.ConnectionString = Common.GetConnectionString(30)
             Common.WriteLog("AddIn.MediaChangerFirewire_MakeDiscsUnavailable- Open objConn")
             objConn.Open()
 
             ' A second connection serves the per-row lookup while objConn is held by the reader.
             ' It is opened and closed once for each row.
-            Dim objUpdateConn As Object = New SqlClient.SqlConnection(Common.GetConnectionString(30))
-            Dim objCmd As SqlClient.SqlCommand = objConn.CreateCommand
+            Dim objUpdateConn As Object = System.Data.Common.DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection()
+            objUpdateConn.ConnectionString = Common.GetConnectionString(30)
+            Dim objCmd As Object = objConn.CreateCommand
             If strDiscId <> "" Then
                 objCmd.CommandText = "SELECT tblDiscs.intId, tblTitles.intId As intTitleId, tblTitles.intAddType FROM tblTitles, tblDiscs WHERE tblTitles.intId = tblDiscs.intTitle AND (tblDiscs.intLocation = 5 OR tblDiscs.intLocationSideB = 5) AND (tblDiscs.nvcDiscIdSideA = @DiscId OR tblDiscs.nvcDiscIdSideB = @DiscId OR tblDiscs.nvcDiscIdStored = @DiscId)"
                 objCmd.Parameters.AddWithValue("@DiscId", strDiscId)
@@ -38,7 +40,7 @@ Partial Public Class MyMovies_BackgroundService
             Dim arlTitlesToOffline As New ArrayList
             Dim arlDiscsToOffline As New ArrayList
             Common.WriteLog("AddIn." & strUserName & "." & objCmd.CommandText)
-            Dim objDataReader As SqlClient.SqlDataReader = Database.ExecuteReader(objCmd)
+            Dim objDataReader As System.Data.Common.DbDataReader = Database.ExecuteReader(objCmd)
             objCmd.Dispose()
             Do While objDataReader.Read
 
@@ -126,7 +128,7 @@ Partial Public Class MyMovies_BackgroundService
             ' Repeating this update for the same title id gives the same result.
             For Each intTitleId As Integer In arlTitlesToOffline
                 Common.WriteLog("AddIn.MediaChangerFirewire_MakeDiscsUnavailable." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - Setting title with id '" & intTitleId & "' to offline.")
-                Dim objCmd2 As SqlClient.SqlCommand = objConn.CreateCommand
+                Dim objCmd2 As System.Data.Common.DbCommand = objConn.CreateCommand
                 ' Both sides of every disc of the title get location 3, and their location names
                 ' are cleared.
                 objCmd2.CommandText = "UPDATE tblDiscs SET intLocation = 3, nvcLocation = N'', intLocationSideB = 3, nvcLocationSideB = N'' WHERE intTitle = " & intTitleId
@@ -137,7 +139,7 @@ Partial Public Class MyMovies_BackgroundService
 
             For Each intDiscId As Integer In arlDiscsToOffline
                 Common.WriteLog("AddIn.MediaChangerFirewire_MakeDiscsUnavailable." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - Setting disc with id '" & intDiscId & "' to offline.")
-                Dim objCmd2 As SqlClient.SqlCommand = objConn.CreateCommand
+                Dim objCmd2 As System.Data.Common.DbCommand = objConn.CreateCommand
                 objCmd2.CommandText = "UPDATE tblDiscs SET intLocation = 3, nvcLocation = N'', intLocationSideB = 3, nvcLocationSideB = N'' WHERE intId = " & intDiscId
                 Common.WriteLog("AddIn." & strUserName & "." & objCmd2.CommandText)
                 Database.ExecuteNonQuery(objCmd2)

@@ -146,7 +146,7 @@ Public Class CopyDisc
                 ' Activator.GetObject only builds a proxy and does not contact the service, so
                 ' this "Connected" log line does not prove the service is reachable. The first
                 ' remote call is where an unreachable service shows up as an exception.
-                Server = Activator.GetObject(GetType(Remoting), "tcp://127.0.0.1:" & intPort & "/MyMovies")
+                Server = Activator.GetObject(GetType(Remoting), "tcp://127.0.0.1:" & intPort & "/BelneBex")
                 WriteLog("MCML.CopyDisc.RemoteServer_GetServer - Connected to server 'tcp://127.0.0.1:" & intPort & "/MyMovies'", 255, "log.txt")
             Catch exConnect As Exception
                 WriteLog("MCML.CopyDisc.RemoteServer_GetServer - Could not connect to server 'tcp://127.0.0.1:" & intPort & "/MyMovies', '" & exConnect.Message & "'", 255, "log.txt")
@@ -438,7 +438,7 @@ Public Class CopyDisc
                 ' The timeout is in milliseconds, so each web call waits at most 20 seconds.
                 objWebService.Timeout = 20000
                 Dim strCountry As String = GetUserConfiguration("Country", "", "")
-                Dim bolAcceptUSOrUK As Boolean = GetUserConfiguration("AcceptUSOrUK", "", False.ToString)
+                Dim bolAcceptUSOrUK As Boolean = GetMachineConfiguration("AcceptUSOrUK", "", False.ToString)
                 Dim xmlResponse As XmlNode = Nothing
 
                 Try
@@ -540,7 +540,7 @@ Public Class CopyDisc
                 Application.Current.EnsureWebServiceHandShake(objWebService, 0)
                 objWebService.Timeout = 20000
                 Dim strCountry As String = GetUserConfiguration("Country", "", "")
-                Dim bolAcceptUSOrUK As Boolean = GetUserConfiguration("AcceptUSOrUK", "", False.ToString)
+                Dim bolAcceptUSOrUK As Boolean = GetMachineConfiguration("AcceptUSOrUK", "", False.ToString)
                 Dim xmlResponse As XmlNode = Nothing
 
                 Try

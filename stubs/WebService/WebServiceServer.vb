@@ -175,7 +175,7 @@ Public Class WebServiceServer
             Case "LoadTitleV3"
                 Dim xelTitle As XElement = xdcData.Root.Elements("title").FirstOrDefault(Function(x) x.@id = dicArguments("Id"))
                 If xelTitle Is Nothing Then Return Response("none")
-                Return Response("ok", New XElement("Title", New XElement("WebServiceId", xelTitle.@id), New XElement("LocalTitle", xelTitle.@title),
+                Return Response("ok", New XElement("Title", New XElement("WebServiceID", xelTitle.@id), New XElement("LocalTitle", xelTitle.@title),
                     New XElement("OriginalTitle", xelTitle.@originaltitle), New XElement("SortTitle", xelTitle.@sorttitle), New XElement("Edition", xelTitle.@edition),
                     New XElement("Type", xelTitle.@type), New XElement("ProductionYear", xelTitle.@year), New XElement("Rating", xelTitle.@rating), New XElement("RunningTime", xelTitle.@runtime),
                     New XElement("ParentalRating", New XAttribute("Adult", xelTitle.@adult = "1"), New XElement("Value", xelTitle.@parentalrating), New XElement("Description", xelTitle.@parentaldescription)),

@@ -1,20 +1,26 @@
-' Stand-in for Windows Media Center's shell, not the real one: starts an entry point of a registration
-' file and passes what the user types on to it, as answers to its dialogs or as member paths to read or
-' call on its page's objects.
+' Stand-in for Windows Media Center's shell, not the real one: starts entry points of registration
+' files and passes what the user types on to them, as answers to their dialogs or as member paths to
+' read or call on the objects of the page shown.
 Imports System.Runtime.Remoting.Lifetime
 
 Module Program
 
     Sub Main(ByVal args() As String)
         If args.Length < 1 Then
-            Console.WriteLine("Usage: MediaCenterHost.exe REGISTRATIONFILE [ENTRYPOINT]")
+            Console.WriteLine("Usage: MediaCenterHost.exe REGISTRATIONFILE [ENTRYPOINT] [REGISTRATIONFILE [ENTRYPOINT]] ...")
             Environment.Exit(1)
         End If
         ' The changers live in this domain and the add-ins' domains use them at any time: their remoting
         ' lease must outlast the host (Mono takes no zero lease time for "never").
         LifetimeServices.LeaseTime = TimeSpan.FromDays(3650)
         Dim objShell As New Shell
-        objShell.Launch(args(0), If(args.Length > 1, args(1), Nothing), Nothing)
+        ' Each registration file (.xml) starts its entry point: the argument after it, else its first.
+        For intArgument As Integer = 0 To args.Length - 1
+            If args(intArgument).EndsWith(".xml", StringComparison.OrdinalIgnoreCase) Then
+                Dim bolEntryPoint As Boolean = intArgument + 1 < args.Length AndAlso Not args(intArgument + 1).EndsWith(".xml", StringComparison.OrdinalIgnoreCase)
+                objShell.Launch(args(intArgument), If(bolEntryPoint, args(intArgument + 1), Nothing), Nothing)
+            End If
+        Next
 
         Do
             objShell.WaitUntilReady()
