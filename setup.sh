@@ -5,7 +5,7 @@ set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 mkdir -p install
-for project in MyMoviesCommon 001_BelneBex/src 002_BelneBex/src 003_DenonAVR4310/src 004_BelneBex/src 005_BelneBex/src 007_imdb/src 008_BelneBex/src stubs/SqlServer stubs/MediaCenter/Host stubs/MediaCenter/RegisterMCEApp; do
+for project in MyMoviesCommon 001_BelneBex/src 002_BelneBex/src 003_DenonAVR4310/src 004_BelneBex/src 005_BelneBex/src 006_MyMoviesTray/src 007_imdb/src 008_BelneBex/src stubs/SqlServer stubs/MediaCenter/Host stubs/MediaCenter/RegisterMCEApp; do
     cp -r "$project"/bin/Debug/net48/. install/
 done
 # The Media Center registration files of the add-ins

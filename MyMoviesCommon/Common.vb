@@ -252,7 +252,8 @@ Namespace MyMoviesCommon
         Public Function EnsureTrayApplication() As Boolean
             For Each prcRunning As Process In Process.GetProcesses()
                 Try
-                    If prcRunning.ProcessName = "My Movies Tray" OrElse prcRunning.StartInfo.Arguments.Contains("My Movies Tray.exe") Then Return True
+                    ' Under Mono the program runs as "mono ... My Movies Tray.exe": its command line names it.
+                    If prcRunning.ProcessName = "My Movies Tray" OrElse (File.Exists("/proc/" & prcRunning.Id & "/cmdline") AndAlso File.ReadAllText("/proc/" & prcRunning.Id & "/cmdline").Contains("My Movies Tray.exe")) Then Return True
                 Catch ex As Exception
                     ' A process that ended meanwhile.
                 End Try

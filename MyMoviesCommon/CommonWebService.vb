@@ -50,6 +50,11 @@ Namespace MyMoviesCommon
             Return CType(Me.Invoke("SearchTitleV4", New Object() {HandShake, UserName, Password, Title, Country, DateFrom, DateTo, Results, Type, Strict, IncludeEnglish, IncludeAdult, Locale})(0), System.Xml.XmlNode)
         End Function
 
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("https://webservice.collection.example/WebServiceV3.aspx/OnlineCollection_Update", RequestNamespace:="https://webservice.collection.example/WebServiceV3.aspx", ResponseNamespace:="https://webservice.collection.example/WebServiceV3.aspx", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>
+        Public Function OnlineCollection_Update(ByVal HandShake As String, ByVal UserId As String, ByVal XMLFile As String, ByVal Locale As Integer) As System.Xml.XmlNode
+            Return CType(Me.Invoke("OnlineCollection_Update", New Object() {HandShake, UserId, XMLFile, Locale})(0), System.Xml.XmlNode)
+        End Function
+
         <System.Web.Services.Protocols.SoapDocumentMethodAttribute("https://webservice.example/WebServiceV3.aspx/ConfirmLicense", RequestNamespace:="https://webservice.example/WebServiceV3.aspx", ResponseNamespace:="https://webservice.example/WebServiceV3.aspx", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>
         Public Function ConfirmLicense(ByVal HandShake As String, ByVal LicenseKey As String, ByVal MachineId As String) As System.Xml.XmlNode
             Return CType(Me.Invoke("ConfirmLicense", New Object() {HandShake, LicenseKey, MachineId})(0), System.Xml.XmlNode)

@@ -21,8 +21,7 @@ Public Class BackgroundServiceTests
     Implements IDisposable
 
     Private ReadOnly strFolder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
-    Private ReadOnly strLastIds As String = AddInFixture.Query("SELECT (SELECT COALESCE(MAX(intId), 0) FROM tblTitles), (SELECT COALESCE(MAX(intId), 0) FROM tblPersons), " &
-                                                               "(SELECT COALESCE(MAX(intId), 0) FROM tblGenres), (SELECT COALESCE(MAX(intId), 0) FROM tblTypes), (SELECT COALESCE(MAX(intId), 0) FROM tblCountries)")
+    Private ReadOnly strLastIds As String = LastIds()
 
     ''' <summary>The add-in's worker on an environment of the Media Center stand-in, which takes the answers given; what it prints is kept.</summary>
     Private NotInheritable Class Service
@@ -71,10 +70,20 @@ Public Class BackgroundServiceTests
         End Sub
     End Class
 
-    ''' <summary>The add-in's web service client calls the web service stand-in (the address its own config gives in Media Center's host).</summary>
     Shared Sub New()
+        UseWebServiceStandIn()
+    End Sub
+
+    ''' <summary>
+    ''' The web service clients of the add-in and of the tray (which extends it) call the web service stand-in, at the
+    ''' addresses their own configs give when they run. Mono reads the runner's config once the add-in's settings
+    ''' are read, so the tray's setting is set after that.
+    ''' </summary>
+    Friend Shared Sub UseWebServiceStandIn()
         Dim typSettings As Type = GetType(BelneBex_BackgroundService).Assembly.GetType("BelneBex.My.MySettings")
         CType(typSettings.GetProperty("Default").GetValue(Nothing), System.Configuration.ApplicationSettingsBase)("BelneBex_BackgroundService_NET2_0_WebService_BackgroundService_WebServiceV3") = "http://127.0.0.1:8481/WebServiceV3.asmx"
+        Call New WebService.BackgroundService.WebServiceV3().Dispose()
+        System.Configuration.ConfigurationManager.AppSettings.Set("WebServiceV3", "http://127.0.0.1:8481/WebServiceV3.asmx")
     End Sub
 
     Private Shared Function Text(ByVal intText As Integer) As String
@@ -241,14 +250,7 @@ Public Class BackgroundServiceTests
 
     <Fact>
     Public Sub TheLibraryCheckAddsAndRemovesTheMoviesOfTheMonitoredFoldersAndSumsUp()
-        Dim strMovies As String = Path.Combine(strFolder, "Movies")
-        Directory.CreateDirectory(Path.Combine(strMovies, "Heat", "VIDEO_TS"))
-        File.WriteAllText(Path.Combine(strMovies, "Heat", "VIDEO_TS", "VIDEO_TS.IFO"), "DVD")
-        Directory.CreateDirectory(Path.Combine(strMovies, "Home Video"))
-        File.WriteAllText(Path.Combine(strMovies, "Home Video", "Holiday.mkv"), "video")
-        Registry.CurrentUser.CreateSubKey("SOFTWARE\My Movies\Background Service\MediaFolders\Monitoring").SetValue("Folder0", strMovies)
-        Common.SetUserConfiguration("FolderMonitoringEnabled", 1, "Background Service")
-        Common.SetUserConfiguration("FolderMonitoringOperatingType", "Loose", "Background Service")
+        Dim strMovies As String = MonitorFolder(strFolder)
         Try
             Using objService As New Service("Ok")
                 objService.Call("ThreadCheckLibraryTimer_Elapsed")
@@ -263,11 +265,31 @@ Public Class BackgroundServiceTests
                 Assert.Equal("Heat 1 " & Path.Combine(strMovies, "Heat") & "  1", NewTitles())
             End Using
         Finally
-            Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\My Movies\Background Service\MediaFolders")
-            For Each strSetting As String In {"FolderMonitoringEnabled", "FolderMonitoringOperatingType"}
-                Common.SetUserConfiguration(strSetting, Nothing, "Background Service")
-            Next
+            StopMonitoring()
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' A folder "Movies" in a folder, with a DVD (Heat, which the web service knows) and a video file, monitored in Loose
+    ''' mode (every movie folder becomes a title); its path.
+    ''' </summary>
+    Friend Shared Function MonitorFolder(ByVal strFolder As String) As String
+        Dim strMovies As String = Path.Combine(strFolder, "Movies")
+        Directory.CreateDirectory(Path.Combine(strMovies, "Heat", "VIDEO_TS"))
+        File.WriteAllText(Path.Combine(strMovies, "Heat", "VIDEO_TS", "VIDEO_TS.IFO"), "DVD")
+        Directory.CreateDirectory(Path.Combine(strMovies, "Home Video"))
+        File.WriteAllText(Path.Combine(strMovies, "Home Video", "Holiday.mkv"), "video")
+        Registry.CurrentUser.CreateSubKey("SOFTWARE\My Movies\Background Service\MediaFolders\Monitoring").SetValue("Folder0", strMovies)
+        Common.SetUserConfiguration("FolderMonitoringEnabled", 1, "Background Service")
+        Common.SetUserConfiguration("FolderMonitoringOperatingType", "Loose", "Background Service")
+        Return strMovies
+    End Function
+
+    Friend Shared Sub StopMonitoring()
+        Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\My Movies\Background Service\MediaFolders")
+        For Each strSetting As String In {"FolderMonitoringEnabled", "FolderMonitoringOperatingType", "FolderMonitoringOperatingLocation"}
+            Common.SetUserConfiguration(strSetting, Nothing, "Background Service")
+        Next
     End Sub
 
     <Fact>
@@ -293,11 +315,22 @@ Public Class BackgroundServiceTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        RemoveRowsAfter(strLastIds)
+        If Directory.Exists(strFolder) Then Directory.Delete(strFolder, True)
+    End Sub
+
+    ''' <summary>The highest ids of the titles and of the names that adding a title adds (persons, genres, types, countries).</summary>
+    Friend Shared Function LastIds() As String
+        Return AddInFixture.Query("SELECT (SELECT COALESCE(MAX(intId), 0) FROM tblTitles), (SELECT COALESCE(MAX(intId), 0) FROM tblPersons), " &
+                                  "(SELECT COALESCE(MAX(intId), 0) FROM tblGenres), (SELECT COALESCE(MAX(intId), 0) FROM tblTypes), (SELECT COALESCE(MAX(intId), 0) FROM tblCountries)")
+    End Function
+
+    ''' <summary>Takes out the titles and names added since LastIds, and the collection changes.</summary>
+    Friend Shared Sub RemoveRowsAfter(ByVal strLastIds As String)
         Dim aryLastIds() As String = strLastIds.Split(" "c)
         AddInFixture.Execute("DELETE FROM tblTitles WHERE intId > @intTitle; DELETE FROM tblPersons WHERE intId > @intPerson; DELETE FROM tblGenres WHERE intId > @intGenre; " &
                              "DELETE FROM tblTypes WHERE intId > @intType; DELETE FROM tblCountries WHERE intId > @intCountry; DELETE FROM tblCollectionChanges",
                              "@intTitle", CInt(aryLastIds(0)), "@intPerson", CInt(aryLastIds(1)), "@intGenre", CInt(aryLastIds(2)), "@intType", CInt(aryLastIds(3)), "@intCountry", CInt(aryLastIds(4)))
-        If Directory.Exists(strFolder) Then Directory.Delete(strFolder, True)
     End Sub
 
 End Class

@@ -1,7 +1,7 @@
 Imports System.Globalization
 Imports System.Reflection.Assembly
 Imports BelneBex
-Imports MyMovies.Common
+Imports MyMoviesCommon.Common
 Imports System.Threading
 Imports System.Runtime.InteropServices
 Imports My_Movies_Tray.WebService.Tray
@@ -572,6 +572,7 @@ Partial Public Class DefaultForm
                             tmrCheckLibrary.Enabled = True
                         End If
                     End If
+                    Database.CloseConn(cnnDB)
                 Else
                     WriteLog("Tray.CheckLibraryTimer_Elapsed - Could not connect to the database, checking again in one minute.")
                     tmrCheckLibrary.Interval = 60000
@@ -588,6 +589,7 @@ Partial Public Class DefaultForm
         Else
             'A backup or restore is in progress, try again next time.
             WriteLog("Tray.CheckLibraryTimer_Elapsed - There is currently a backup or restore in progress. Waiting to check library.", 1000)
+            tmrCheckLibrary.Enabled = True
         End If
 
     End Sub
@@ -1109,7 +1111,7 @@ Partial Public Class DefaultForm
                     If Not imgCover Is Nothing Then
                         Me.imgPopupImage = imgCover
                     Else
-                        Me.imgPopupImage = Image.FromFile(GetInstallPath() & "Images\Movie.Icon.Default.png")
+                        Me.imgPopupImage = Image.FromFile(Path.Combine(GetInstallPath(), "Images", "Movie.Icon.Default.png"))
                     End If
                     ' Set last, so the timer picks up the message only after every field is
                     ' filled.

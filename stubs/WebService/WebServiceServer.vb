@@ -5,7 +5,8 @@
 ' backdrops, photos) answers a blank JPEG, and a release's download address this program itself, which
 ' stands in for the release's installer (Program.vb). Every user has 0 points; only a test gives a user
 ' some, with the test-only request GET /test/points?user=NAME&contribution=N&purchased=N (kept until the
-' stand-in stops). GET /test/reports answers the exception and disc reports received, a line each.
+' stand-in stops). GET /test/reports answers the exception and disc reports received, a line each, and
+' GET /test/collection the online collection changes received (OnlineCollection_Update), a line each.
 Imports System.Net
 Imports System.Xml
 Imports System.Xml.Linq
@@ -23,6 +24,7 @@ Public Class WebServiceServer
     Private ReadOnly lstHandShakes As New List(Of String)
     Private ReadOnly dicPoints As New Dictionary(Of String, Integer())
     Public ReadOnly Reports As New List(Of String)
+    Public ReadOnly CollectionChanges As New List(Of String)
 
     Public Sub New(ByVal strDataFile As String, ByVal intPort As Integer)
         xdcData = XDocument.Load(strDataFile)
@@ -80,6 +82,10 @@ Public Class WebServiceServer
         ElseIf objRequest.Url.AbsolutePath = "/test/reports" Then
             SyncLock Reports
                 bytAnswer = Text.Encoding.UTF8.GetBytes(String.Join(vbLf, Reports))
+            End SyncLock
+        ElseIf objRequest.Url.AbsolutePath = "/test/collection" Then
+            SyncLock CollectionChanges
+                bytAnswer = Text.Encoding.UTF8.GetBytes(String.Join(vbLf, CollectionChanges))
             End SyncLock
         ElseIf xdcData.Root.Elements("release").Any(Function(x) x.@downloadurl = objRequest.Url.AbsoluteUri) Then
             bytAnswer = IO.File.ReadAllBytes(Reflection.Assembly.GetExecutingAssembly().Location)
@@ -184,6 +190,16 @@ Public Class WebServiceServer
                     New XElement("Persons", xelTitle.Elements("person").Select(Function(x) New XElement("Person", New XAttribute("Type", x.@type), New XElement("Name", x.@name), New XElement("Role", x.@role)))),
                     New XElement("Genres", xelTitle.Elements("genre").Select(Function(x) New XElement("Genre", x.Value))),
                     New XElement("DataChanged", xelTitle.@datachanged), New XElement("CoverChanged", xelTitle.@coverchanged)))
+            Case "LoadTitleCompletePercentage"
+                Dim xelTitle As XElement = xdcData.Root.Elements("title").FirstOrDefault(Function(x) x.@id = dicArguments("Id"))
+                If xelTitle Is Nothing Then Return Response("none")
+                Return Response("ok", New XElement("Percentage", xelTitle.@complete))
+            Case "OnlineCollection_Update"
+                If Not xdcData.Root.Elements("user").Any(Function(x) x.@name = dicArguments("UserId")) Then Return Response("invalid")
+                SyncLock CollectionChanges
+                    CollectionChanges.Add(dicArguments("UserId") & ": " & dicArguments("XMLFile"))
+                End SyncLock
+                Return Response("ok")
             Case "LoadPerson"
                 Dim xelPerson As XElement = xdcData.Root.Elements("person").FirstOrDefault(Function(x) x.@name = dicArguments("PersonName"))
                 If xelPerson Is Nothing Then Return Response("none")
