@@ -83,7 +83,7 @@ Namespace MyMoviesCommon
             Dim nodTitle As XmlNode = xmlTitle.DocumentElement
             Dim objProvider As New Globalization.CultureInfo("en-US")
             If intAddType = -1 Then intAddType = TitleNumber(nodTitle, "AddType", 0)
-            Dim objConn As DbConnection = OpenTitleConnection()
+            Dim objConn As DbConnection = OpenDatabase(30)
             Try
                 If Not bolCollectionNumber Then
                     intCollectionNumber = -1
@@ -96,46 +96,46 @@ Namespace MyMoviesCommon
                     "intCertification, nvcCertificationCause, intCountry, datDVDRelease, bitAdult, nvcIMDB, guidMovie, nvcWebServiceId, datDataChanged, datCoverChanged, intAddType) VALUES " &
                     "(@LocalTitle, @OriginalTitle, @SortTitle, @Edition, @Description, @Type, @ProductionYear, @Rating, @RunningTime, @Certification, @CertificationCause, @Country, " &
                     "@ReleaseDate, @Adult, @IMDB, @MovieId, @WebServiceID, @DataChanged, @CoverChanged, @AddType); SELECT SCOPE_IDENTITY()"
-                AddWebParameter(objCommand, "@LocalTitle", strLocalTitle)
-                AddWebParameter(objCommand, "@SortTitle", If(TitleText(nodTitle, "SortTitle") = "", strLocalTitle, TitleText(nodTitle, "SortTitle")))
+                AddParameter(objCommand, "@LocalTitle", strLocalTitle)
+                AddParameter(objCommand, "@SortTitle", If(TitleText(nodTitle, "SortTitle") = "", strLocalTitle, TitleText(nodTitle, "SortTitle")))
                 For Each strName As String In {"OriginalTitle", "Edition", "Description", "IMDB"}
-                    AddWebParameter(objCommand, "@" & strName, TitleText(nodTitle, strName))
+                    AddParameter(objCommand, "@" & strName, TitleText(nodTitle, strName))
                 Next
                 For Each strName As String In {"ProductionYear", "Rating", "RunningTime"}
-                    AddWebParameter(objCommand, "@" & strName, TitleNumber(nodTitle, strName, 0))
+                    AddParameter(objCommand, "@" & strName, TitleNumber(nodTitle, strName, 0))
                 Next
-                AddWebParameter(objCommand, "@Type", FindOrAddName(objConn, "tblTypes", TitleText(nodTitle, "Type")))
-                AddWebParameter(objCommand, "@Country", FindOrAddName(objConn, "tblCountries", TitleText(nodTitle, "Country")))
-                AddWebParameter(objCommand, "@Certification", TitleNumber(nodTitle, "ParentalRating/Value", 0))
-                AddWebParameter(objCommand, "@CertificationCause", TitleText(nodTitle, "ParentalRating/Description"))
-                AddWebParameter(objCommand, "@Adult", If(TitleText(nodTitle, "ParentalRating/@Adult").ToLowerInvariant() = "true", 1, 0))
+                AddParameter(objCommand, "@Type", FindOrAddName(objConn, "tblTypes", TitleText(nodTitle, "Type")))
+                AddParameter(objCommand, "@Country", FindOrAddName(objConn, "tblCountries", TitleText(nodTitle, "Country")))
+                AddParameter(objCommand, "@Certification", TitleNumber(nodTitle, "ParentalRating/Value", 0))
+                AddParameter(objCommand, "@CertificationCause", TitleText(nodTitle, "ParentalRating/Description"))
+                AddParameter(objCommand, "@Adult", If(TitleText(nodTitle, "ParentalRating/@Adult").ToLowerInvariant() = "true", 1, 0))
                 ' A title the service does not know has no movie id nor service id (NULL, as DeleteTitle looks for).
-                AddWebParameter(objCommand, "@MovieId", If(TitleText(nodTitle, "MovieData/@MovieId") = "", Nothing, TitleText(nodTitle, "MovieData/@MovieId")))
-                AddWebParameter(objCommand, "@WebServiceID", If(TitleText(nodTitle, "WebServiceID") = "", Nothing, TitleText(nodTitle, "WebServiceID")))
+                AddParameter(objCommand, "@MovieId", If(TitleText(nodTitle, "MovieData/@MovieId") = "", Nothing, TitleText(nodTitle, "MovieData/@MovieId")))
+                AddParameter(objCommand, "@WebServiceID", If(TitleText(nodTitle, "WebServiceID") = "", Nothing, TitleText(nodTitle, "WebServiceID")))
                 For Each strName As String In {"ReleaseDate", "DataChanged", "CoverChanged"}
-                    AddWebParameter(objCommand, "@" & strName, If(TitleText(nodTitle, strName) = "", Nothing, CObj(Date.Parse(TitleText(nodTitle, strName), objProvider))))
+                    AddParameter(objCommand, "@" & strName, If(TitleText(nodTitle, strName) = "", Nothing, CObj(Date.Parse(TitleText(nodTitle, strName), objProvider))))
                 Next
-                AddWebParameter(objCommand, "@AddType", intAddType)
+                AddParameter(objCommand, "@AddType", intAddType)
                 Dim intTitle As Integer = CInt(objCommand.ExecuteScalar())
 
                 objCommand = objConn.CreateCommand()
                 objCommand.CommandText = "INSERT INTO tblTitlePersonal (intTitle, intCollectionNumber) VALUES (@intTitle, @intCollectionNumber)"
-                AddWebParameter(objCommand, "@intTitle", intTitle)
-                AddWebParameter(objCommand, "@intCollectionNumber", intCollectionNumber)
+                AddParameter(objCommand, "@intTitle", intTitle)
+                AddParameter(objCommand, "@intCollectionNumber", intCollectionNumber)
                 BelneBex.Database.ExecuteNonQuery(objCommand)
 
                 For Each nodDisc As XmlNode In nodTitle.SelectNodes("Discs/Disc")
                     objCommand = objConn.CreateCommand()
                     objCommand.CommandText = "INSERT INTO tblDiscs (intTitle, intLocation, nvcLocation, bitDoubleSided, intLocationSideB, nvcLocationSideB, nvcSlot, nvcDiscIdSideA, nvcDiscIdSideB, nvcDiscIdStored) " &
                         "VALUES (@intTitle, @LocationTypeSideA, @LocationSideA, @DoubleSided, @LocationTypeSideB, @LocationSideB, @Slot, @DiscIdSideA, @DiscIdSideB, @DiscIdStored)"
-                    AddWebParameter(objCommand, "@intTitle", intTitle)
-                    AddWebParameter(objCommand, "@LocationTypeSideA", TitleNumber(nodDisc, "LocationTypeSideA", 3))
-                    AddWebParameter(objCommand, "@LocationTypeSideB", TitleNumber(nodDisc, "LocationTypeSideB", 3))
-                    AddWebParameter(objCommand, "@DoubleSided", If(TitleText(nodDisc, "DoubleSided") <> "" AndAlso CBool(TitleText(nodDisc, "DoubleSided")), 1, 0))
-                    AddWebParameter(objCommand, "@Slot", If(TitleText(nodDisc, "Slot") = "", Nothing, TitleText(nodDisc, "Slot")))
+                    AddParameter(objCommand, "@intTitle", intTitle)
+                    AddParameter(objCommand, "@LocationTypeSideA", TitleNumber(nodDisc, "LocationTypeSideA", 3))
+                    AddParameter(objCommand, "@LocationTypeSideB", TitleNumber(nodDisc, "LocationTypeSideB", 3))
+                    AddParameter(objCommand, "@DoubleSided", If(TitleText(nodDisc, "DoubleSided") <> "" AndAlso CBool(TitleText(nodDisc, "DoubleSided")), 1, 0))
+                    AddParameter(objCommand, "@Slot", If(TitleText(nodDisc, "Slot") = "", Nothing, TitleText(nodDisc, "Slot")))
                     ' Disc ids are kept as "" when unknown: the changer code compares them without looking for NULL.
                     For Each strName As String In {"LocationSideA", "LocationSideB", "DiscIdSideA", "DiscIdSideB", "DiscIdStored"}
-                        AddWebParameter(objCommand, "@" & strName, TitleText(nodDisc, strName))
+                        AddParameter(objCommand, "@" & strName, TitleText(nodDisc, strName))
                     Next
                     BelneBex.Database.ExecuteNonQuery(objCommand)
                 Next
@@ -144,19 +144,19 @@ Namespace MyMoviesCommon
                 For Each nodPerson As XmlNode In nodTitle.SelectNodes("Persons/Person")
                     objCommand = objConn.CreateCommand()
                     objCommand.CommandText = "INSERT INTO tblTitlePerson (intTitle, intPerson, intType, intSort, nvcCharacter) VALUES (@intTitle, @intPerson, @intType, @intSort, @nvcCharacter)"
-                    AddWebParameter(objCommand, "@intTitle", intTitle)
-                    AddWebParameter(objCommand, "@intPerson", FindOrAddName(objConn, "tblPersons", TitleText(nodPerson, "Name")))
-                    AddWebParameter(objCommand, "@intType", TitleNumber(nodPerson, "@Type", 1))
-                    AddWebParameter(objCommand, "@intSort", intSort)
-                    AddWebParameter(objCommand, "@nvcCharacter", TitleText(nodPerson, "Role"))
+                    AddParameter(objCommand, "@intTitle", intTitle)
+                    AddParameter(objCommand, "@intPerson", FindOrAddName(objConn, "tblPersons", TitleText(nodPerson, "Name")))
+                    AddParameter(objCommand, "@intType", TitleNumber(nodPerson, "@Type", 1))
+                    AddParameter(objCommand, "@intSort", intSort)
+                    AddParameter(objCommand, "@nvcCharacter", TitleText(nodPerson, "Role"))
                     BelneBex.Database.ExecuteNonQuery(objCommand)
                     intSort += 1
                 Next
                 For Each nodGenre As XmlNode In nodTitle.SelectNodes("Genres/Genre")
                     objCommand = objConn.CreateCommand()
                     objCommand.CommandText = "INSERT INTO tblTitleGenre (intTitle, intGenre) VALUES (@intTitle, @intGenre)"
-                    AddWebParameter(objCommand, "@intTitle", intTitle)
-                    AddWebParameter(objCommand, "@intGenre", FindOrAddName(objConn, "tblGenres", nodGenre.InnerText))
+                    AddParameter(objCommand, "@intTitle", intTitle)
+                    AddParameter(objCommand, "@intGenre", FindOrAddName(objConn, "tblGenres", nodGenre.InnerText))
                     BelneBex.Database.ExecuteNonQuery(objCommand)
                 Next
 
@@ -172,8 +172,8 @@ Namespace MyMoviesCommon
                         End If
                         objCommand = objConn.CreateCommand()
                         objCommand.CommandText = "UPDATE tblTitles SET nvcCover = @nvcCover WHERE intId = @intId"
-                        AddWebParameter(objCommand, "@nvcCover", strCover)
-                        AddWebParameter(objCommand, "@intId", intTitle)
+                        AddParameter(objCommand, "@nvcCover", strCover)
+                        AddParameter(objCommand, "@intId", intTitle)
                         BelneBex.Database.ExecuteNonQuery(objCommand)
                     Catch ex As Exception
                         WriteLog("Common.SaveTitleToDatabase - The cover '" & strFront & "' of title " & intTitle & " was not saved: " & ex.Message, 255, "log.txt")
@@ -191,7 +191,7 @@ Namespace MyMoviesCommon
         ''' open connection or a connection of its own.
         ''' </summary>
         Public Function GetNextCollectionNumber(Optional ByVal objConn As DbConnection = Nothing) As Integer
-            Dim objOwnConn As DbConnection = If(objConn Is Nothing, OpenTitleConnection(), Nothing)
+            Dim objOwnConn As DbConnection = If(objConn Is Nothing, OpenDatabase(30), Nothing)
             Try
                 Using objCommand As DbCommand = If(objConn, objOwnConn).CreateCommand()
                     objCommand.CommandText = "SELECT COALESCE(MAX(intCollectionNumber), 0) + 1 FROM tblTitlePersonal"
@@ -208,15 +208,15 @@ Namespace MyMoviesCommon
         ''' disc), a value and details; through the given open connection or a connection of its own.
         ''' </summary>
         Public Sub CreateTitleEvent(ByVal intTitle As Integer, ByVal intEvent As Integer, ByVal intType As Integer, Optional ByVal intValue As Integer = 0, Optional ByVal strDetails As String = "", Optional ByVal objConn As DbConnection = Nothing)
-            Dim objOwnConn As DbConnection = If(objConn Is Nothing, OpenTitleConnection(), Nothing)
+            Dim objOwnConn As DbConnection = If(objConn Is Nothing, OpenDatabase(30), Nothing)
             Try
                 Dim objCommand As DbCommand = If(objConn, objOwnConn).CreateCommand()
                 objCommand.CommandText = "INSERT INTO tblTitleEvents (intTitle, intEvent, intType, intValue, nvcDetails) VALUES (@intTitle, @intEvent, @intType, @intValue, @nvcDetails)"
-                AddWebParameter(objCommand, "@intTitle", intTitle)
-                AddWebParameter(objCommand, "@intEvent", intEvent)
-                AddWebParameter(objCommand, "@intType", intType)
-                AddWebParameter(objCommand, "@intValue", intValue)
-                AddWebParameter(objCommand, "@nvcDetails", If(strDetails, ""))
+                AddParameter(objCommand, "@intTitle", intTitle)
+                AddParameter(objCommand, "@intEvent", intEvent)
+                AddParameter(objCommand, "@intType", intType)
+                AddParameter(objCommand, "@intValue", intValue)
+                AddParameter(objCommand, "@nvcDetails", If(strDetails, ""))
                 BelneBex.Database.ExecuteNonQuery(objCommand)
             Finally
                 BelneBex.Database.CloseConn(objOwnConn)
@@ -270,20 +270,13 @@ Namespace MyMoviesCommon
             If strName = "" Then Return Nothing
             Dim objCommand As DbCommand = objConn.CreateCommand()
             objCommand.CommandText = "SELECT intId FROM " & strTable & " WHERE nvcName = @nvcName"
-            AddWebParameter(objCommand, "@nvcName", strName)
+            AddParameter(objCommand, "@nvcName", strName)
             Dim objId As Object = objCommand.ExecuteScalar()
             If objId Is Nothing Then
                 objCommand.CommandText = "INSERT INTO " & strTable & " (nvcName) VALUES (@nvcName); SELECT SCOPE_IDENTITY()"
                 objId = objCommand.ExecuteScalar()
             End If
             Return CInt(objId)
-        End Function
-
-        Private Function OpenTitleConnection() As DbConnection
-            Dim objConn As DbConnection = DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection()
-            objConn.ConnectionString = GetConnectionString(30, Nothing)
-            BelneBex.Database.OpenConn(objConn)
-            Return objConn
         End Function
 
         ''' <summary>The text of a node or attribute under a node (by its path), or "" when there is none.</summary>

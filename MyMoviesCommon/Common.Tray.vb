@@ -83,7 +83,7 @@ Namespace MyMoviesCommon
             For Each strGuid As String In lstSent
                 Using cmdDelete As DbCommand = conn.CreateCommand()
                     cmdDelete.CommandText = "DELETE FROM tblCollectionChanges WHERE guid = @guid"
-                    AddWebParameter(cmdDelete, "@guid", strGuid)
+                    AddParameter(cmdDelete, "@guid", strGuid)
                     BelneBex.Database.ExecuteNonQuery(cmdDelete)
                 End Using
             Next
@@ -149,7 +149,7 @@ Namespace MyMoviesCommon
         Private Sub AddTitleInfo(ByVal conn As DbConnection, ByVal intTitle As Integer, ByVal nodParent As XmlNode, ByVal strRow As String, ByVal strSQL As String, ByVal ParamArray aryNames() As String)
             Using cmdInfo As DbCommand = conn.CreateCommand()
                 cmdInfo.CommandText = strSQL
-                AddWebParameter(cmdInfo, "@intTitle", intTitle)
+                AddParameter(cmdInfo, "@intTitle", intTitle)
                 Using objReader As DbDataReader = BelneBex.Database.ExecuteReader(cmdInfo)
                     While objReader.Read()
                         Dim nodRow As XmlNode = If(strRow = "", nodParent, AddTitleNode(nodParent, strRow, ""))

@@ -43,13 +43,11 @@ Namespace MyMoviesCommon
         Public Sub CacheBackdrop(ByVal intTitle As Integer, ByVal bolCheckForUpdate As Boolean, ByRef bolChanged As Boolean)
             Dim strMovieId As String = ""
             Dim strIMDB As String = ""
-            Dim objConn As DbConnection = DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection()
-            objConn.ConnectionString = GetConnectionString(10, Nothing)
-            BelneBex.Database.OpenConn(objConn)
+            Dim objConn As DbConnection = OpenDatabase(10)
             Try
                 Dim objCommand As DbCommand = objConn.CreateCommand()
                 objCommand.CommandText = "SELECT guidMovie, nvcIMDB FROM tblTitles WHERE intId = @intId"
-                AddWebParameter(objCommand, "@intId", intTitle)
+                AddParameter(objCommand, "@intId", intTitle)
                 Using objReader As DbDataReader = BelneBex.Database.ExecuteReader(objCommand)
                     If Not objReader.Read() Then Return
                     If Not objReader.IsDBNull(0) Then strMovieId = objReader.GetValue(0).ToString()
@@ -59,8 +57,8 @@ Namespace MyMoviesCommon
                 If strMovieId = "" AndAlso strFoundMovieId <> "" Then
                     objCommand = objConn.CreateCommand()
                     objCommand.CommandText = "UPDATE tblTitles SET guidMovie = @guidMovie WHERE intId = @intId"
-                    AddWebParameter(objCommand, "@guidMovie", strFoundMovieId)
-                    AddWebParameter(objCommand, "@intId", intTitle)
+                    AddParameter(objCommand, "@guidMovie", strFoundMovieId)
+                    AddParameter(objCommand, "@intId", intTitle)
                     BelneBex.Database.ExecuteNonQuery(objCommand)
                 End If
             Finally
@@ -93,15 +91,13 @@ Namespace MyMoviesCommon
                 nodTitle = xmlReply.SelectSingleNode("Title")
             End Using
             Dim objProvider As New Globalization.CultureInfo("en-US")
-            Dim objConn As DbConnection = DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection()
-            objConn.ConnectionString = GetConnectionString(10, Nothing)
-            BelneBex.Database.OpenConn(objConn)
+            Dim objConn As DbConnection = OpenDatabase(10)
             Try
                 Dim bolLockData, bolLockCovers As Boolean
                 Dim strCover As String = ""
                 Dim objCommand As DbCommand = objConn.CreateCommand()
                 objCommand.CommandText = "SELECT bitLockData, bitLockCovers, nvcCover FROM tblTitles WHERE intId = @intId"
-                AddWebParameter(objCommand, "@intId", intTitle)
+                AddParameter(objCommand, "@intId", intTitle)
                 Using objReader As DbDataReader = BelneBex.Database.ExecuteReader(objCommand)
                     If Not objReader.Read() Then Return
                     bolLockData = objReader.GetBoolean(0)
@@ -116,19 +112,19 @@ Namespace MyMoviesCommon
                         "intType = COALESCE((SELECT intId FROM tblTypes WHERE nvcName = @Type), intType), intCountry = COALESCE((SELECT intId FROM tblCountries WHERE nvcName = @Country), intCountry), " &
                         "datDataChanged = @DataChanged WHERE intId = @intId"
                     For Each strName As String In {"LocalTitle", "OriginalTitle", "SortTitle", "Edition", "Description", "Type", "Country", "IMDB"}
-                        AddWebParameter(objCommand, "@" & strName, nodTitle.SelectSingleNode(strName).InnerText)
+                        AddParameter(objCommand, "@" & strName, nodTitle.SelectSingleNode(strName).InnerText)
                     Next
                     For Each strName As String In {"ProductionYear", "Rating", "RunningTime"}
-                        AddWebParameter(objCommand, "@" & strName, CInt(nodTitle.SelectSingleNode(strName).InnerText))
+                        AddParameter(objCommand, "@" & strName, CInt(nodTitle.SelectSingleNode(strName).InnerText))
                     Next
-                    AddWebParameter(objCommand, "@Certification", CInt(nodTitle.SelectSingleNode("ParentalRating/Value").InnerText))
-                    AddWebParameter(objCommand, "@CertificationCause", nodTitle.SelectSingleNode("ParentalRating/Description").InnerText)
-                    AddWebParameter(objCommand, "@Adult", If(CBool(nodTitle.SelectSingleNode("ParentalRating/@Adult").Value), 1, 0))
+                    AddParameter(objCommand, "@Certification", CInt(nodTitle.SelectSingleNode("ParentalRating/Value").InnerText))
+                    AddParameter(objCommand, "@CertificationCause", nodTitle.SelectSingleNode("ParentalRating/Description").InnerText)
+                    AddParameter(objCommand, "@Adult", If(CBool(nodTitle.SelectSingleNode("ParentalRating/@Adult").Value), 1, 0))
                     Dim strReleaseDate As String = nodTitle.SelectSingleNode("ReleaseDate").InnerText
-                    AddWebParameter(objCommand, "@ReleaseDate", If(strReleaseDate = "", Nothing, CObj(Date.Parse(strReleaseDate, objProvider))))
-                    AddWebParameter(objCommand, "@MovieId", nodTitle.SelectSingleNode("MovieData/@MovieId").Value)
-                    AddWebParameter(objCommand, "@DataChanged", Date.Parse(nodTitle.SelectSingleNode("DataChanged").InnerText, objProvider))
-                    AddWebParameter(objCommand, "@intId", intTitle)
+                    AddParameter(objCommand, "@ReleaseDate", If(strReleaseDate = "", Nothing, CObj(Date.Parse(strReleaseDate, objProvider))))
+                    AddParameter(objCommand, "@MovieId", nodTitle.SelectSingleNode("MovieData/@MovieId").Value)
+                    AddParameter(objCommand, "@DataChanged", Date.Parse(nodTitle.SelectSingleNode("DataChanged").InnerText, objProvider))
+                    AddParameter(objCommand, "@intId", intTitle)
                     BelneBex.Database.ExecuteNonQuery(objCommand)
                 End If
                 Dim strFront As String = nodTitle.SelectSingleNode("Covers/Front").InnerText
@@ -140,9 +136,9 @@ Namespace MyMoviesCommon
                     If File.Exists(GetFilePath() & "Covers\med" & strCover & ".png") Then File.Delete(GetFilePath() & "Covers\med" & strCover & ".png")
                     objCommand = objConn.CreateCommand()
                     objCommand.CommandText = "UPDATE tblTitles SET nvcCover = @nvcCover, datCoverChanged = @datCoverChanged WHERE intId = @intId"
-                    AddWebParameter(objCommand, "@nvcCover", strCover)
-                    AddWebParameter(objCommand, "@datCoverChanged", Date.Parse(nodTitle.SelectSingleNode("CoverChanged").InnerText, objProvider))
-                    AddWebParameter(objCommand, "@intId", intTitle)
+                    AddParameter(objCommand, "@nvcCover", strCover)
+                    AddParameter(objCommand, "@datCoverChanged", Date.Parse(nodTitle.SelectSingleNode("CoverChanged").InnerText, objProvider))
+                    AddParameter(objCommand, "@intId", intTitle)
                     BelneBex.Database.ExecuteNonQuery(objCommand)
                 End If
             Finally
@@ -164,16 +160,14 @@ Namespace MyMoviesCommon
                 nodPerson = xmlReply.SelectSingleNode("Person")
             End Using
             Dim objProvider As New Globalization.CultureInfo("en-US")
-            Dim objConn As DbConnection = DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection()
-            objConn.ConnectionString = GetConnectionString(10, Nothing)
-            BelneBex.Database.OpenConn(objConn)
+            Dim objConn As DbConnection = OpenDatabase(10)
             Try
                 Dim intPerson As Integer
                 Dim bolLockData, bolLockPhoto As Boolean
                 Dim strImage As String = ""
                 Dim objCommand As DbCommand = objConn.CreateCommand()
                 objCommand.CommandText = "SELECT intId, bitLockData, bitLockPhoto, nvcImage FROM tblPersons WHERE nvcName = @nvcName"
-                AddWebParameter(objCommand, "@nvcName", strName)
+                AddParameter(objCommand, "@nvcName", strName)
                 Using objReader As DbDataReader = BelneBex.Database.ExecuteReader(objCommand)
                     If Not objReader.Read() Then Return
                     intPerson = objReader.GetInt32(0)
@@ -184,9 +178,9 @@ Namespace MyMoviesCommon
                 If Not bolLockData Then
                     objCommand = objConn.CreateCommand()
                     objCommand.CommandText = "UPDATE tblPersons SET ntxBiography = @ntxBiography, datDataChanged = @datDataChanged WHERE intId = @intId"
-                    AddWebParameter(objCommand, "@ntxBiography", nodPerson.SelectSingleNode("Biography").InnerText)
-                    AddWebParameter(objCommand, "@datDataChanged", Date.Parse(nodPerson.SelectSingleNode("DataChanged").InnerText, objProvider))
-                    AddWebParameter(objCommand, "@intId", intPerson)
+                    AddParameter(objCommand, "@ntxBiography", nodPerson.SelectSingleNode("Biography").InnerText)
+                    AddParameter(objCommand, "@datDataChanged", Date.Parse(nodPerson.SelectSingleNode("DataChanged").InnerText, objProvider))
+                    AddParameter(objCommand, "@intId", intPerson)
                     BelneBex.Database.ExecuteNonQuery(objCommand)
                 End If
                 Dim strPhoto As String = nodPerson.SelectSingleNode("Photo").InnerText
@@ -196,9 +190,9 @@ Namespace MyMoviesCommon
                     DownloadFile(strPhoto, GetFilePath() & "Photos\" & strImage & ".jpg")
                     objCommand = objConn.CreateCommand()
                     objCommand.CommandText = "UPDATE tblPersons SET nvcImage = @nvcImage, datPhotoChanged = @datPhotoChanged WHERE intId = @intId"
-                    AddWebParameter(objCommand, "@nvcImage", strImage)
-                    AddWebParameter(objCommand, "@datPhotoChanged", Date.Parse(nodPerson.SelectSingleNode("PhotoChanged").InnerText, objProvider))
-                    AddWebParameter(objCommand, "@intId", intPerson)
+                    AddParameter(objCommand, "@nvcImage", strImage)
+                    AddParameter(objCommand, "@datPhotoChanged", Date.Parse(nodPerson.SelectSingleNode("PhotoChanged").InnerText, objProvider))
+                    AddParameter(objCommand, "@intId", intPerson)
                     BelneBex.Database.ExecuteNonQuery(objCommand)
                 End If
             Finally
@@ -329,13 +323,6 @@ Namespace MyMoviesCommon
             If GetNodeAttribute(wsService.CreateHandShake(strGuid, strHandShake), "status") = "ok" Then Return strHandShake
             Return Nothing
         End Function
-
-        Private Sub AddWebParameter(ByVal objCommand As DbCommand, ByVal strName As String, ByVal objValue As Object)
-            Dim objParameter As DbParameter = objCommand.CreateParameter()
-            objParameter.ParameterName = strName
-            objParameter.Value = If(objValue, DBNull.Value)
-            objCommand.Parameters.Add(objParameter)
-        End Sub
 
     End Module
 

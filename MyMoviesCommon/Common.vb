@@ -342,6 +342,22 @@ Namespace MyMoviesCommon
             Return CStr(GetMachineConfiguration("ConnectionString", "", "")) & ";Connect Timeout=" & intTimeout
         End Function
 
+        ''' <summary>A new connection to the database, opened, with a connect timeout in seconds.</summary>
+        Friend Function OpenDatabase(ByVal intTimeout As Integer) As DbConnection
+            Dim objConn As DbConnection = DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection()
+            objConn.ConnectionString = GetConnectionString(intTimeout, Nothing)
+            BelneBex.Database.OpenConn(objConn)
+            Return objConn
+        End Function
+
+        ''' <summary>Adds a parameter to a command (Nothing as NULL).</summary>
+        Friend Sub AddParameter(ByVal objCommand As DbCommand, ByVal strName As String, ByVal objValue As Object)
+            Dim objParameter As DbParameter = objCommand.CreateParameter()
+            objParameter.ParameterName = strName
+            objParameter.Value = If(objValue, DBNull.Value)
+            objCommand.Parameters.Add(objParameter)
+        End Sub
+
         ''' <summary>The oldest program version (as a database version) that may use the database.</summary>
         Public Function GetRequiredClientDatabaseVersion(ByVal conn As DbConnection) As Integer
             Using cmd As DbCommand = conn.CreateCommand()
@@ -366,27 +382,17 @@ Namespace MyMoviesCommon
         ''' (tblCollectionChanges type 3) when the title is known there.
         ''' </summary>
         Public Sub DeleteTitle(ByVal intTitle As Integer, ByVal bolRecordChange As Boolean, ByVal conn As DbConnection)
-            Dim prmTitle As DbParameter
             If bolRecordChange Then
                 Using cmdChange As DbCommand = conn.CreateCommand()
                     cmdChange.CommandText = "INSERT INTO tblCollectionChanges (guid, guidTitle, intType) SELECT @guid, nvcWebServiceId, 3 FROM tblTitles WHERE intId = @intTitle AND nvcWebServiceId IS NOT NULL"
-                    prmTitle = cmdChange.CreateParameter()
-                    prmTitle.ParameterName = "@guid"
-                    prmTitle.Value = Guid.NewGuid().ToString()
-                    cmdChange.Parameters.Add(prmTitle)
-                    prmTitle = cmdChange.CreateParameter()
-                    prmTitle.ParameterName = "@intTitle"
-                    prmTitle.Value = intTitle
-                    cmdChange.Parameters.Add(prmTitle)
+                    AddParameter(cmdChange, "@guid", Guid.NewGuid().ToString())
+                    AddParameter(cmdChange, "@intTitle", intTitle)
                     BelneBex.Database.ExecuteNonQuery(cmdChange)
                 End Using
             End If
             Using cmdDelete As DbCommand = conn.CreateCommand()
                 cmdDelete.CommandText = "DELETE FROM tblTitles WHERE intId = @intTitle"
-                prmTitle = cmdDelete.CreateParameter()
-                prmTitle.ParameterName = "@intTitle"
-                prmTitle.Value = intTitle
-                cmdDelete.Parameters.Add(prmTitle)
+                AddParameter(cmdDelete, "@intTitle", intTitle)
                 BelneBex.Database.ExecuteNonQuery(cmdDelete)
             End Using
         End Sub

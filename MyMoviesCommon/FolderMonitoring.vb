@@ -86,9 +86,7 @@ Namespace MyMoviesCommon
                     WriteLog("FolderMonitoring.Scan - Scanning " & MonitoredFolders.Count & " folders.", 255, "log.txt")
                     Dim lstRoots As List(Of String) = MonitoredFolders.Cast(Of String)().Where(Function(x) Directory.Exists(x)).ToList()
                     Dim lstKnown As New HashSet(Of String)(lstIgnored.Select(AddressOf FolderKey))
-                    Dim objConn As DbConnection = DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection()
-                    objConn.ConnectionString = GetConnectionString(30, Nothing)
-                    BelneBex.Database.OpenConn(objConn)
+                    Dim objConn As DbConnection = OpenDatabase(30)
                     Try
                         Dim lstGone As New List(Of KeyValuePair(Of Integer, String))
                         Dim objCommand As DbCommand = objConn.CreateCommand()

@@ -144,16 +144,11 @@ Namespace BelneBex.MediaCenterShared
         ''' </summary>
         Public Function LoadDiscs(ByVal intTitle As Integer) As List(Of PlayOption)
             Dim lstOptions As New List(Of PlayOption)
-            Dim conn As DbConnection = DbProviderFactories.GetFactory(Common.GetDatabaseProviderName()).CreateConnection()
-            conn.ConnectionString = Common.GetConnectionString(5, Nothing)
-            Database.OpenConn(conn)
+            Dim conn As DbConnection = Common.OpenDatabase(5)
             Try
                 Dim cmd As DbCommand = conn.CreateCommand()
                 cmd.CommandText = "SELECT intId, intLocation, nvcLocation, bitHideSideA, bitDoubleSided, intLocationSideB, nvcLocationSideB, bitHideSideB, nvcSlot, nvcDiscIdSideA, nvcDiscIdSideB FROM tblDiscs WHERE intTitle = @intTitle ORDER BY intId"
-                Dim prmTitle As DbParameter = cmd.CreateParameter()
-                prmTitle.ParameterName = "@intTitle"
-                prmTitle.Value = intTitle
-                cmd.Parameters.Add(prmTitle)
+                Common.AddParameter(cmd, "@intTitle", intTitle)
                 Using rdrDiscs As DbDataReader = Database.ExecuteReader(cmd)
                     Dim intDisc As Integer = 0
                     Do While rdrDiscs.Read()

@@ -56,12 +56,7 @@ Public Class AddInFixture
         Database.OpenConn(conn)
         Using cmd As DbCommand = conn.CreateCommand()
             cmd.CommandText = strSql
-            For intParameter As Integer = 0 To aryParameters.Length - 1 Step 2
-                Dim objParameter As DbParameter = cmd.CreateParameter()
-                objParameter.ParameterName = CStr(aryParameters(intParameter))
-                objParameter.Value = aryParameters(intParameter + 1)
-                cmd.Parameters.Add(objParameter)
-            Next
+            AddParameters(cmd, aryParameters)
             Dim lstRows As New List(Of String)
             Using rdrRows As DbDataReader = Database.ExecuteReader(cmd)
                 Do While rdrRows.Read()
@@ -72,6 +67,16 @@ Public Class AddInFixture
             Return String.Join(vbLf, lstRows)
         End Using
     End Function
+
+    ''' <summary>Adds the parameters given as name, value, name, value, ...</summary>
+    Public Shared Sub AddParameters(ByVal cmd As DbCommand, ByVal aryParameters() As Object)
+        For intParameter As Integer = 0 To aryParameters.Length - 1 Step 2
+            Dim objParameter As DbParameter = cmd.CreateParameter()
+            objParameter.ParameterName = CStr(aryParameters(intParameter))
+            objParameter.Value = aryParameters(intParameter + 1)
+            cmd.Parameters.Add(objParameter)
+        Next
+    End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Execute("DELETE FROM tblFilters WHERE intId > 800; DELETE FROM tblTitles WHERE intId > 800; DELETE FROM tblPersons WHERE intId > 800; " &

@@ -57,12 +57,7 @@ Public Class DatabaseTests
         Dim cmd As DbCommand = conn.CreateCommand()
         cmd.Transaction = trnTest
         cmd.CommandText = strSql
-        For intParameter As Integer = 0 To aryParameters.Length - 1 Step 2
-            Dim objParameter As DbParameter = cmd.CreateParameter()
-            objParameter.ParameterName = CStr(aryParameters(intParameter))
-            objParameter.Value = aryParameters(intParameter + 1)
-            cmd.Parameters.Add(objParameter)
-        Next
+        AddInFixture.AddParameters(cmd, aryParameters)
         Return cmd
     End Function
 
