@@ -19,6 +19,7 @@ Public Class TrayTests
     Implements IDisposable
 
     Private Shared ReadOnly typForm As Type = GetType(DefaultForm)
+    Private Shared ReadOnly strUpdateBalloon As String = String.Format(Text(23518), vbCrLf, "My Movies 3.26", "My Movies 3.3")
     Private ReadOnly strFolder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
     Private ReadOnly strLastIds As String = BackgroundServiceTests.LastIds()
 
@@ -42,6 +43,8 @@ Public Class TrayTests
                                  End Sub)
             thrForm.Start()
             Assert.True(evtShown.WaitOne(30000), "The tray was not shown.")
+            ' The start's update check ends with the balloon of the newer release that the web service stand-in offers.
+            WaitForWindow("BalloonWindow", strUpdateBalloon)
         End Sub
 
         ''' <summary>A field or property of the form.</summary>
@@ -56,11 +59,13 @@ Public Class TrayTests
             End Set
         End Property
 
-        ''' <summary>Clicks a menu item on the form's thread; Wait:=False when the click opens a dialog.</summary>
-        Public Sub Click(ByVal strItem As String, Optional ByVal bolWait As Boolean = True)
+        ''' <summary>Clicks a menu item on the form's thread; Wait:=False when the click opens a dialog, and the result tells when the click has ended.</summary>
+        Public Function Click(ByVal strItem As String, Optional ByVal bolWait As Boolean = True) As IAsyncResult
             Dim tsmItem As ToolStripMenuItem = CType(Member(strItem), ToolStripMenuItem)
-            If bolWait Then Form.Invoke(Sub() tsmItem.PerformClick()) Else Form.BeginInvoke(Sub() tsmItem.PerformClick())
-        End Sub
+            Dim iarClick As IAsyncResult = Form.BeginInvoke(Sub() tsmItem.PerformClick())
+            If bolWait Then Form.EndInvoke(iarClick)
+            Return iarClick
+        End Function
 
         ''' <summary>One pass of the library timer, as its Elapsed event runs it.</summary>
         Public Sub CheckLibrary()
@@ -76,7 +81,7 @@ Public Class TrayTests
         Public Sub Dispose() Implements IDisposable.Dispose
             LibraryTimer.Enabled = False
             Form.Invoke(Sub() Form.Close())
-            thrForm.Join(30000)
+            Assert.True(thrForm.Join(30000), "The tray's form did not close.")
         End Sub
     End Class
 
@@ -124,10 +129,11 @@ Public Class TrayTests
                     objTray.Click(kvpItem.Key)
                     Assert.Equal("1", Common.GetUserConfiguration(kvpItem.Value, "Tray"))
                 Next
-                objTray.Click("tsmClose", False)
+                Dim iarClose As IAsyncResult = objTray.Click("tsmClose", False)
                 Dim frmQuestion As Form = WaitForWindow("MessageBoxForm", "")
                 frmQuestion.Invoke(Sub() frmQuestion.Controls.OfType(Of Button)().First(Function(btn) btn.Text.Replace("&", "") = "No").PerformClick())
-                Assert.True(SpinWait.SpinUntil(Function() Not frmQuestion.Visible, 10000))
+                ' The click ends with the question closed (the form is closed only after that, so that its question's loop does not take the end of the form's own).
+                Assert.True(iarClose.AsyncWaitHandle.WaitOne(10000))
                 Assert.True(CType(objTray.Member("NotifyIcon"), NotifyIcon).Visible)
             End Using
         Finally
@@ -140,7 +146,7 @@ Public Class TrayTests
     <Fact>
     Public Sub ANewerReleaseIsShownInABalloonWhoseClickOpensItsPage()
         Using objTray As New Tray()
-            WaitForWindow("BalloonWindow", String.Format(Text(23518), vbCrLf, "My Movies 3.26", "My Movies 3.3"))
+            WaitForWindow("BalloonWindow", strUpdateBalloon)
             Assert.Equal("http://127.0.0.1:8481/releases/3.3", objTray.Member("strUpdateUrl"))
         End Using
     End Sub

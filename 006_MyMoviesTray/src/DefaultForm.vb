@@ -415,7 +415,7 @@ Partial Public Class DefaultForm
                 ' Kept for OpenDownloadPage. BalloonTipClosed clears it, so clicking a later,
                 ' unrelated balloon opens nothing.
                 strUpdateUrl = GetNodeAttribute(xmlRelease, "url", "")
-                NotifyIcon.ShowBalloonTip(5000, LocalizationString(23517), String.Format(LocalizationString(23518), vbCrLf, "My Movies " & strVersion, GetNodeAttribute(xmlRelease, "name", "")), ToolTipIcon.Warning)
+                ShowBalloonTip(5000, LocalizationString(23517), String.Format(LocalizationString(23518), vbCrLf, "My Movies " & strVersion, GetNodeAttribute(xmlRelease, "name", "")), ToolTipIcon.Warning)
                 AddHandler NotifyIcon.BalloonTipClicked, AddressOf OpenDownloadPage
             End If
         End If
@@ -537,14 +537,14 @@ Partial Public Class DefaultForm
                                 If intMonitoringAdded > 0 Or intMonitoringDeleted > 0 Then
                                     If DateDiff(DateInterval.Second, datMonitoringLastChange, Now) >= 30 Then
                                         If intMonitoringAdded > 0 And intMonitoringDeleted > 0 Then
-                                            NotifyIcon.ShowBalloonTip(3000, LocalizationString(23334), String.Format(LocalizationString(23333), intMonitoringAdded, intMonitoringDeleted), ToolTipIcon.Info)
+                                            ShowBalloonTip(3000, LocalizationString(23334), String.Format(LocalizationString(23333), intMonitoringAdded, intMonitoringDeleted), ToolTipIcon.Info)
                                             intMonitoringAdded = 0
                                             intMonitoringDeleted = 0
                                         ElseIf intMonitoringAdded > 0 Then
-                                            NotifyIcon.ShowBalloonTip(3000, LocalizationString(23330), String.Format(LocalizationString(23331), intMonitoringAdded), ToolTipIcon.Info)
+                                            ShowBalloonTip(3000, LocalizationString(23330), String.Format(LocalizationString(23331), intMonitoringAdded), ToolTipIcon.Info)
                                             intMonitoringAdded = 0
                                         ElseIf intMonitoringDeleted > 0 Then
-                                            NotifyIcon.ShowBalloonTip(3000, LocalizationString(23329), String.Format(LocalizationString(23332), intMonitoringDeleted), ToolTipIcon.Info)
+                                            ShowBalloonTip(3000, LocalizationString(23329), String.Format(LocalizationString(23332), intMonitoringDeleted), ToolTipIcon.Info)
                                             intMonitoringDeleted = 0
                                         End If
 
@@ -600,9 +600,18 @@ Partial Public Class DefaultForm
     Private Function MonitorSendMessage(ByVal strTitle As String, ByVal strMessage As String, ByVal intType As Integer) As Boolean
         'Display messages from monitoring
         If intType = 1 Then
-            NotifyIcon.ShowBalloonTip(3000, strTitle, strMessage, ToolTipIcon.Warning)
+            ShowBalloonTip(3000, strTitle, strMessage, ToolTipIcon.Warning)
         End If
     End Function
+
+    ''' <summary>
+    ''' Shows a balloon of the tray icon from the form's thread, whose message loop paints it and closes it after its
+    ''' time: Mono shows a balloon as a window of the thread that asks for it, and the update check, the library timer,
+    ''' folder monitoring and the disc notifications ask from threads of their own.
+    ''' </summary>
+    Private Sub ShowBalloonTip(ByVal intTimeout As Integer, ByVal strTitle As String, ByVal strText As String, ByVal enuIcon As ToolTipIcon)
+        BeginInvoke(New MethodInvoker(Sub() NotifyIcon.ShowBalloonTip(intTimeout, strTitle, strText, enuIcon)))
+    End Sub
 
     ''' <summary>
     ''' Called by FolderMonitoring for each added title. It only counts and stamps the time; the
@@ -1075,7 +1084,7 @@ Partial Public Class DefaultForm
 
                 If strTitle Is Nothing Then
                     'Title not found
-                    NotifyIcon.ShowBalloonTip(5000, LocalizationString(22970), String.Format(LocalizationString(22856), strDrive), ToolTipIcon.Warning)
+                    ShowBalloonTip(5000, LocalizationString(22970), String.Format(LocalizationString(22856), strDrive), ToolTipIcon.Warning)
                 Else
                     'Title found
                     Dim intWait As Integer = 0
