@@ -30,9 +30,12 @@ regkey() { # KEY then NAME TYPE VALUE triples
       while [ $# -gt 0 ]; do echo "<value name=\"$1\" type=\"$2\">$3</value>"; shift 3; done
       echo "</values>"; } > "$key/values.xml"
 }
-# A sample changer "Living Room" for each changer handler, with the stand-ins' addresses.
-for changer in "BelneBex:Sony BDP-CX7000ES" "My Movies:Sony DVP-CX777ES"; do
-    regkey "software/${changer%%:*}/DVD Changers/Living Room" Type string "${changer#*:}" COM int 1 IP string 127.0.0.1 \
+# A sample changer for each changer handler, each with its own name, with the stand-ins' addresses
+# (the changers of an earlier setup are taken out).
+rm -rf "$registry/software/belnebex/dvd changers" "$registry/software/my movies/dvd changers"
+for changer in "BelneBex:Sony BDP-CX7000ES:Living Room" "My Movies:Sony DVP-CX777ES:Bedroom"; do
+    IFS=: read -r product type name <<< "$changer"
+    regkey "software/$product/DVD Changers/$name" Type string "$type" COM int 1 IP string 127.0.0.1 \
         Switcher string "Denon AVR-4310 TCP/IP" SwitcherIP string 127.0.0.1 SwitcherCOM int 23 ChangerInput string DVD PCInput string HDP
 done
 # What the add-ins read of Windows and Media Center when they start (Windows 7, Media Center on a PC screen).

@@ -184,11 +184,11 @@ Namespace BelneBex.MediaCenterShared
             Dim objEnvironment As MediaCenterEnvironment = AddInHost.Current.MediaCenterEnvironment
             Select Case PlayRequestItem.LocationType
                 Case 0, 1, 2, 6
-                    PlayControl.PlayMedia(PlayRequestItem.Location, 0, True, False)
+                    If PlayControl.PlayMedia(PlayRequestItem.Location, 0, True, False) Then RecordWatched(intTitle)
                 Case 3
                     objEnvironment.Dialog(String.Format(Common.LocalizationString(50389, "", False), strTitle, intCollectionNumber, PlayRequestItem.Location), strTitle, DialogButtons.Ok, 0, True)
                 Case 4
-                    PlayFromChanger(PlayRequestItem.Location, PlayRequestItem.Slot, strTitle)
+                    If PlayFromChanger(PlayRequestItem.Location, PlayRequestItem.Slot, strTitle) Then RecordWatched(intTitle)
                 Case Else
                     objEnvironment.Dialog(String.Format(Common.LocalizationString(50390, "", False), strTitle, intCollectionNumber), strTitle, DialogButtons.Ok, 0, True)
             End Select
@@ -196,14 +196,14 @@ Namespace BelneBex.MediaCenterShared
 
         ''' <summary>
         ''' Loads the slot's disc with the handler whose HandlerName equals the changer's registry Type;
-        ''' the changer plays it. A handler's error is shown with its LastError.
+        ''' the changer plays it. A handler's error is shown with its LastError. Whether it plays.
         ''' </summary>
-        Private Sub PlayFromChanger(ByVal strChanger As String, ByVal strSlot As String, ByVal strTitle As String)
+        Private Function PlayFromChanger(ByVal strChanger As String, ByVal strSlot As String, ByVal strTitle As String)
             Dim objEnvironment As MediaCenterEnvironment = AddInHost.Current.MediaCenterEnvironment
             Dim objHandler As Changer = FindChangerHandler(strChanger)
             If objHandler Is Nothing Then
                 objEnvironment.Dialog(String.Format(Common.LocalizationString(50391, "", False), strChanger), strTitle, DialogButtons.Ok, 0, True)
-                Return
+                Return False
             End If
             If PlayControl.ShowCursor IsNot Nothing Then PlayControl.ShowCursor()
             If objPlayingChanger IsNot Nothing Then objPlayingChanger.Close()
@@ -215,6 +215,28 @@ Namespace BelneBex.MediaCenterShared
             ElseIf PlayControl.MarkWatched IsNot Nothing Then
                 PlayControl.MarkWatched()
             End If
+            Return bolLoaded
+        End Function
+
+        ''' <summary>
+        ''' Records a played title as watched, as Mark Watched does: its personal row, and the change of its watched
+        ''' state for the online collection (tblCollectionChanges type 2) when the title is known there.
+        ''' </summary>
+        Private Shared Sub RecordWatched(ByVal intTitle As Integer)
+            Dim conn As DbConnection = Common.OpenDatabase(5)
+            Try
+                Dim cmd As DbCommand = conn.CreateCommand()
+                cmd.CommandText = "UPDATE tblTitlePersonal SET bitWatched = 1 WHERE intTitle = @intTitle"
+                Common.AddParameter(cmd, "@intTitle", intTitle)
+                Database.ExecuteNonQuery(cmd)
+                cmd = conn.CreateCommand()
+                cmd.CommandText = "INSERT INTO tblCollectionChanges (guid, guidTitle, intType) SELECT @guid, nvcWebServiceId, 2 FROM tblTitles WHERE intId = @intTitle AND nvcWebServiceId <> ''"
+                Common.AddParameter(cmd, "@guid", Guid.NewGuid().ToString())
+                Common.AddParameter(cmd, "@intTitle", intTitle)
+                Database.ExecuteNonQuery(cmd)
+            Finally
+                Database.CloseConn(conn)
+            End Try
         End Sub
 
         ''' <summary>The changer handlers in the install folder, and the one that handles the changer's Type.</summary>

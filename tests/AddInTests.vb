@@ -30,7 +30,7 @@ Public Class AddInFixture
         Execute("INSERT INTO tblTitlePersonal (intTitle, intCollectionNumber, bitWatched, datAdded) VALUES (801, 1, 1, '2020-01-01'), (802, 2, 0, '2021-01-01'), " &
                 "(803, 3, 0, '2022-01-01'), (804, 4, 0, '2026-12-01'), (805, 5, 0, '2019-01-01'), (806, 6, 0, '2019-01-02')")
         Execute("INSERT INTO tblTitleSeries (intTitle, intTitleSerie) VALUES (805, 801), (805, 806)")
-        Execute("INSERT INTO tblDiscs (intTitle, intLocation, nvcLocation, nvcSlot) VALUES (801, 3, 'Shelf A', NULL), (801, 4, 'Living Room', '2'), (802, 1, @nvcLocation, NULL), (804, 4, 'Living Room', '401')",
+        Execute("INSERT INTO tblDiscs (intTitle, intLocation, nvcLocation, nvcSlot) VALUES (801, 3, 'Shelf A', NULL), (801, 4, 'Living Room', '2'), (802, 1, @nvcLocation, NULL), (804, 4, 'Living Room', '401'), (806, 4, 'Bedroom', '250')",
                 "@nvcLocation", Path.Combine(Folder, "Heat"))
         Execute("INSERT INTO tblGenres (intId, nvcName) VALUES (801, 'Action'), (802, 'Animation'), (803, 'Crime')")
         Execute("INSERT INTO tblTitleGenre (intTitle, intGenre) VALUES (801, 801), (802, 801), (802, 803), (803, 802), (804, 801), (806, 801)")
@@ -343,23 +343,35 @@ Public Class AddInTests
         SyncLock objDevices.Receiver.Inputs
             objDevices.Receiver.Inputs.Clear()
         End SyncLock
-        Dim strOutput As String = RunHost("Movies", "MovieCollection.Items[1].Invoke()", "MovieObject.Play()", "Application.GoBack()",
-                                          "MovieCollection.Items[3].Invoke()", "MovieCollection.Items[2].Invoke()", "MovieObject.Play()", "MovieObject.ShowPlayMenu", "MovieObject.PlayOptions.UniqueItems",
-                                          "MovieObject.PlayOptions.UniqueItems[0].Command.Invoke()", "Ok", "MovieObject.PlayOptions.UniqueItems[1].Command.Invoke()")
-        Assert.Contains("[PlayMedia] Dvd DVD://" & Path.Combine(objData.Folder, "Heat", "VIDEO_TS"), strOutput)
-        Assert.Contains(vbLf & "True" & vbLf, strOutput)
-        Assert.Equal({String.Format(Text(50387), 1), String.Format(Text(50387), 2)}, Lists(strOutput)(0))
-        Assert.Contains(DialogLine("The Matrix", String.Format(Text(50389), "The Matrix", 1, "Shelf A")), strOutput)
-        ' The second disc lies in the changer: its handler loads the slot, and the receiver switches to the changer.
-        SyncLock objDevices.Receiver.Inputs
-            Assert.Equal({"DVD"}, objDevices.Receiver.Inputs)
-        End SyncLock
-        ' A slot the changer lacks: its handler's error; no disc at all: the no-disc dialog.
-        Dim strNoDisc As String = RunHost("Movies", "MovieCollection.Items[2].Invoke()", "MovieObject.Play()", "Ok", "Application.GoBack()",
-                                          "MovieCollection.Items[0].Invoke()", "MovieObject.Play()", "Ok")
-        Assert.Contains("[Dialog] John Wick: Disc change failed", strNoDisc)
-        Assert.Contains(DialogLine(Text(50065), Text(50066)), strNoDisc)
-        Assert.DoesNotContain("[PlayMedia]", strNoDisc)
+        AddInFixture.Execute("UPDATE tblTitlePersonal SET bitWatched = 0 WHERE intTitle = 801")
+        Try
+            Dim strOutput As String = RunHost("Movies", "MovieCollection.Items[1].Invoke()", "MovieObject.Play()", "Application.GoBack()",
+                                              "MovieCollection.Items[3].Invoke()", "MovieCollection.Items[2].Invoke()", "MovieObject.Play()", "MovieObject.ShowPlayMenu", "MovieObject.PlayOptions.UniqueItems",
+                                              "MovieObject.PlayOptions.UniqueItems[0].Command.Invoke()", "Ok", "MovieObject.PlayOptions.UniqueItems[1].Command.Invoke()",
+                                              "Application.GoBack()", "MovieCollection.Items[0].Invoke()", "MovieObject.Play()")
+            Assert.Contains("[PlayMedia] Dvd DVD://" & Path.Combine(objData.Folder, "Heat", "VIDEO_TS"), strOutput)
+            Assert.Contains(vbLf & "True" & vbLf, strOutput)
+            Assert.Equal({String.Format(Text(50387), 1), String.Format(Text(50387), 2)}, Lists(strOutput)(0))
+            Assert.Contains(DialogLine("The Matrix", String.Format(Text(50389), "The Matrix", 1, "Shelf A")), strOutput)
+            ' The Matrix's second disc lies in the changer of 001, The Matrix Reloaded's in that of 002: each handler
+            ' loads the slot, and the receiver switches to the changer.
+            Assert.DoesNotContain("Disc change failed", strOutput)
+            Assert.Equal(2, objDevices.Changer.CurrentSlot)
+            SyncLock objDevices.Receiver.Inputs
+                Assert.Equal({"DVD", "DVD"}, objDevices.Receiver.Inputs)
+            End SyncLock
+            ' The titles played, from a folder and from each changer, are watched.
+            Assert.Equal("801" & vbLf & "802" & vbLf & "806", AddInFixture.Query("SELECT intTitle FROM tblTitlePersonal WHERE bitWatched = 1 AND intTitle > 800 ORDER BY intTitle"))
+            ' A slot the changer lacks: its handler's error; no disc at all: the no-disc dialog. Neither title is watched.
+            Dim strNoDisc As String = RunHost("Movies", "MovieCollection.Items[2].Invoke()", "MovieObject.Play()", "Ok", "Application.GoBack()",
+                                              "MovieCollection.Items[0].Invoke()", "MovieObject.Play()", "Ok", "Application.GoToMovies(""NotWatched"", 0, ""Title"")", "MovieCollection.Items")
+            Assert.Contains("[Dialog] John Wick: Disc change failed", strNoDisc)
+            Assert.Contains(DialogLine(Text(50065), Text(50066)), strNoDisc)
+            Assert.DoesNotContain("[PlayMedia]", strNoDisc)
+            Assert.Equal({"Finding Nemo", "John Wick", "The Matrix Trilogy"}, Lists(strNoDisc).Last())
+        Finally
+            AddInFixture.Execute("UPDATE tblTitlePersonal SET bitWatched = 0 WHERE intTitle IN (802, 806); UPDATE tblTitlePersonal SET bitWatched = 1 WHERE intTitle = 801")
+        End Try
     End Sub
 
     <Fact>

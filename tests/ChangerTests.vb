@@ -77,7 +77,7 @@ Public Class ChangerTests
     <Fact>
     Public Sub DVPLoadDiscLoadsTheSlotAndSwitchesTheReceiver()
         Dim objHandler As Changer = New BelneBex.DVPCX777ES()
-        Assert.Equal(0, objHandler.Initialize("Living Room"))
+        Assert.Equal(0, objHandler.Initialize("Bedroom"))
         objDevices.Receiver.Inputs.Clear()
         Assert.Equal(0, objHandler.LoadDisc("250"))
         Assert.True(objDevices.WaitForInput("DVD"))
@@ -92,7 +92,7 @@ Public Class ChangerTests
         objHandler.Initialize("Wrong Type")
         Assert.Equal(-3, objHandler.LoadDisc("1"))
         Assert.Equal("Incorrect changer type.", objHandler.LastError)
-        objHandler.Initialize("Living Room")
+        objHandler.Initialize("Bedroom")
         Assert.Equal(-7, objHandler.LoadDisc("401"))
         Assert.Equal("Disc change failed.", objHandler.LastError)
     End Sub

@@ -1,7 +1,9 @@
 ' Stand-in for a Sony BDP-CX7000ES disc changer (not the real device): listens on 127.0.0.1:6001 and
 ' answers the binary packets of its control protocol from a small state (power, status, current slot,
 ' broadcast mode, occupied slots, an AACS disc id per slot). Set commands are answered with the byte
-' &HFD (acknowledged) or &HFE (not executed: powered off or no disc in the slot).
+' &HFD (acknowledged) or &HFE (not executed: powered off or no disc in the slot); a direct disc set that
+' is acknowledged is followed, once the disc is loaded, by a packet of the status it came to: its length
+' (parameters + 2), the parameters and the checksum.
 ' StopPlayback and AnnounceDiscId play what the device does by itself: they broadcast a status or a
 ' disc id announcement when the broadcast mode is on.
 Imports System.Net
@@ -114,6 +116,9 @@ Public Class SonyChanger
                     CurrentSlot = intSlot
                     Status = DeviceStatus.Play
                     Send({&HFD})
+                    Threading.Thread.Sleep(500)
+                    Dim bytStatus() As Byte = StatusPacket()
+                    Send({bytStatus(1)}.Concat(bytStatus.Skip(4)).ToArray())
                 End If
             Case &H82 ' status
                 Send(StatusPacket())
