@@ -191,9 +191,11 @@ Public Class BackgroundServiceTests
     Public Sub AnInsertedDiscIsPlayedByTheAddInOrMarkedForCopyingAsTheUserAnswers()
         Dim strDrive As String = Path.Combine(strFolder, "Drive")
         Directory.CreateDirectory(Path.Combine(strDrive, "VIDEO_TS"))
-        File.WriteAllText(Path.Combine(strDrive, "VIDEO_TS", "VIDEO_TS.IFO"), "DVD")
+        File.WriteAllText(Path.Combine(strDrive, "VIDEO_TS", "VIDEO_TS.IFO"), "THE MATRIX")
+        Dim strCache As String = Path.Combine(System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData), "My Movies", "DvdInfoCache", Common.GetDiscId(strDrive & "\", Nothing))
         Try
-            ' The disc copier prompts for the drive: play, copy or cancel.
+            ' The disc copier prompts for the drive: play, copy or cancel. The web service knows the disc by its online
+            ' id: its title is kept in the disc cache and named in the prompt.
             Common.SetMachineConfiguration("Enabled", 1, "DiscCopier")
             Common.SetMachineConfiguration("DriveLetter0", strDrive & "\", "DriveConfiguration")
             Common.SetMachineConfiguration("OperationMode0", "Prompt", "DriveConfiguration")
@@ -201,7 +203,8 @@ Public Class BackgroundServiceTests
                 Dim lstLaunched As New List(Of String)
                 objService.Environment.EntryPointLauncher = Sub(gidApplication, gidEntryPoint, aryParameters) lstLaunched.Add(gidApplication.ToString("B") & " " & gidEntryPoint.ToString("B") & " " & String.Join(" ", aryParameters))
                 objService.Call("DiscInserted", strDrive)
-                Assert.Contains(String.Format(Text(52578), "Drive", strDrive & "\"), objService.Output)
+                Assert.Contains(String.Format(Text(52578), "The Matrix", strDrive & "\"), objService.Output)
+                Assert.Contains("<WebServiceID>1001</WebServiceID>", File.ReadAllText(Path.Combine(strCache, "mymovies.xml")))
                 ' The add-in's (008) Play Disc entry point.
                 Assert.Equal({"{8cab995a-5eef-4ea3-8b77-5c2e1c537c71} {b7602e3a-4bb8-4b77-b025-64a76fa47d33} PDID/"}, lstLaunched)
             End Using
@@ -210,7 +213,7 @@ Public Class BackgroundServiceTests
             Common.SetUserConfiguration("PromptForPlayOrCopy", 1, "MCML Interface")
             Using objService As New Service(Text(52581))
                 objService.Call("DiscInserted", strDrive)
-                Assert.Contains(String.Format(Text(52836), "Drive", strDrive & "\"), objService.Output)
+                Assert.Contains(String.Format(Text(52836), "The Matrix", strDrive & "\"), objService.Output)
             End Using
             Assert.Equal("1", Common.GetMachineConfiguration("RequestCopy" & strDrive & "\", "DiscCopier"))
         Finally
@@ -219,6 +222,7 @@ Public Class BackgroundServiceTests
             Next
             Common.SetMachineConfiguration("RequestCopy" & strDrive & "\", Nothing, "DiscCopier")
             Common.SetUserConfiguration("PromptForPlayOrCopy", Nothing, "MCML Interface")
+            If Directory.Exists(strCache) Then Directory.Delete(strCache, True)
         End Try
     End Sub
 

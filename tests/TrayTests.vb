@@ -146,8 +146,10 @@ Public Class TrayTests
     <Fact>
     Public Sub ANewerReleaseIsShownInABalloonWhoseClickOpensItsPage()
         Using objTray As New Tray()
-            WaitForWindow("BalloonWindow", strUpdateBalloon)
+            Dim frmBalloon As Form = WaitForWindow("BalloonWindow", strUpdateBalloon)
             Assert.Equal("http://127.0.0.1:8481/releases/3.3", objTray.Member("strUpdateUrl"))
+            ' Shown by the form's thread, the balloon closes after its time (Mono shows a balloon ten seconds at least).
+            Assert.True(SpinWait.SpinUntil(Function() frmBalloon.IsDisposed OrElse Not frmBalloon.Visible, 30000))
         End Using
     End Sub
 

@@ -188,7 +188,7 @@ Partial Public Class BelneBex_BackgroundService
                                 ' Runs only when belnebex.xml is missing. A failure is logged and
                                 ' not rethrown, so the File.Exists check that follows decides
                                 ' whether metadata is used.
-                                Common.SaveDiscToCache(strDiscId, strOnlineId, strDrive, strDiscType, Nothing)
+                                Common.SaveDiscToCache(strDiscId, strDrive, strOnlineId, strDiscType, Nothing)
 
                                 ' Write to the log file
                                 Common.WriteLog("AddIn.DiscInserted - Disc saved to cache", 255, "log.txt", True)

@@ -137,7 +137,7 @@ Public Class WebServiceServer
         End SyncLock
         Select Case strMethod
             Case "SearchDiscV2"
-                Return Titles(Function(x) x.@discid = dicArguments("DiscId").ToUpperInvariant(), dicArguments)
+                Return Titles(Function(x) x.@discid = dicArguments("DiscId").ToUpperInvariant() OrElse (dicArguments("OnlineId") <> "" AndAlso x.@onlineid = dicArguments("OnlineId")), dicArguments)
             Case "SearchBarcodeV4"
                 Return Titles(Function(x) x.@barcode = dicArguments("Barcode"), dicArguments)
             Case "SearchTitleV4"
