@@ -198,7 +198,7 @@ Namespace BelneBex.MediaCenterShared
         ''' Loads the slot's disc with the handler whose HandlerName equals the changer's registry Type;
         ''' the changer plays it. A handler's error is shown with its LastError. Whether it plays.
         ''' </summary>
-        Private Function PlayFromChanger(ByVal strChanger As String, ByVal strSlot As String, ByVal strTitle As String)
+        Private Function PlayFromChanger(ByVal strChanger As String, ByVal strSlot As String, ByVal strTitle As String) As Boolean
             Dim objEnvironment As MediaCenterEnvironment = AddInHost.Current.MediaCenterEnvironment
             Dim objHandler As Changer = FindChangerHandler(strChanger)
             If objHandler Is Nothing Then
