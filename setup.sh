@@ -5,15 +5,15 @@ set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 mkdir -p install
-for project in MyMoviesCommon 001_BelneBex/src 002_BelneBex/src 003_DenonAVR4310/src 004_BelneBex/src 005_BelneBex/src 006_MyMoviesTray/src 007_imdb/src 008_BelneBex/src stubs/SqlServer stubs/MediaCenter/Host stubs/MediaCenter/RegisterMCEApp; do
+for project in MyMoviesCommon 001_BelneBex/src 002_BelneBex/src 003_DenonAVR4310/src 004_BelneBex/src 005_BelneBex/src 006_MyMoviesTray/src 007_imdb/src 008_BelneBex/src stubs/SqlServer stubs/MediaCenter/Host stubs/MediaCenter/RegisterMCEApp stubs/CollectionManagement; do
     cp -r "$project"/bin/Debug/net48/. install/
 done
 # The Media Center registration files of the add-ins
 cp 005_BelneBex/src/MyMoviesBackgroundService.xml 008_BelneBex/src/MyMovies.xml 008_BelneBex/src/MyMoviesCopyDiscHD.xml install/
-# The Media Center registration tool stand-in where 004 starts it, "<System folder>\..\eHome": the
-# System folder is "" under Mono, so that is /eHome.
+# The Media Center registration tool and shell stand-ins where 004 and 006 start them, "<System folder>\..\eHome":
+# the System folder is "" under Mono, so that is /eHome.
 mkdir -p /eHome
-cp install/RegisterMCEApp.exe /eHome/
+cp install/RegisterMCEApp.exe stubs/MediaCenter/Shell/bin/Debug/net48/ehshell.exe /eHome/
 data=/usr/share
 for product in "My Movies" BelneBex; do
     mkdir -p "$data/$product/FileStorage/User Customization/Input Switchers"

@@ -119,9 +119,9 @@ Public Class TrayTests
         Try
             Using objTray As New Tray()
                 Assert.Equal(Text(22925), CType(objTray.Member("tsmClose"), ToolStripMenuItem).Text)
-                ' Neither Media Center nor the collection-management program is here, so their items are hidden.
+                ' Media Center's item is offered for its product type only (not set here); the collection-management program is installed.
                 Assert.False(CType(objTray.Member("tsmMyMovies"), ToolStripMenuItem).Available)
-                Assert.False(CType(objTray.Member("tsmCollectionManagement"), ToolStripMenuItem).Available)
+                Assert.True(CType(objTray.Member("tsmCollectionManagement"), ToolStripMenuItem).Available)
                 For Each kvpItem As KeyValuePair(Of String, String) In {New KeyValuePair(Of String, String)("tsmDisplayDiscInsertNotifications", "DisplayDiscInsertNotifications"),
                                                                        New KeyValuePair(Of String, String)("tsmCheckForProgramUpdates", "CheckProgramUpdates")}
                     objTray.Click(kvpItem.Key)
@@ -139,6 +139,44 @@ Public Class TrayTests
         Finally
             For Each strSetting As String In {"DisplayDiscInsertNotifications", "CheckProgramUpdates"}
                 Common.SetUserConfiguration(strSetting, Nothing, "Tray")
+            Next
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MoviesInMediaCenterStartsMediaCentersShellAtItsMovieLibrary()
+        Common.SetMachineConfiguration("ProductType", "My Movies for Windows Media Center")
+        Try
+            Using objTray As New Tray()
+                objTray.Click("tsmMyMovies")
+                ' Mono hands the arguments on as a shell parses them, without the backslash between the two ids.
+                WaitForProcess("ehshell.exe /entrypoint:{07002340-f744-4df2-a829-969f40f7ab83}{c820956c-5258-4202-a5bf-466aff76b30b}")
+            End Using
+        Finally
+            Common.SetMachineConfiguration("ProductType", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CollectionManagementStartsTheCollectionManagementProgram()
+        Using objTray As New Tray()
+            objTray.Click("tsmCollectionManagement")
+            WaitForProcess(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "My Movies.exe"))
+        End Using
+    End Sub
+
+    ''' <summary>The processes whose command line (its arguments joined by spaces) holds a text.</summary>
+    Private Shared Function Processes(ByVal strCommandLine As String) As Process()
+        Return Process.GetProcesses().Where(Function(prc) File.Exists("/proc/" & prc.Id & "/cmdline") AndAlso File.ReadAllText("/proc/" & prc.Id & "/cmdline").Replace(vbNullChar, " ").Contains(strCommandLine)).ToArray()
+    End Function
+
+    ''' <summary>Waits up to 30 seconds for a process whose command line holds a text, then ends it.</summary>
+    Private Shared Sub WaitForProcess(ByVal strCommandLine As String)
+        Try
+            Assert.True(SpinWait.SpinUntil(Function() Processes(strCommandLine).Length = 1, 30000), "No process: " & strCommandLine)
+        Finally
+            For Each prcStarted As Process In Processes(strCommandLine)
+                prcStarted.Kill()
             Next
         End Try
     End Sub
@@ -287,7 +325,7 @@ Public Class TrayTests
 
     <Fact>
     Public Sub WhatTheBackgroundAddInCallsStartsTheTrayOnce()
-        Dim funTrays As Func(Of Process()) = Function() Process.GetProcesses().Where(Function(prc) File.Exists("/proc/" & prc.Id & "/cmdline") AndAlso File.ReadAllText("/proc/" & prc.Id & "/cmdline").Contains("My Movies Tray.exe")).ToArray()
+        Dim funTrays As Func(Of Process()) = Function() Processes("My Movies Tray.exe")
         Try
             Assert.True(Common.EnsureTrayApplication())
             Assert.True(SpinWait.SpinUntil(Function() funTrays().Length = 1, 30000))

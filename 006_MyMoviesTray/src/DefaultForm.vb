@@ -932,9 +932,9 @@ Partial Public Class DefaultForm
     Private Sub tsmMyMovies_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmMyMovies.Click
         ' ehshell.exe is looked for in the eHome folder beside the system directory, for example
         ' C:\Windows\eHome.
-        If File.Exists(Path.GetDirectoryName(Environment.SystemDirectory) & "\eHome\ehshell.exe") Then
+        If File.Exists(Environment.SystemDirectory & "\..\eHome\ehshell.exe") Then
             Dim psi As New ProcessStartInfo
-            psi.FileName = Path.GetDirectoryName(Environment.SystemDirectory) & "\eHome\ehshell.exe"
+            psi.FileName = Environment.SystemDirectory & "\..\eHome\ehshell.exe"
             psi.Arguments = "/entrypoint:{07002340-f744-4df2-a829-969f40f7ab83}\{c820956c-5258-4202-a5bf-466aff76b30b}"
             Process.Start(psi)
         Else
