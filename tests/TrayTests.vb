@@ -325,15 +325,14 @@ Public Class TrayTests
 
     <Fact>
     Public Sub WhatTheBackgroundAddInCallsStartsTheTrayOnce()
-        Dim funTrays As Func(Of Process()) = Function() Processes("My Movies Tray.exe")
         Try
             Assert.True(Common.EnsureTrayApplication())
-            Assert.True(SpinWait.SpinUntil(Function() funTrays().Length = 1, 30000))
+            Assert.True(SpinWait.SpinUntil(Function() Processes("My Movies Tray.exe").Length = 1, 30000))
             Assert.True(Common.EnsureTrayApplication())
             Thread.Sleep(1000)
-            Assert.Single(funTrays())
+            Assert.Single(Processes("My Movies Tray.exe"))
         Finally
-            For Each prcTray As Process In funTrays()
+            For Each prcTray As Process In Processes("My Movies Tray.exe")
                 prcTray.Kill()
             Next
         End Try
