@@ -167,7 +167,14 @@ Public Class TrayTests
 
     ''' <summary>The processes whose command line (its arguments joined by spaces) holds a text.</summary>
     Private Shared Function Processes(ByVal strCommandLine As String) As Process()
-        Return Process.GetProcesses().Where(Function(prc) File.Exists("/proc/" & prc.Id & "/cmdline") AndAlso File.ReadAllText("/proc/" & prc.Id & "/cmdline").Replace(vbNullChar, " ").Contains(strCommandLine)).ToArray()
+        Return Process.GetProcesses().Where(Function(prc)
+                                                Try
+                                                    Return File.ReadAllText("/proc/" & prc.Id & "/cmdline").Replace(vbNullChar, " ").Contains(strCommandLine)
+                                                Catch ex As IOException
+                                                    ' A process that ended meanwhile.
+                                                    Return False
+                                                End Try
+                                            End Function).ToArray()
     End Function
 
     ''' <summary>Waits up to 30 seconds for a process whose command line holds a text, then ends it.</summary>

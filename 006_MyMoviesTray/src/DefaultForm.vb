@@ -607,10 +607,14 @@ Partial Public Class DefaultForm
     ''' <summary>
     ''' Shows a balloon of the tray icon from the form's thread, whose message loop paints it and closes it after its
     ''' time: Mono shows a balloon as a window of the thread that asks for it, and the update check, the library timer,
-    ''' folder monitoring and the disc notifications ask from threads of their own.
+    ''' folder monitoring and the disc notifications ask from threads of their own. Once the form has closed there is no
+    ''' icon left to show it on, and the balloon is dropped.
     ''' </summary>
     Private Sub ShowBalloonTip(ByVal intTimeout As Integer, ByVal strTitle As String, ByVal strText As String, ByVal enuIcon As ToolTipIcon)
-        BeginInvoke(New MethodInvoker(Sub() NotifyIcon.ShowBalloonTip(intTimeout, strTitle, strText, enuIcon)))
+        Try
+            BeginInvoke(New MethodInvoker(Sub() NotifyIcon.ShowBalloonTip(intTimeout, strTitle, strText, enuIcon)))
+        Catch ex As InvalidOperationException
+        End Try
     End Sub
 
     ''' <summary>
@@ -1074,9 +1078,13 @@ Partial Public Class DefaultForm
             ' Any running process whose name contains "ehshell" counts as Media Center and
             ' suppresses the popup.
             For Each prcRunning As Process In System.Diagnostics.Process.GetProcesses
-                If prcRunning.ProcessName.IndexOf("ehshell") > -1 Then
-                    blnMyMoviesMediaCenterIsRunning = True
-                End If
+                Try
+                    If prcRunning.ProcessName.IndexOf("ehshell") > -1 Then
+                        blnMyMoviesMediaCenterIsRunning = True
+                    End If
+                Catch ex As InvalidOperationException
+                    ' A process that ended meanwhile (Mono reads its name only now).
+                End Try
             Next
 
             If Not blnMyMoviesMediaCenterIsRunning Then
