@@ -90,12 +90,22 @@ Public Class TrayTests
         Dim frmFound As Form = Nothing
         Assert.True(SpinWait.SpinUntil(Function()
                                            Try
-                                               frmFound = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(frm) frm.GetType().Name = strType AndAlso WindowText(frm).Contains(strText))
+                                               frmFound = OpenWindows().FirstOrDefault(Function(frm) frm.GetType().Name = strType AndAlso WindowText(frm).Contains(strText))
                                            Catch ex As InvalidOperationException
                                            End Try
                                            Return frmFound IsNot Nothing
                                        End Function, 30000), "No " & strType & " window with the text: " & strText)
         Return frmFound
+    End Function
+
+    ''' <summary>
+    ''' The open windows, read under the lock that Mono takes to add or remove one: a window that closes on another
+    ''' thread while the list is read without it can be read as Nothing.
+    ''' </summary>
+    Private Shared Function OpenWindows() As Form()
+        SyncLock Application.OpenForms
+            Return Application.OpenForms.Cast(Of Form)().ToArray()
+        End SyncLock
     End Function
 
     ''' <summary>A window's text, or a popup's title and message.</summary>
@@ -318,7 +328,7 @@ Public Class TrayTests
     ''' <summary>What the disc-insert message does: the drive in strDiscInserted, and DiscInserted on a thread of its own.</summary>
     Private Shared Sub InsertDisc(ByVal strDrive As String)
         typForm.GetField("strDiscInserted", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, strDrive)
-        Dim thrInserted As New Thread(Sub() typForm.GetMethod("DiscInserted", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Application.OpenForms.OfType(Of DefaultForm)().First(), Nothing))
+        Dim thrInserted As New Thread(Sub() typForm.GetMethod("DiscInserted", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(OpenWindows().OfType(Of DefaultForm)().First(), Nothing))
         thrInserted.Start()
     End Sub
 
