@@ -36,7 +36,11 @@ Module Program
             End If
         Loop
         objShell.Uninitialize()
-        Environment.Exit(0)
+        ' Ends at once, as Media Center's end ends the add-ins' threads: Mono's Environment.Exit can wait without end
+        ' on an add-in thread whose web request is under way.
+        EndProcess(0)
     End Sub
+
+    Private Declare Sub EndProcess Lib "libc" Alias "_exit" (ByVal intStatus As Integer)
 
 End Module
