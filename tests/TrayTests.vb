@@ -85,12 +85,15 @@ Public Class TrayTests
         End Sub
     End Class
 
-    ''' <summary>Waits up to 30 seconds for an open window of a type (by its name) whose text holds a text, and returns it.</summary>
+    ''' <summary>
+    ''' Waits up to 30 seconds for an open window of a type (by its name) whose text holds a text, and returns it once its
+    ''' thread has made its handle: before that, Mono runs an Invoke on the window on the caller's own thread.
+    ''' </summary>
     Private Shared Function WaitForWindow(ByVal strType As String, ByVal strText As String) As Form
         Dim frmFound As Form = Nothing
         Assert.True(SpinWait.SpinUntil(Function()
                                            Try
-                                               frmFound = OpenWindows().FirstOrDefault(Function(frm) frm.GetType().Name = strType AndAlso WindowText(frm).Contains(strText))
+                                               frmFound = OpenWindows().FirstOrDefault(Function(frm) frm.InvokeRequired AndAlso frm.GetType().Name = strType AndAlso WindowText(frm).Contains(strText))
                                            Catch ex As InvalidOperationException
                                            End Try
                                            Return frmFound IsNot Nothing
