@@ -87,6 +87,7 @@ Public Class DVPCX777ES
             ' Each changer's settings live under DVD Changers\<name>, opened read-only. A missing
             ' key returns -2.
             oChangersRoot = oMyMoviesSubKey.OpenSubKey("DVD Changers\" & strCurrentChangerName, False)
+            oMyMoviesSubKey.Close()
             If Not oChangersRoot Is Nothing Then
                 Common.WriteLog("DVPCX777ES.LoadDisc - The changer was found.", 255, "log.txt")
                 ' The default "" makes a missing Type fail the check below and return -3.
@@ -102,6 +103,7 @@ Public Class DVPCX777ES
                     Dim strSwitcherIP As String = CType(oChangersRoot.GetValue("SwitcherIP"), String)
                     Dim strChangerInput As String = CType(oChangersRoot.GetValue("ChangerInput"), String)
                     Dim strPCInput As String = CType(oChangersRoot.GetValue("PCInput"), String)
+                    oChangersRoot.Close()
                     ' Only a positive port number is tried. A missing COM value reads as 0 and
                     ' returns -4.
                     If iCom > 0 Then
@@ -167,6 +169,7 @@ Public Class DVPCX777ES
                         Return -4
                     End If
                 Else
+                    oChangersRoot.Close()
                     strLastError = "Incorrect changer type."
                     Return -3
                 End If
