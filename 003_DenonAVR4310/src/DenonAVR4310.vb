@@ -62,44 +62,49 @@ Public Class DenonAVR4310
 
                 WriteLog("DenonAVR4310.SwitchInput - Connected")
             Catch oEx As Exception
+                client.Close()
                 WriteLog("DenonAVR4310.SwitchInput - Could not connect '" & oEx.Message & "'")
                 Exit Sub
             End Try
 
-            WriteLog("DenonAVR4310.SwitchInput - Creating stream")
-            Dim Stream As System.IO.Stream = client.GetStream()
-            If Stream.CanWrite Then
-                WriteLog("DenonAVR4310.SwitchInput - Stream supports writing")
-                Dim ascii As New System.Text.ASCIIEncoding
+            Try
+                WriteLog("DenonAVR4310.SwitchInput - Creating stream")
+                Dim Stream As System.IO.Stream = client.GetStream()
+                If Stream.CanWrite Then
+                    WriteLog("DenonAVR4310.SwitchInput - Stream supports writing")
+                    Dim ascii As New System.Text.ASCIIEncoding
 
-                'Writing commands in seperate writes seems to not work that well
-                Dim byteSI() As Byte = ascii.GetBytes("SI")
-                ' ASCIIEncoding turns any non-ASCII character into "?", so input names must be
-                ' plain ASCII.
-                Dim byteInput() As Byte = ascii.GetBytes(InputName)
-                ' The carriage return ends the command. For "DVD" the three writes send "SIDVD"
-                ' plus CR, six bytes in all.
-                Dim byteCr() As Byte = {&HD}
+                    'Writing commands in seperate writes seems to not work that well
+                    Dim byteSI() As Byte = ascii.GetBytes("SI")
+                    ' ASCIIEncoding turns any non-ASCII character into "?", so input names must be
+                    ' plain ASCII.
+                    Dim byteInput() As Byte = ascii.GetBytes(InputName)
+                    ' The carriage return ends the command. For "DVD" the three writes send "SIDVD"
+                    ' plus CR, six bytes in all.
+                    Dim byteCr() As Byte = {&HD}
 
-                WriteLog("DenonAVR4310.SwitchInput - Writing SI name")
-                Stream.Write(byteSI, 0, byteSI.Length)
-                WriteLog("DenonAVR4310.SwitchInput - Writing Input '" & InputName & "'")
-                Stream.Write(byteInput, 0, byteInput.Length)
-                WriteLog("DenonAVR4310.SwitchInput - Writing Cr")
-                Stream.Write(byteCr, 0, byteCr.Length)
+                    WriteLog("DenonAVR4310.SwitchInput - Writing SI name")
+                    Stream.Write(byteSI, 0, byteSI.Length)
+                    WriteLog("DenonAVR4310.SwitchInput - Writing Input '" & InputName & "'")
+                    Stream.Write(byteInput, 0, byteInput.Length)
+                    WriteLog("DenonAVR4310.SwitchInput - Writing Cr")
+                    Stream.Write(byteCr, 0, byteCr.Length)
 
-                WriteLog("DenonAVR4310.SwitchInput - Done, anything happend?")
+                    WriteLog("DenonAVR4310.SwitchInput - Done, anything happend?")
 
-                WriteLog("DenonAVR4310.SwitchInput - Closing stream")
-                Stream.Close()
-                WriteLog("DenonAVR4310.SwitchInput - Disposing stream")
-                Stream.Dispose()
+                    WriteLog("DenonAVR4310.SwitchInput - Closing stream")
+                    Stream.Close()
+                    WriteLog("DenonAVR4310.SwitchInput - Disposing stream")
+                    Stream.Dispose()
 
-                WriteLog("DenonAVR4310.SwitchInput - Closing TCP/IP connection")
+                    WriteLog("DenonAVR4310.SwitchInput - Closing TCP/IP connection")
+                    client.Close()
+                Else
+                    WriteLog("DenonAVR4310.SwitchInput - Stream does not support writing")
+                End If
+            Finally
                 client.Close()
-            Else
-                WriteLog("DenonAVR4310.SwitchInput - Stream does not support writing")
-            End If
+            End Try
 
         Catch ex As Exception
             ' Every other failure is logged with its stack trace and is not rethrown.
