@@ -150,6 +150,13 @@ Public Class TaskHelperTests
         Dim xmlRegistrations As New XmlDocument()
         xmlRegistrations.Load(strRegistrations)
         Assert.Equal("BelneBex.MyAddIn, MyMovies", xmlRegistrations.SelectSingleNode("registrations/application[@id='{8cab995a-5eef-4ea3-8b77-5c2e1c537c71}']/entrypoint[@context='Movies']/@addin").Value)
+        ' Without Media Center's registration tool, the registration fails.
+        File.Move("/eHome/RegisterMCEApp.exe", "/eHome/RegisterMCEApp.exe.away")
+        Try
+            Assert.Equal("Failed", RunTask("RegisterMCE", "Language", "1031"))
+        Finally
+            File.Move("/eHome/RegisterMCEApp.exe.away", "/eHome/RegisterMCEApp.exe")
+        End Try
     End Sub
 
 End Class

@@ -140,6 +140,7 @@ Public Class DefaultForm
                 If strTask = "RegisterMCE" Then
 
                     Dim strCulture As String = GetMyMoviesVariable("MyMovies-UAC-Task-Language")
+                    Dim blnRegistered As Boolean = True
 
                     WriteLog("UACTaskProvider - Language '" & strCulture & "'", 255, "log.txt")
 
@@ -150,7 +151,7 @@ Public Class DefaultForm
                     Dim appEntry As XmlNode = docBackgroundService.SelectSingleNode("application/entrypoint")
                     SetNodeAttribute(appEntry, "description", LocalizationString(50317, strCulture, False))
                     docBackgroundService.Save(GetInstallPath() & "MyMoviesBackgroundService.xml")
-                    RegisterMCE(GetInstallPath() & "MyMoviesBackgroundService.xml")
+                    blnRegistered = RegisterMCE(GetInstallPath() & "MyMoviesBackgroundService.xml") And blnRegistered
 
                     ' TVandMovies
                     Dim docTVandMovies As New XmlDocument
@@ -158,7 +159,7 @@ Public Class DefaultForm
                     appEntry = docTVandMovies.SelectSingleNode("application/entrypoint")
                     SetNodeAttribute(appEntry, "description", LocalizationString(50316, strCulture, False))
                     docTVandMovies.Save(GetInstallPath() & "MyMovies.xml")
-                    RegisterMCE(GetInstallPath() & "MyMovies.xml")
+                    blnRegistered = RegisterMCE(GetInstallPath() & "MyMovies.xml") And blnRegistered
 
 
                     If Not File.Exists(GetInstallPath() & "MyMoviesStripVista.xml") And File.Exists(GetInstallPath() & "MyMoviesStrip.xml") And File.Exists(GetInstallPath() & "MyMoviesStrip2.xml") Then
@@ -177,7 +178,7 @@ Public Class DefaultForm
                         SetNodeAttribute(appEntryStrip, "StartMenuStripTitle", GetMachineConfiguration("Line1Label", "Media Center Strip", LocalizationString(50959, strCulture, False)))
                         SetNodeAttribute(appEntryStrip, "StartMenuStripCategory", "Custom Start Menu\MyMovies")
 
-                        If Not strAppKey.OpenSubKey("MyMovies") Is Nothing Then
+                        If Not strAppKey Is Nothing AndAlso Not strAppKey.OpenSubKey("MyMovies") Is Nothing Then
                             strAppKey.DeleteSubKeyTree("MyMovies")
                         End If
 
@@ -190,7 +191,7 @@ Public Class DefaultForm
                         SetNodeAttribute(appEntryStrip2, "StartMenuStripTitle", GetMachineConfiguration("Line2Label", "Media Center Strip", LocalizationString(50959, strCulture, False)))
                         SetNodeAttribute(appEntryStrip2, "StartMenuStripCategory", "Custom Start Menu\MyMovies2")
 
-                        If Not strAppKey.OpenSubKey("MyMovies2") Is Nothing Then
+                        If Not strAppKey Is Nothing AndAlso Not strAppKey.OpenSubKey("MyMovies2") Is Nothing Then
                             strAppKey.DeleteSubKeyTree("MyMovies2")
                         End If
 
@@ -411,13 +412,13 @@ Public Class DefaultForm
                         docStrip2.Save(GetInstallPath() & "MyMoviesStrip2.xml")
 
                         If blnStrip Then
-                            RegisterMCE(GetInstallPath() & "MyMoviesStrip.xml")
+                            blnRegistered = RegisterMCE(GetInstallPath() & "MyMoviesStrip.xml") And blnRegistered
                         End If
 
                         Thread.Sleep(1000)
 
                         If blnStrip2 Then
-                            RegisterMCE(GetInstallPath() & "MyMoviesStrip2.xml")
+                            blnRegistered = RegisterMCE(GetInstallPath() & "MyMoviesStrip2.xml") And blnRegistered
                         End If
 
                         If GetMachineConfiguration("HideMovieLibrary", "Media Center Strip", 0) = 1 Then
@@ -468,7 +469,9 @@ Public Class DefaultForm
                             SetNodeAttribute(appEntry, "description", LocalizationString(50322, strCulture, False))
                             docVistaStrip.Save(strApp)
 
-                            If RegisterMCE(strApp) Then
+                            Dim blnVistaRegistered As Boolean = RegisterMCE(strApp)
+                            blnRegistered = blnRegistered And blnVistaRegistered
+                            If blnVistaRegistered Then
 
                                 Dim processInfo As New ProcessStartInfo()
 
@@ -507,7 +510,7 @@ Public Class DefaultForm
                         appEntry = docVistaStrip.SelectSingleNode("application/entrypoint")
                         SetNodeAttribute(appEntry, "description", LocalizationString(50316, strCulture, False))
                         docVistaStrip.Save(GetInstallPath() & "MyMoviesTVandMoviesVista.xml")
-                        RegisterMCE(GetInstallPath() & "MyMoviesTVandMoviesVista.xml")
+                        blnRegistered = RegisterMCE(GetInstallPath() & "MyMoviesTVandMoviesVista.xml") And blnRegistered
 
                     End If
 
@@ -548,13 +551,18 @@ Public Class DefaultForm
                         SetNodeAttribute(appEntry, "title", LocalizationString(50487, "", False))
                         SetNodeAttribute(appEntry, "description", LocalizationString(50486, "", False))
                         docCopyDiscHD.Save(GetInstallPath() & "MyMoviesCopyDiscHD.xml")
-                        RegisterMCE(GetInstallPath() & "MyMoviesCopyDiscHD.xml")
+                        blnRegistered = RegisterMCE(GetInstallPath() & "MyMoviesCopyDiscHD.xml") And blnRegistered
                     Else
                         UnregisterMCE(GetInstallPath() & "MyMoviesCopyDiscHD.xml")
                     End If
 
-                    WriteLog("UACTaskProvider - Success", 255, "log.txt")
-                    SetMyMoviesVariable("MyMovies-UAC-Task-Return", "Success")
+                    If blnRegistered Then
+                        WriteLog("UACTaskProvider - Success", 255, "log.txt")
+                        SetMyMoviesVariable("MyMovies-UAC-Task-Return", "Success")
+                    Else
+                        WriteLog("UACTaskProvider - Failed, registration did not complete", 255, "log.txt")
+                        SetMyMoviesVariable("MyMovies-UAC-Task-Return", "Failed")
+                    End If
 
                 End If
 
