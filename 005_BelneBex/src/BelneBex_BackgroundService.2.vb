@@ -368,7 +368,7 @@ Partial Public Class BelneBex_BackgroundService
                                             End While
 
                                             ' Did it take more than 120 seconds for the dvr to become ready?
-                                            If DateAndTime.DateDiff(DateInterval.Second, StartTime, Now) >= 120 Then
+                                            If strMediaType Is Nothing Then
                                                 ' Write to the log file
                                                 Common.WriteLog("AddIn.DiscInserted - The drive did not become ready with a supported disc within two minutes.", 255, "log.txt", True)
                                             Else
@@ -491,11 +491,11 @@ Partial Public Class BelneBex_BackgroundService
                         End While
 
                         ' Did it take more than 120 seconds for the dvr to become ready?
-                        If DateAndTime.DateDiff(DateInterval.Second, StartTime, Now) >= 120 Then
+                        If strMediaType Is Nothing Then
                             ' Write to the log file
                             Common.WriteLog("AddIn.DiscInserted - The drive did not become ready with a supported disc within two minutes.", 255, "log.txt", True)
-                            ' A disc recognised on a probe that finishes after the 120-second mark
-                            ' still lands here, because the clock is read again for this check.
+                            ' Only reached when no supported disc was recognised before the polling
+                            ' ended.
                             Exit Sub
                         End If
 
