@@ -164,7 +164,8 @@ Partial Public Class BelneBex_BackgroundService
 
             ' The configuration is read again, since SetDefaultConnection above may have written
             ' it.
-            If Not GetMachineConfiguration("Server") Is Nothing Then
+            strServer = GetMachineConfiguration("Server")
+            If Not strServer Is Nothing Then
                 WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Server Found.", Levels.Development)
                 'Open the database connection
 
@@ -193,9 +194,11 @@ Partial Public Class BelneBex_BackgroundService
                     Else
                         objHost.MediaCenterEnvironment.Dialog(LocalizationString(52491), GrantedInstallerProductName, New Integer() {DialogButtons.Ok}, 0, True, GetInstallPath() & GrantedInstallerWindowsMediaCenterImage)
                     End If
+                    objConn.Close()
                     Exit Sub
                 ElseIf intRequiredClientDatabaseVersion > intCurrentDatabaseVersion Or intRequiredClientDatabaseVersion = -1 Then
                     WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Required client database version was '" & intDatabaseVersion & "', expected '" & intCurrentDatabaseVersion & "'", Levels.Development)
+                    objConn.Close()
                     Exit Sub
                 End If
 
