@@ -177,6 +177,8 @@ Public Class BackgroundServiceTests
                 fsLarge.SetLength(1L << 30)
             End Using
             Assert.True(objServer.CopyDVD_Start(Path.Combine(strFolder, "Disc") & "/", Path.Combine(strFolder, "Movies"), "", "Cancelled"))
+            ' A second copy asked for meanwhile is refused, and leaves the running one as it was.
+            Assert.False(objServer.CopyDVD_Start(Path.Combine(strFolder, "Disc") & "/", Path.Combine(strFolder, "Movies"), "", "Second"))
             Assert.True(objServer.CopyDVD_Cancel())
             Assert.True(SpinWait.SpinUntil(Function() Not objServer.CopyDVD_InProgress(), 30000))
             Assert.Contains("[Dialog] BelneBex: " & Text(22821), objService.Output)

@@ -169,6 +169,12 @@ Partial Public Class BelneBex_BackgroundService
             Dim strDestinationFolder As String
             Dim intTitleNumberAdder As Integer
 
+            If bgwWorker.IsBusy Then
+                Common.WriteLog("AddIn.CopyDVD_Start - A copy is already running", 255, "log.txt")
+                bolStarted = False
+                Exit Sub
+            End If
+
             ' Each check returns 0 for a match and the first match wins, with each type's
             ' destination defaulting to "Folder".
             If Common.IsValidDVD(strSourceDrive) = 0 Then
@@ -183,6 +189,8 @@ Partial Public Class BelneBex_BackgroundService
                 'BluRay
                 strSourceType = "Blu-ray"
                 strDestinationType = Common.GetUserConfiguration("DestinationType-BluRay", "Background Service\CopyDisc", "Folder", Nothing)
+            Else
+                strDestinationType = "Folder"
             End If
 
             Common.WriteLog("AddIn.CopyDVD_Start - Source Type is '" + strSourceType + "'", 255, "log.txt")
@@ -230,6 +238,7 @@ Partial Public Class BelneBex_BackgroundService
                 Dim fs As FileStream = File.Create(strDestinationFolder & "\belnebex.ign")
                 fs.Close()
             Catch ex As Exception
+                Common.WriteLog("AddIn.CopyDVD_Start - Could not prepare '" + strDestinationFolder + "': '" + ex.Message + "'", 255, "log.txt")
             End Try
 
             If strDestinationType = "ISO" Then
@@ -245,6 +254,7 @@ Partial Public Class BelneBex_BackgroundService
                 ' Set before the worker starts so a poll straight after this call already sees a
                 ' copy running.
                 bolCopyDVDInProgress = True
+                objCurrentInfo = objInfo
                 bgwWorker.RunWorkerAsync(objInfo)
             Else
                 Common.WriteLog("AddIn.CopyDVD_Start - FolderInfo Source '" + strSourceDrive + "', Target '" + strDestinationFolder + "'", 255, "log.txt")
@@ -252,6 +262,7 @@ Partial Public Class BelneBex_BackgroundService
                 bgwWorker.WorkerSupportsCancellation = True
                 bgwWorker.WorkerReportsProgress = True
                 bolCopyDVDInProgress = True
+                objCurrentInfo = objInfo
                 bgwWorker.RunWorkerAsync(objInfo)
             End If
 
