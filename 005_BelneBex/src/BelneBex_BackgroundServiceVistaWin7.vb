@@ -130,7 +130,9 @@ Partial Public Class BelneBex_BackgroundService
         Common.WriteLog("Windows Major Version: " & Environment.OSVersion.Version.Major.ToString, Common.DebugLevel.Notification, "log.txt")
         Common.WriteLog("Windows Minor Version: " & Environment.OSVersion.Version.Minor.ToString, Common.DebugLevel.Notification, "log.txt")
         Common.WriteLog("Windows Minor Revision: " & Environment.OSVersion.Version.MinorRevision.ToString, Common.DebugLevel.Notification, "log.txt")
-        Common.WriteLog("Windows Build Number: " & Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion", False).GetValue("CurrentBuild").ToString, Common.DebugLevel.Notification, "log.txt")
+        Using keyCurrentVersion As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion", False)
+            Common.WriteLog("Windows Build Number: " & keyCurrentVersion.GetValue("CurrentBuild").ToString, Common.DebugLevel.Notification, "log.txt")
+        End Using
 
         Common.WriteLog("--------------------------------------------------", Common.DebugLevel.Notification, "log.txt")
 
