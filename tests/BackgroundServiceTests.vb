@@ -246,6 +246,14 @@ Public Class BackgroundServiceTests
                 objChanger.GetSlotDiscData()(1) = New DiscData()
                 objService.Call("MediaChangerFirewire_AddItems", False)
                 Assert.Equal("The Matrix 5 0 1 4", NewTitles())
+                ' A title stays while one of its discs is in the changer, also when the rows of two discs taken out come first
+                ' (two on each side, as the rows may be read in either order).
+                Dim intTitle As Integer = CInt(AddInFixture.Query("INSERT INTO tblTitles (nvcLocalTitle, intAddType) VALUES ('Box Set', 4) RETURNING intId"))
+                AddInFixture.Execute("INSERT INTO tblDiscs (intTitle, intLocation, nvcDiscIdSideA) VALUES (@intTitle, 5, 'AAAA-0001'), (@intTitle, 5, 'AAAA-0002'), " &
+                                     "(@intTitle, 5, 'AAAA-0003'), (@intTitle, 5, 'AAAA-0004'), (@intTitle, 5, 'AAAA-0005')", "@intTitle", intTitle)
+                objChanger.GetSlotDiscData()(2) = New DiscData With {.DiscType = DiscType.MoviePackage, .DiscId = "AAAA|0003", .VolumeLabel = "BOX_SET"}
+                objService.Call("MediaChangerFirewire_AddItems", False)
+                Assert.Contains("Box Set 5 0 3 4", NewTitles())
             End Using
         Finally
             For Each strDiscId As String In {"4E2A-81C3-77F0-1D2B", "0BAD-F00D-0000-0001"}

@@ -86,6 +86,7 @@ Partial Public Class BelneBex_BackgroundService
 
 				Common.WriteLog("AddIn.MediaChangerFirewire_AddItems- Open objConn", 255, "log.txt")
 				objConn.Open()
+				Try
 
 				Dim objMySlotDisc As DiscData
 
@@ -103,6 +104,7 @@ Partial Public Class BelneBex_BackgroundService
 						objDriveDiscData = objChanger.GetDriveDiscData()
 					Catch exp As Exception
 						Common.WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - Exception occured getting DriveDiscData.", 255, "log.txt")
+						Exit Sub
 					End Try
 					' Index 0 holds the disc in the drive. It is recorded as slot 0 so it cannot
 					' clash with slots 1 to 200.
@@ -148,6 +150,7 @@ Partial Public Class BelneBex_BackgroundService
 						objSlotDiscData = objChanger.GetSlotDiscData()
 					Catch exp As Exception
 						Common.WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - Exception occured getting SlotDiscData.", 255, "log.txt")
+						Exit Sub
 					End Try
 					' Slots are numbered 1 to 200 and read from index slot-1, so the slot data
 					' must hold at least 200 entries.
@@ -234,12 +237,15 @@ Partial Public Class BelneBex_BackgroundService
 						If Not objSqlR.IsDBNull(1) Then
 							intAddType = objSqlR.GetValue(1)
 						End If
+						strDiscIdSideA = ""
 						If Not objSqlR.IsDBNull(2) Then
 							strDiscIdSideA = objSqlR.GetValue(2)
 						End If
+						strDiscIdSideB = ""
 						If Not objSqlR.IsDBNull(3) Then
 							strDiscIdSideB = objSqlR.GetValue(3)
 						End If
+						strDiscIdStored = ""
 						If Not objSqlR.IsDBNull(4) Then
 							strDiscIdStored = objSqlR.GetValue(4)
 						End If
@@ -272,12 +278,12 @@ Partial Public Class BelneBex_BackgroundService
 									' objThisDeleteList holds titles with at least one disc seen
 									' in this scan. Once a title is in it, later rows for that
 									' title can no longer queue it for delete or offline.
-									If Not objThisDeleteList.Contains(intTitleId) Then
+									If Not objThisDeleteList.Contains(intTitleId) And Not objMoveList.Contains(intTitleId) Then
 										objMoveList.Add(intTitleId)
 									End If
 								Else
 									Common.WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - Title with id '" & intTitleId & "' was originally added from a changer, user setting says to remove titles. Queing it to be deleted.", 255, "log.txt")
-									If Not objThisDeleteList.Contains(intTitleId) Then
+									If Not objThisDeleteList.Contains(intTitleId) And Not objRemoveList.Contains(intTitleId) Then
 										objRemoveList.Add(intTitleId)
 									End If
 								End If
@@ -286,7 +292,7 @@ Partial Public Class BelneBex_BackgroundService
 								' Titles not added from a changer are never deleted here, only set
 								' offline.
 								Common.WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - Title with id '" & intTitleId & "' was originally added from as offline title. Queing it to be kept.", 255, "log.txt")
-								If Not objThisDeleteList.Contains(intTitleId) Then
+								If Not objThisDeleteList.Contains(intTitleId) And Not objMoveList.Contains(intTitleId) Then
 									objMoveList.Add(intTitleId)
 								End If
 							End If
@@ -1003,6 +1009,10 @@ Partial Public Class BelneBex_BackgroundService
 						objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(22452), Common.GrantedInstallerProductName(), New Integer() {1}, 0, True, Common.GetInstallPath & Common.GrantedInstallerWindowsMediaCenterImage, Nothing)
 					End If
 				End If
+				Finally
+					If Not objSqlR Is Nothing Then objSqlR.Close()
+					objConn.Close()
+				End Try
 			Else
 				Common.WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - There are no attached Media Changers", 255, "log.txt")
 			End If
