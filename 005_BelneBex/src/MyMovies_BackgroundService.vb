@@ -87,7 +87,7 @@ Partial Public Class BelneBex_BackgroundService
                     End If
                 End If
             Catch ex As Exception
-
+                Common.WriteLog("AddIn.DiscDriveEventArrived - Error '" & ex.Message & "'", 255, "log.txt", True)
             End Try
         End Sub
 
