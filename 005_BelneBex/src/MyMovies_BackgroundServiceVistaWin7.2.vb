@@ -214,17 +214,24 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                         ' is the log.
                         Exit Sub
                     End Try
-                    intDatabaseActualVersion = Common.GetDatabaseVersion(objConn)
+                    Try
+                        intDatabaseActualVersion = Common.GetDatabaseVersion(objConn)
+                    Catch
+                        objConn.Close()
+                        Throw
+                    End Try
 
                     ' The database version must match exactly. An older database gets one message
                     ' (10476) and a newer one another (10478), and both stop startup.
                     If intDatabaseActualVersion < Database.intCurrentDatabaseVersion Then
                         Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Database version was '" & intDatabaseActualVersion & "', expected '" & Database.intCurrentDatabaseVersion & "'", LogLevels.Information, "log.txt")
                         objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(10476, "", False), "My Movies", New Integer() {DialogButtons.Ok}, 0, True, Common.GetInstallPath & "MyMovies.png", Nothing)
+                        objConn.Close()
                         Exit Sub
                     ElseIf intDatabaseActualVersion > Database.intCurrentDatabaseVersion Then
                         Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Database version was '" & intDatabaseActualVersion & "', expected '" & Database.intCurrentDatabaseVersion & "'", LogLevels.Information, "log.txt")
                         objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(10478, "", False), "My Movies", New Integer() {DialogButtons.Ok}, 0, True, Common.GetInstallPath & "MyMovies.png", Nothing)
+                        objConn.Close()
                         Exit Sub
                     End If
 
@@ -349,9 +356,9 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                                 'Check if the user as configured if changers should remove or stay after pairing
                                 If Common.GetUserConfiguration("ChangerRemovedTitle", "Background Service", Nothing, Nothing) Is Nothing Then
                                     Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Changer remove title handling is not configured.", LogLevels.Information, "log.txt")
-                                    ' Every branch below assigns intResult, so the value set by
-                                    ' the country step above does not reach the check that enables
-                                    ' or disables changer monitoring.
+                                    ' A decline (0) from the country step above is kept unless
+                                    ' the user picks "ask me later"; otherwise the branches below
+                                    ' set intResult for the check that enables or disables changer monitoring.
                                     objChangerDialogOptions = New ArrayList
                                     objChangerDialogOptions.Add(Common.LocalizationString(22304, "", False))
                                     objChangerDialogOptions.Add(Common.LocalizationString(22305, "", False))
@@ -364,12 +371,12 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                                         'Remove the discs from movie library
                                         Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - User responded 'Remove' to question weather or not to keep discs in Media Changers.", LogLevels.Information, "log.txt")
                                         Common.SetUserConfiguration("ChangerRemovedTitle", "Remove", "Background Service", True, Nothing)
-                                        intResult = 1
+                                        If intResult <> 0 Then intResult = 1
                                     ElseIf intKeepOrRemove = 101 Then
                                         'keep the disc in movie library
                                         Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - User responded 'Keep' to question weather or not to keep discs in Media Changers.", LogLevels.Information, "log.txt")
                                         Common.SetUserConfiguration("ChangerRemovedTitle", "Keep", "Background Service", True, Nothing)
-                                        intResult = 1
+                                        If intResult <> 0 Then intResult = 1
                                     Else
                                         Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - User responded 'Ask me later' to question weather or not to keep discs in Media Changers.", LogLevels.Information, "log.txt")
                                         objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(22308, "", False), "My Movies", New Integer() {DialogButtons.Ok}, 0, True, Common.GetInstallPath & "MyMovies.png", Nothing)
@@ -377,7 +384,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                                     End If
                                 Else
                                     Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Changer remove title is already configured.", LogLevels.Information, "log.txt")
-                                    intResult = 1
+                                    If intResult <> 0 Then intResult = 1
                                 End If
 
 
@@ -443,7 +450,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                                         Else
                                             'The user does not want to use US or UK data
                                             Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - User did not want to use US or UK data, disabling Media Changer monitoring.", LogLevels.Information, "log.txt")
-                                            Common.SetUserConfiguration("ChangerMonitoringEnabled", 0, "", True, Nothing)
+                                            Common.SetUserConfiguration("ChangerMonitoringEnabled", 0, "Background Service", True, Nothing)
                                             intAutostartResult = 0
                                         End If
                                     End If
