@@ -23,7 +23,7 @@ Partial Public Class BelneBex_BackgroundService
         Private Sub CreatedItem(ByVal strPath As String, ByVal intTitle As Integer, ByVal strType As String, ByVal strTitle As String, ByVal strBarcode As String, ByVal strDiscName As String, ByVal strCountry As String, ByVal intIdentificationType As Integer, ByVal intAddedTo As Integer, ByVal strDetails As String)
             WriteLog("CollectionManagement.CreatedItem - Title added '" & strTitle & "'", 255, "log.txt")
             datMonitoringLastChange = Now
-            intMonitoringAdded += 1
+            Interlocked.Increment(intMonitoringAdded)
             WriteLog("CollectionManagement.CreatedItem - Setting library time to check again in 10 seconds", 255, "log.txt")
             ' Each new title brings the next check to 10 seconds, so the quiet-period test at
             ' the summary step is re-run soon after changes stop.
@@ -32,7 +32,7 @@ Partial Public Class BelneBex_BackgroundService
         End Sub
         Private Sub DeletedItem(ByVal strType As String, ByVal strTitle As String, ByVal strBarcode As String)
             datMonitoringLastChange = Now
-            intMonitoringDeleted += 1
+            Interlocked.Increment(intMonitoringDeleted)
             WriteLog("CollectionManagement.CreatedItem - Setting library time to check again in 10 seconds", 255, "log.txt")
             ' Same as for added titles: a removal brings the next check to 10 seconds.
             tmrCheckLibrary.Interval = 10000
@@ -229,15 +229,15 @@ Partial Public Class BelneBex_BackgroundService
                         ' Only the counters that were reported are reset. A count of zero
                         ' shows no dialog.
                         If intMonitoringAdded > 0 And intMonitoringDeleted > 0 Then
-                            objHost.MediaCenterEnvironment.Dialog(String.Format(LocalizationString(23423, "", False), intMonitoringAdded, intMonitoringDeleted), "My Movies", New Integer() {DialogButtons.Ok}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
-                            intMonitoringAdded = 0
-                            intMonitoringDeleted = 0
+                            Dim intAdded As Integer = Interlocked.Exchange(intMonitoringAdded, 0)
+                            Dim intDeleted As Integer = Interlocked.Exchange(intMonitoringDeleted, 0)
+                            objHost.MediaCenterEnvironment.Dialog(String.Format(LocalizationString(23423, "", False), intAdded, intDeleted), "My Movies", New Integer() {DialogButtons.Ok}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
                         ElseIf intMonitoringAdded > 0 Then
-                            objHost.MediaCenterEnvironment.Dialog(String.Format(LocalizationString(23424, "", False), intMonitoringAdded), "My Movies", New Integer() {DialogButtons.Ok}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
-                            intMonitoringAdded = 0
+                            Dim intAdded As Integer = Interlocked.Exchange(intMonitoringAdded, 0)
+                            objHost.MediaCenterEnvironment.Dialog(String.Format(LocalizationString(23424, "", False), intAdded), "My Movies", New Integer() {DialogButtons.Ok}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
                         ElseIf intMonitoringDeleted > 0 Then
-                            objHost.MediaCenterEnvironment.Dialog(String.Format(LocalizationString(23425, "", False), intMonitoringDeleted), "My Movies", New Integer() {DialogButtons.Ok}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
-                            intMonitoringDeleted = 0
+                            Dim intDeleted As Integer = Interlocked.Exchange(intMonitoringDeleted, 0)
+                            objHost.MediaCenterEnvironment.Dialog(String.Format(LocalizationString(23425, "", False), intDeleted), "My Movies", New Integer() {DialogButtons.Ok}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
                         End If
                         WriteLog("CollectionManagement.CheckLibraryTimer_Elapsed - Running again in one minute.", 255, "log.txt")
                         tmrCheckLibrary.Interval = 60000
