@@ -29,113 +29,64 @@ Partial Public Class BelneBex_BackgroundService
       ' The flag and both counters are reset on every call, so they only ever describe the
       ' current run. Total is filled by the first pass and scanned by the second.
       bolRescanInProgress = True
-      intRescanTotalDiscs = 0
-      intRescanScannedDiscs = 0
+      Try
+        intRescanTotalDiscs = 0
+        intRescanScannedDiscs = 0
 
-      WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Counting the amount of discs that needs to be re-scanned, in the " & objHost.MediaCenterEnvironment.MediaChangers.Count & " changer(s).", 255, "log.txt")
-      ' The first pass only counts and moves no discs. Per changer it checks drive 0 and slots 0
-      ' to 199, so the most one changer can add is 201.
-      For intChanger As Integer = 0 To objHost.MediaCenterEnvironment.MediaChangers.Count - 1
-        Dim changer As MediaChanger = objHost.MediaCenterEnvironment.MediaChangers(intChanger)
-        Dim colDriveDiscDatas As Collection(Of DiscData)
-        Try
-          colDriveDiscDatas = changer.GetDriveDiscData
-        Catch excError As Exception
-          WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Exception occured getting DriveDiscData.", 255, "log.txt")
-        End Try
-        If colDriveDiscDatas(0).DiscType = DiscType.Unknown Then
-          intRescanTotalDiscs = intRescanTotalDiscs + 1
-        End If
-
-        Dim colSlotDiscDatas As Collection(Of DiscData)
-        Try
-          colSlotDiscDatas = changer.GetSlotDiscData
-        Catch excError As Exception
-          WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Exception occured getting SlotDiscData.", 255, "log.txt")
-        End Try
-        ' Indexes 0 to 199 are read, so every changer's slot collection must hold at least 200
-        ' entries.
-        For intSlot As Integer = 1 To 200
-          Dim SlotDiscData As DiscData = colSlotDiscDatas(intSlot - 1)
-          If SlotDiscData.DiscType = DiscType.Unknown Then
+        WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Counting the amount of discs that needs to be re-scanned, in the " & objHost.MediaCenterEnvironment.MediaChangers.Count & " changer(s).", 255, "log.txt")
+        ' The first pass only counts and moves no discs. Per changer it checks drive 0 and slots 0
+        ' to 199, so the most one changer can add is 201.
+        For intChanger As Integer = 0 To objHost.MediaCenterEnvironment.MediaChangers.Count - 1
+          Dim changer As MediaChanger = objHost.MediaCenterEnvironment.MediaChangers(intChanger)
+          Dim colDriveDiscDatas As Collection(Of DiscData) = Nothing
+          Try
+            colDriveDiscDatas = changer.GetDriveDiscData
+          Catch excError As Exception
+            WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Exception occured getting DriveDiscData.", 255, "log.txt")
+          End Try
+          If colDriveDiscDatas IsNot Nothing AndAlso colDriveDiscDatas(0).DiscType = DiscType.Unknown Then
             intRescanTotalDiscs = intRescanTotalDiscs + 1
           End If
-        Next
-      Next
 
-      WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - The Media Changers holds " & intRescanTotalDiscs & " discs that requires a re-scan.", 255, "log.txt")
-      For intChanger As Integer = 0 To objHost.MediaCenterEnvironment.MediaChangers.Count - 1
-        Dim changer As MediaChanger = objHost.MediaCenterEnvironment.MediaChangers(intChanger)
-        ' Lock changer
-        Try
-          ' The lock covers every unload, load and rescan on this changer and is released only
-          ' after the last slot. Unlock is attempted even when Lock threw.
-          changer.Lock()
-        Catch excError As Exception
-          bolError = True
-          WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - There was an error locking the changer, exception occured: '" & excError.Message & excError.StackTrace & "'.", 255, "log.txt")
-        End Try
-
-        ' Get Driv DiscData
-        Dim colDriveDiscDatas As Collection(Of DiscData)
-        Try
-          colDriveDiscDatas = changer.GetDriveDiscData
-        Catch excError As Exception
-          WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Exception occured getting DriveDiscData.", 255, "log.txt")
-        End Try
-        If colDriveDiscDatas(0).DiscType = DiscType.Unknown Then
-          WriteLog("AddIn.UpdateChangerContents." & strUserName & "." & Thread.CurrentThread.Name & " - Rescanning disc in drive 0 of changer " & intChanger & ".", 255, "log.txt")
+          Dim colSlotDiscDatas As Collection(Of DiscData)
           Try
-            changer.RescanDisc(0)
+            colSlotDiscDatas = changer.GetSlotDiscData
+          Catch excError As Exception
+            WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Exception occured getting SlotDiscData.", 255, "log.txt")
+            Continue For
+          End Try
+          ' Indexes 0 to 199 are read, so every changer's slot collection must hold at least 200
+          ' entries.
+          For intSlot As Integer = 1 To 200
+            Dim SlotDiscData As DiscData = colSlotDiscDatas(intSlot - 1)
+            If SlotDiscData.DiscType = DiscType.Unknown Then
+              intRescanTotalDiscs = intRescanTotalDiscs + 1
+            End If
+          Next
+        Next
+
+        WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - The Media Changers holds " & intRescanTotalDiscs & " discs that requires a re-scan.", 255, "log.txt")
+        For intChanger As Integer = 0 To objHost.MediaCenterEnvironment.MediaChangers.Count - 1
+          Dim changer As MediaChanger = objHost.MediaCenterEnvironment.MediaChangers(intChanger)
+          ' Lock changer
+          Try
+            ' The lock covers every unload, load and rescan on this changer and is released only
+            ' after the last slot. Unlock is attempted even when Lock threw.
+            changer.Lock()
           Catch excError As Exception
             bolError = True
-            WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - There was an error rescanning disc in drive 0 of changer " & intChanger & ", exception occured: '" & excError.Message & excError.StackTrace & "'.", 255, "log.txt")
+            WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - There was an error locking the changer, exception occured: '" & excError.Message & excError.StackTrace & "'.", 255, "log.txt")
           End Try
-          ' This counts the attempt, even when RescanDisc threw.
-          intRescanScannedDiscs = intRescanScannedDiscs + 1
-        End If
 
-        Dim colSlotDiscDatas As Collection(Of DiscData)
-        Try
-          colSlotDiscDatas = changer.GetSlotDiscData
-        Catch excError As Exception
-          WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Exception occured getting SlotDiscData.", 255, "log.txt")
-        End Try
-        For intSlot As Integer = 1 To 200
-          Dim SlotDiscData As DiscData = colSlotDiscDatas(intSlot - 1)
-          If SlotDiscData.DiscType = DiscType.Unknown Then
-            ' The value stays -1 when UnloadDisc threw or returned -1. The slot is then skipped
-            ' with no load or rescan, and it is not counted as scanned.
-            Dim intUnloadResult As Integer = -1
-
-            ' colDriveDiscDatas is the drive state read before this slot loop. Loads made inside
-            ' the loop do not refresh it.
-            If colDriveDiscDatas(0).DiscType <> DiscType.Empty Then
-              WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Unloading disc in drive 0 of changer " & intChanger & ".", 255, "log.txt")
-              Try
-                intUnloadResult = changer.UnloadDisc(0)
-              Catch excError As Exception
-                bolError = True
-                WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - There was an error unloading disc in drive 0 of changer " & intChanger & ", exception occured: '" & excError.Message & excError.StackTrace & "'.", 255, "log.txt")
-              End Try
-            Else
-              ' An empty drive has nothing to unload, so 0 lets the load go ahead.
-              intUnloadResult = 0
-            End If
-
-            If intUnloadResult <> -1 Then
-              ' Load the disc into the drive
-              WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Loading disc from slot " & intSlot & " into drive 0 of changer " & intChanger & ".", 255, "log.txt")
-              Try
-                ' LoadDisc takes the zero-based index, while the log shows the one-based number.
-                ' Slot 5 in the log is index 4 here.
-                changer.LoadDisc(intSlot - 1, 0)
-              Catch excError As Exception
-                bolError = True
-                WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - There was an error loading disc from slot " & intSlot & " into drive 0 of changer " & intChanger & ", exception occured: '" & excError.Message & excError.StackTrace & "'.", 255, "log.txt")
-              End Try
-
-              ' Rescan the disc...
+          Try
+            ' Get Driv DiscData
+            Dim colDriveDiscDatas As Collection(Of DiscData) = Nothing
+            Try
+              colDriveDiscDatas = changer.GetDriveDiscData
+            Catch excError As Exception
+              WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Exception occured getting DriveDiscData.", 255, "log.txt")
+            End Try
+            If colDriveDiscDatas IsNot Nothing AndAlso colDriveDiscDatas(0).DiscType = DiscType.Unknown Then
               WriteLog("AddIn.UpdateChangerContents." & strUserName & "." & Thread.CurrentThread.Name & " - Rescanning disc in drive 0 of changer " & intChanger & ".", 255, "log.txt")
               Try
                 changer.RescanDisc(0)
@@ -143,25 +94,84 @@ Partial Public Class BelneBex_BackgroundService
                 bolError = True
                 WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - There was an error rescanning disc in drive 0 of changer " & intChanger & ", exception occured: '" & excError.Message & excError.StackTrace & "'.", 255, "log.txt")
               End Try
-
-              ' This counts the attempt even when LoadDisc or RescanDisc threw, so it can differ
-              ' from the number of discs actually identified.
+              ' This counts the attempt, even when RescanDisc threw.
               intRescanScannedDiscs = intRescanScannedDiscs + 1
             End If
-          End If
 
+            Dim colSlotDiscDatas As Collection(Of DiscData)
+            Try
+              colSlotDiscDatas = changer.GetSlotDiscData
+            Catch excError As Exception
+              WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Exception occured getting SlotDiscData.", 255, "log.txt")
+              Continue For
+            End Try
+            Dim bolDriveLoaded As Boolean = False
+            For intSlot As Integer = 1 To 200
+              Dim SlotDiscData As DiscData = colSlotDiscDatas(intSlot - 1)
+              If SlotDiscData.DiscType = DiscType.Unknown Then
+                ' The value stays -1 when UnloadDisc threw or returned -1. The slot is then skipped
+                ' with no load or rescan, and it is not counted as scanned.
+                Dim intUnloadResult As Integer = -1
+
+                ' colDriveDiscDatas is the drive state read before this slot loop. Loads made inside
+                ' the loop do not refresh it, so bolDriveLoaded records them.
+                If bolDriveLoaded OrElse colDriveDiscDatas Is Nothing OrElse colDriveDiscDatas(0).DiscType <> DiscType.Empty Then
+                  WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Unloading disc in drive 0 of changer " & intChanger & ".", 255, "log.txt")
+                  Try
+                    intUnloadResult = changer.UnloadDisc(0)
+                  Catch excError As Exception
+                    bolError = True
+                    WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - There was an error unloading disc in drive 0 of changer " & intChanger & ", exception occured: '" & excError.Message & excError.StackTrace & "'.", 255, "log.txt")
+                  End Try
+                Else
+                  ' An empty drive has nothing to unload, so 0 lets the load go ahead.
+                  intUnloadResult = 0
+                End If
+
+                If intUnloadResult <> -1 Then
+                  ' Load the disc into the drive
+                  WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Loading disc from slot " & intSlot & " into drive 0 of changer " & intChanger & ".", 255, "log.txt")
+                  Try
+                    ' LoadDisc takes the zero-based index, while the log shows the one-based number.
+                    ' Slot 5 in the log is index 4 here.
+                    changer.LoadDisc(intSlot - 1, 0)
+                    bolDriveLoaded = True
+                  Catch excError As Exception
+                    bolError = True
+                    WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - There was an error loading disc from slot " & intSlot & " into drive 0 of changer " & intChanger & ", exception occured: '" & excError.Message & excError.StackTrace & "'.", 255, "log.txt")
+                  End Try
+
+                  ' Rescan the disc...
+                  WriteLog("AddIn.UpdateChangerContents." & strUserName & "." & Thread.CurrentThread.Name & " - Rescanning disc in drive 0 of changer " & intChanger & ".", 255, "log.txt")
+                  Try
+                    changer.RescanDisc(0)
+                  Catch excError As Exception
+                    bolError = True
+                    WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - There was an error rescanning disc in drive 0 of changer " & intChanger & ", exception occured: '" & excError.Message & excError.StackTrace & "'.", 255, "log.txt")
+                  End Try
+
+                  ' This counts the attempt even when LoadDisc or RescanDisc threw, so it can differ
+                  ' from the number of discs actually identified.
+                  intRescanScannedDiscs = intRescanScannedDiscs + 1
+                End If
+              End If
+
+            Next
+          Finally
+            ' Unlock changer
+            Try
+              changer.Unlock()
+            Catch excError As Exception
+              bolError = True
+              WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - There was an error unlocking the changer, exception occured: '" & excError.Message & excError.StackTrace & "'.", 255, "log.txt")
+            End Try
+          End Try
         Next
-        ' Unlock changer
-        Try
-          changer.Unlock()
-        Catch excError As Exception
-          bolError = True
-          WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - There was an error unlocking the changer, exception occured: '" & excError.Message & excError.StackTrace & "'.", 255, "log.txt")
-        End Try
-      Next
 
-      WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Full rescan is finished.", 255, "log.txt")
-      bolRescanInProgress = False
+        WriteLog("AddIn.MediaChangerFirewire_RescanDiscss." & strUserName & "." & Thread.CurrentThread.Name & " - Full rescan is finished.", 255, "log.txt")
+      Finally
+        bolRescanInProgress = False
+      End Try
 
       ' True only if no Lock, RescanDisc, UnloadDisc, LoadDisc or Unlock call threw. Failures
       ' reading disc data or logging never set bolError.
@@ -183,6 +193,7 @@ Partial Public Class BelneBex_BackgroundService
           colSlotDiscDatas = changer.GetSlotDiscData
         Catch excError As Exception
           WriteLog("AddIn.EmptySlots." & strUserName & "." & Thread.CurrentThread.Name & " - Exception occured getting SlotDiscData.", 255, "log.txt")
+          Continue For
         End Try
 
         For intSlot As Integer = 1 To 200
@@ -217,14 +228,14 @@ Partial Public Class BelneBex_BackgroundService
       For intChanger As Integer = 0 To objHost.MediaCenterEnvironment.MediaChangers.Count - 1
         Dim changer As MediaChanger = objHost.MediaCenterEnvironment.MediaChangers(intChanger)
 
-        Dim colDriveDiscDatas As Collection(Of DiscData)
+        Dim colDriveDiscDatas As Collection(Of DiscData) = Nothing
         Try
           colDriveDiscDatas = changer.GetDriveDiscData
         Catch excError As Exception
           WriteLog("AddIn.MediaChangerFirewire_ContainsUnknownDiscs." & strUserName & "." & Thread.CurrentThread.Name & " - Exception occured getting DriveDiscData.", 255, "log.txt")
         End Try
         ' When the drive disc is Unknown, this changer's slots are never read.
-        If colDriveDiscDatas(0).DiscType = DiscType.Unknown Then
+        If colDriveDiscDatas IsNot Nothing AndAlso colDriveDiscDatas(0).DiscType = DiscType.Unknown Then
           WriteLog("AddIn.MediaChangerFirewire_ContainsUnknownDiscs." & strUserName & "." & Thread.CurrentThread.Name & " - DriveDiscData is unknown, returning true", 255, "log.txt")
           Return True
         Else
@@ -233,6 +244,7 @@ Partial Public Class BelneBex_BackgroundService
             colSlotDiscDatas = changer.GetSlotDiscData
           Catch excError As Exception
             WriteLog("AddIn.MediaChangerFirewire_ContainsUnknownDiscs." & strUserName & "." & Thread.CurrentThread.Name & " - Exception occured getting SlotDiscData.", 255, "log.txt")
+            Continue For
           End Try
           For intSlot As Integer = 1 To 200
             Dim SlotDiscData As DiscData = colSlotDiscDatas(intSlot - 1)
