@@ -60,10 +60,12 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
             End If
 
             WriteLog("AddIn.CopyDVD - Checking if target directory '" & strCopyDVDTargetFolder & "' exists", LogImportance.INFO, "log.txt")
+            Dim bolCreatedTargetFolder As Boolean = False
             If Not Directory.Exists(strCopyDVDTargetFolder) Then
                 WriteLog("AddIn.CopyDVD - Target directory does not exist, creating it '" & strCopyDVDTargetFolder & "'", LogImportance.INFO, "log.txt")
                 Try
                     Directory.CreateDirectory(strCopyDVDTargetFolder)
+                    bolCreatedTargetFolder = True
                 Catch ex As Exception
                     intCopyDVDReturnStatus = -2
                     intCopyDVDReturnMessage = "Creating target directory failed, '" & strCopyDVDTargetFolder & "'."
@@ -128,17 +130,16 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                         CopyDirectory(strCopyDVDSourceDrive & "VIDEO_TS", strCopyDVDTargetFolder & "VIDEO_TS", True)
                     Case "HD DVD"
                         CopyDirectory(strCopyDVDSourceDrive & "HVDVD_TS", strCopyDVDTargetFolder & "HVDVD_TS", True)
-                        CopyDirectory(strCopyDVDSourceDrive & "ADV_OBJ", strCopyDVDTargetFolder & "ADV_OBJ", True)
+                        CopyDirectory(strCopyDVDSourceDrive & "ADV_OBJ", strCopyDVDTargetFolder & "ADV_OBJ", True, 0, CalculateDirectorySize(strCopyDVDSourceDrive & "HVDVD_TS", False))
                     Case "Blu-ray"
                         CopyDirectory(strCopyDVDSourceDrive & "BDMV", strCopyDVDTargetFolder & "BDMV", True)
-                        CopyDirectory(strCopyDVDSourceDrive & "CERTIFICATE", strCopyDVDTargetFolder & "CERTIFICATE", True)
+                        CopyDirectory(strCopyDVDSourceDrive & "CERTIFICATE", strCopyDVDTargetFolder & "CERTIFICATE", True, 0, CalculateDirectorySize(strCopyDVDSourceDrive & "BDMV", True))
                 End Select
             End If
 
-            ' This deletes the whole target folder recursively, including anything that was in it
-            ' before the copy. A cancel arrives here with status 0, so the cancel flag must be
-            ' checked separately.
-            If (intCopyDVDReturnStatus < 0) Or (bolCopyDVDCancel = True) Then
+            ' This deletes the whole target folder recursively, when this copy created it. A cancel
+            ' arrives here with status 0, so the cancel flag must be checked separately.
+            If bolCreatedTargetFolder And ((intCopyDVDReturnStatus < 0) Or (bolCopyDVDCancel = True)) Then
                 Try
                     Directory.Delete(strCopyDVDTargetFolder, True)
                 Catch ex As Exception
@@ -238,11 +239,11 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                         Dim hDestination As System.IO.FileStream = Nothing
                         Dim Buffer(2048) As Byte
                         Dim bytesRead As Integer
-                        hSource = New System.IO.FileStream(strSourceFileInDirectory, FileMode.Open, FileAccess.Read)
-                        ' FileMode.Create overwrites a file of the same name already in the
-                        ' target.
-                        hDestination = New System.IO.FileStream(strTargetDirectory & "\" & shortName, FileMode.Create, FileAccess.Write)
                         Try
+                            hSource = New System.IO.FileStream(strSourceFileInDirectory, FileMode.Open, FileAccess.Read)
+                            ' FileMode.Create overwrites a file of the same name already in the
+                            ' target.
+                            hDestination = New System.IO.FileStream(strTargetDirectory & "\" & shortName, FileMode.Create, FileAccess.Write)
                             Do While 1 = 1 And bolCopyDVDCancel = False
                                 Array.Clear(Buffer, 0, Buffer.Length)
                                 Dim intRetryCounter As Integer = 0
@@ -329,6 +330,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                         For Each strSubSourceDirInDirectory In strSubSourceDirsInDirectory
                             shortSubName = Right(strSubSourceDirInDirectory, Len(strSubSourceDirInDirectory) - InStrRev(strSubSourceDirInDirectory, "\"))
                             CopyDirectory(strSubSourceDirInDirectory, strTargetDirectory & "\" & shortSubName, True, intCurrentSector, intTotalTransferredBytes)
+                            intTotalTransferredBytes += CalculateDirectorySize(strSubSourceDirInDirectory, True)
                         Next
                     End If
 
