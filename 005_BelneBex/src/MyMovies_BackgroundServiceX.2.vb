@@ -222,6 +222,8 @@ Partial Public Class MyMovies_BackgroundServiceX
 
             Common.WriteLog("AddIn.CopyDVD_Start - Source '" & strSourceDrive & "', Target '" & strTargetFolder & "'", 255, "log.txt")
 
+            If bgwWorker.IsBusy Then Exit Sub
+
             Dim strSourceType As String
 
             ' Work out the destination type
@@ -311,6 +313,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                 ' Set before RunWorkerAsync so a poll immediately after starting sees True.
                 ' RunWorkerAsync throws InvalidOperationException if the worker is still busy.
                 bolCopyDVDInProgress = True
+                objCurrentInfo = objInfo
 
                 ' Start the process in the background worker
                 bgwWorker.RunWorkerAsync(objInfo)
@@ -326,6 +329,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                 bgwWorker.WorkerReportsProgress = True
 
                 bolCopyDVDInProgress = True
+                objCurrentInfo = objInfo
 
                 ' Start the process in the background worker
                 bgwWorker.RunWorkerAsync(objInfo)
@@ -365,7 +369,7 @@ Partial Public Class MyMovies_BackgroundServiceX
         Public Sub CopyDVD_ProgressDetails(ByRef intPercentComplete As Integer, ByRef intTotalSizeKB As Integer, ByRef intTransferredKB As Integer, ByRef intTimeElapsed As Integer, ByRef intTimeRemaining As Integer, ByRef intReadRateKB As Integer)
 
             ' Requires a copy to have been started at least once, since objCurrentInfo is set only
-            ' in DoWork.
+            ' when a copy is started.
             intTotalSizeKB = objCurrentInfo.TotalSize
             intTransferredKB = objCurrentInfo.Transferred
 
