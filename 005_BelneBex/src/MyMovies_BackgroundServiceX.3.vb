@@ -16,6 +16,8 @@ Partial Public Class MyMovies_BackgroundServiceX
 
 #Region "Copy DVD"
 
+        Private mlngCopyDVDTransferredBytes As Long = 0
+
         Private Sub CopyDVD()
 
             Common.WriteLog("AddIn.CopyDVD", 255, "log.txt")
@@ -59,6 +61,7 @@ Partial Public Class MyMovies_BackgroundServiceX
             'Create the target directory if it doesn't already exist - check if it exists
             '------------------------------------------------------------------------------------------------------------------
             Common.WriteLog("AddIn.CopyDVD - Checking if target directory '" & strCopyDVDTargetFolder & "' exists", 255, "log.txt")
+            Dim bolCreatedTargetFolder As Boolean = False
             If Directory.Exists(strCopyDVDTargetFolder) = False Then
                 '------------------------------------------------------------------------------------------------------------------
                 'Target doesn't exist, create it.
@@ -66,6 +69,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                 Common.WriteLog("AddIn.CopyDVD - Target directory does not exist, creating it '" & strCopyDVDTargetFolder & "'", 255, "log.txt")
                 Try
                     Directory.CreateDirectory(strCopyDVDTargetFolder)
+                    bolCreatedTargetFolder = True
                 Catch ex As Exception
                     intCopyDVDReturnStatus = -2
                     intCopyDVDReturnMessage = "Creating target directory failed, '" & strCopyDVDTargetFolder & "'."
@@ -123,6 +127,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                 'Copy the DVD
                 '------------------------------------------------------------------------------------------------------------------
                 datCopyDVDStarted = Now()
+                mlngCopyDVDTransferredBytes = 0
 
                 Common.WriteLog("AddIn.CopyDVD - Starting file copy", 255, "log.txt")
                 Select Case strCopyDVDSourceType
@@ -130,18 +135,18 @@ Partial Public Class MyMovies_BackgroundServiceX
                         CopyDirectory(strCopyDVDSourceDrive & "VIDEO_TS", strCopyDVDTargetFolder & "VIDEO_TS", True)
                     Case "HD DVD"
                         CopyDirectory(strCopyDVDSourceDrive & "HVDVD_TS", strCopyDVDTargetFolder & "HVDVD_TS", True)
-                        CopyDirectory(strCopyDVDSourceDrive & "ADV_OBJ", strCopyDVDTargetFolder & "ADV_OBJ", True)
+                        CopyDirectory(strCopyDVDSourceDrive & "ADV_OBJ", strCopyDVDTargetFolder & "ADV_OBJ", True, 0, mlngCopyDVDTransferredBytes)
                     Case "Blu-ray"
                         CopyDirectory(strCopyDVDSourceDrive & "BDMV", strCopyDVDTargetFolder & "BDMV", True)
-                        CopyDirectory(strCopyDVDSourceDrive & "CERTIFICATE", strCopyDVDTargetFolder & "CERTIFICATE", True)
+                        CopyDirectory(strCopyDVDSourceDrive & "CERTIFICATE", strCopyDVDTargetFolder & "CERTIFICATE", True, 0, mlngCopyDVDTransferredBytes)
                 End Select
 
             End If
 
             '------------------------------------------------------------------------------------------------------------------
-            'Delete the target folder if there has been an error or the user hit cancel
+            'Delete the target folder if this copy created it and there has been an error or the user hit cancel
             '------------------------------------------------------------------------------------------------------------------
-            If intCopyDVDReturnStatus < 0 Or bolCopyDVDCancel = True Then
+            If bolCreatedTargetFolder And (intCopyDVDReturnStatus < 0 Or bolCopyDVDCancel = True) Then
                 Try
                     Directory.Delete(strCopyDVDTargetFolder, True)
                 Catch ex As Exception
@@ -197,7 +202,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                     Common.WriteLog("AddIn.CopyDVD - Deleting mymovies.ign file.", 255, "log.txt")
                     Try
                         ' This file is only removed on the success path. On failure or cancel, the
-                        ' folder delete above has already removed it.
+                        ' folder delete above removes it when this copy created the folder.
                         File.Delete(strCopyDVDTargetFolder & "mymovies.ign")
                     Catch ex As Exception
                         'Do Nothing, Couldn't delete file
@@ -265,11 +270,11 @@ Partial Public Class MyMovies_BackgroundServiceX
                         Dim bytContents(2048) As Byte
                         Dim intBytesRead As Integer
 
-                        objSourceFileStream = New FileStream(strSourceFile, FileMode.Open, FileAccess.Read)
-                        ' FileMode.Create truncates a file left over from an earlier copy.
-                        objTargetFileStream = New FileStream(strTargetDirectory & "\" & strFilename, FileMode.Create, FileAccess.Write)
-
                         Try
+                            objSourceFileStream = New FileStream(strSourceFile, FileMode.Open, FileAccess.Read)
+                            ' FileMode.Create truncates a file left over from an earlier copy.
+                            objTargetFileStream = New FileStream(strTargetDirectory & "\" & strFilename, FileMode.Create, FileAccess.Write)
+
                             ' This loop only ends on cancel or through one of the Exit While
                             ' statements.
                             While 1 = 1 And bolCopyDVDCancel = False
@@ -313,6 +318,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                                         End Try
 
                                         intTotalTransferredBytes += intBytesRead
+                                        mlngCopyDVDTransferredBytes = intTotalTransferredBytes
                                         ' Up to and including 1024 bytes reports 0 KB. Beyond
                                         ' that, 3,072,000 bytes reports 3000 KB.
                                         If intTotalTransferredBytes > 1024 Then
@@ -358,7 +364,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                         End If
 
                         ' A cancel is not reported as an error. The status is set back to 0 with
-                        ' the cancelled message, so CopyDVD deletes the target folder because of
+                        ' the cancelled message, so CopyDVD deletes a target folder it created because of
                         ' the cancel flag and shows neither the completed nor the failed dialog.
                         If intCopyDVDReturnStatus < 0 Or bolCopyDVDCancel = True Then
                             If bolCopyDVDCancel Then
@@ -382,6 +388,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                             ' target path, so the tree is mirrored.
                             Dim strSubDirectoryName As String = Microsoft.VisualBasic.Right(strSubSourceDirectory, Microsoft.VisualBasic.Len(strSubSourceDirectory) - Microsoft.VisualBasic.InStrRev(strSubSourceDirectory, "\"))
                             CopyDirectory(strSubSourceDirectory, strTargetDirectory & "\" & strSubDirectoryName, True, intCurrentSector, intTotalTransferredBytes)
+                            intTotalTransferredBytes = mlngCopyDVDTransferredBytes
                         Next
                     End If
 
@@ -401,6 +408,7 @@ Partial Public Class MyMovies_BackgroundServiceX
             Common.WriteLog("AddIn.CopyDVD.CalculateDirectorySize - Source '" & strSourceDirectory & "', Recursive '" & bolRecursive.ToString & "'.", 255, "log.txt")
 
             Dim intTotalSize As Int64 = 0
+            If Directory.Exists(strSourceDirectory) = False Then Return intTotalSize
 
             'Calculate the size of all the files in the current directory
             Dim strFiles() As String = Directory.GetFiles(strSourceDirectory)
