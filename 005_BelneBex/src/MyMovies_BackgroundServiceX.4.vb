@@ -197,10 +197,12 @@ Partial Public Class MyMovies_BackgroundServiceX
                 If intVersion < Database.intCurrentDatabaseVersion Then
                     Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Database version was '" & intVersion & "', expected '" & Database.intCurrentDatabaseVersion & "'", 255, "log.txt")
                     objHost.HostControl.Dialog(LocalizationString(10476, "", False), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
+                    CloseConn(objConn)
                     Exit Sub
                 ElseIf intVersion > Database.intCurrentDatabaseVersion Then
                     Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Database version was '" & intVersion & "', expected '" & Database.intCurrentDatabaseVersion & "'", 255, "log.txt")
                     objHost.HostControl.Dialog(LocalizationString(10478, "", False), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
+                    CloseConn(objConn)
                     Exit Sub
                 End If
 
@@ -312,8 +314,8 @@ Partial Public Class MyMovies_BackgroundServiceX
                             End If
                         End If
 
-                        ' This question sets the final value of intResponse, replacing whatever
-                        ' the country step set. "Ask me later" sets -1, so
+                        ' A decline (0) from the country step above is kept unless the user
+                        ' picks "Ask me later", which sets -1, so
                         ' ChangerMonitoringEnabled stays unset and the whole changer question
                         ' repeats on the next launch.
                         If GetUserConfiguration("ChangerRemovedTitle", "Background Service", Nothing, Nothing) Is Nothing Then
@@ -326,11 +328,11 @@ Partial Public Class MyMovies_BackgroundServiceX
                             If intResponseRemoved = 100 Then
                                 Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - User responded 'Remove' to question weather or not to keep discs in Media Changers.", 255, "log.txt")
                                 SetUserConfiguration("ChangerRemovedTitle", "Remove", "Background Service", True, Nothing)
-                                intResponse = 1
+                                If intResponse <> 0 Then intResponse = 1
                             ElseIf intResponseRemoved = 101 Then
                                 Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - User responded 'Keep' to question weather or not to keep discs in Media Changers.", 255, "log.txt")
                                 SetUserConfiguration("ChangerRemovedTitle", "Keep", "Background Service", True, Nothing)
-                                intResponse = 1
+                                If intResponse <> 0 Then intResponse = 1
                             Else
                                 Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - User responded 'Ask me later' to question weather or not to keep discs in Media Changers.", 255, "log.txt")
                                 objHost.HostControl.Dialog(LocalizationString(22308, "", False), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
@@ -338,7 +340,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                             End If
                         Else
                             Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Changer remove title is already configured.", 255, "log.txt")
-                            intResponse = 1
+                            If intResponse <> 0 Then intResponse = 1
                         End If
 
                         ' 1 enables changer monitoring. 0 disables it and explains why. -1 writes
@@ -396,7 +398,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                                         SetUserConfiguration("AcceptUSorUK", [Boolean].TrueString, "", True, Nothing)
                                     Else
                                         Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - User did not want to use US or UK data, disabling Media Changer monitoring.", 255, "log.txt")
-                                        SetUserConfiguration("ChangerMonitoringEnabled", 0, "", True, Nothing)
+                                        SetUserConfiguration("ChangerMonitoringEnabled", 0, "Background Service", True, Nothing)
                                         lngResult = 0
                                     End If
                                 End If
