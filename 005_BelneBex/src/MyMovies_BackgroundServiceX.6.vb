@@ -40,6 +40,7 @@ Partial Public Class MyMovies_BackgroundServiceX
 
             WriteLog("AddIn.MediaChangerFirewire_AddItems- Open objConn", 255, "log.txt")
             BelneBex.Database.OpenConn(objConnNew)
+            Try
 
             addChangerDiscData = New ArrayList
             knownChangerDiscData = New ArrayList
@@ -52,6 +53,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                     drvDiscData = changer.DriveDiscData
                 Catch ex As Exception
                     WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Exception occured getting DriveDiscData.", 255, "log.txt")
+                    Exit Sub
                 End Try
 
                 Select Case drvDiscData(0).DiscType
@@ -89,6 +91,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                     slotDiscData = changer.SlotDiscData
                 Catch ex As Exception
                     WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Exception occured getting SlotDiscData.", 255, "log.txt")
+                    Exit Sub
                 End Try
 
                 For j As Integer = 1 To 200
@@ -203,18 +206,18 @@ Partial Public Class MyMovies_BackgroundServiceX
                     If (intAddType = 4) Then
                         If (GetUserConfiguration("ChangerRemovedTitle", "Background Service", "Remove", Nothing) = "Keep") Then
                             WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Title with id '" & intTitleId & "' was originally added from a changer, user setting says to keep titles. Queing it to be kept.", 255, "log.txt")
-                            If knownDiscIds.Contains(intTitleId) = False Then
+                            If knownDiscIds.Contains(intTitleId) = False And toKeepCopies.Contains(intTitleId) = False Then
                                 toKeepCopies.Add(intTitleId)
                             End If
                         Else
                             WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Title with id '" & intTitleId & "' was originally added from a changer, user setting says to remove titles. Queing it to be deleted.", 255, "log.txt")
-                            If knownDiscIds.Contains(intTitleId) = False Then
+                            If knownDiscIds.Contains(intTitleId) = False And toRemoveTitles.Contains(intTitleId) = False Then
                                 toRemoveTitles.Add(intTitleId)
                             End If
                         End If
                     Else
                         WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Title with id '" & intTitleId & "' was originally added from as offline title. Queing it to be kept.", 255, "log.txt")
-                        If knownDiscIds.Contains(intTitleId) = False Then
+                        If knownDiscIds.Contains(intTitleId) = False And toKeepCopies.Contains(intTitleId) = False Then
                             toKeepCopies.Add(intTitleId)
                         End If
                     End If
@@ -753,6 +756,12 @@ Partial Public Class MyMovies_BackgroundServiceX
                     objHost.HostControl.Dialog(LocalizationString(22452, "", False), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
                 End If
             End If
+
+            Finally
+                If objConnNew.State <> System.Data.ConnectionState.Closed Then
+                    BelneBex.Database.CloseConn(objConnNew)
+                End If
+            End Try
 
             WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Finished updating changers.", 255, "log.txt")
 
