@@ -108,8 +108,9 @@ Partial Public Class BelneBex_BackgroundService
                 If _
                     strUserName.ToLower.StartsWith("mcx") Then
                     Try
-                        intPort = intPort + CInt(strUserName.Remove(1, 3))
+                        intPort = intPort + CInt(strUserName.Remove(0, 3))
                     Catch ex As Exception
+                        Common.WriteLog("AddIn.Remoting_RegistrerEvents." & strUserName & "." & Threading.Thread.CurrentThread.Name & " - Failed: '" & ex.Message & "'.", Common.DebugLevel.Notification, "log.txt")
                         Exit Sub
                     End Try
                 End If
