@@ -118,6 +118,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                 Dim dictProperties As IDictionary = New Hashtable
                 dictProperties("port") = intPort.ToString
                 dictProperties("name") = "MyMovies"
+                dictProperties("rejectRemoteRequests") = True
                 objServerProvider.Next = objIpInjector
 
                 Dim objChannel As IChannel = New TcpChannel(dictProperties, objClientProvider, objServerProvider)
@@ -143,6 +144,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                     Try
                         intPort += CInt(strUserName.Remove(0, 3))
                     Catch ex As Exception
+                        Common.WriteLog("AddIn.Remoting_RegistrerEvents." + strUserName + "." + Thread.CurrentThread.Name + " - Failed: '" + ex.Message + "'.", LogIndentation.None, "log.txt")
                         Return
                     End Try
                 End If
@@ -154,6 +156,7 @@ Partial Public Class MyMovies_BackgroundServiceX
 
             Dim dictProperties As IDictionary = New Hashtable
             dictProperties("port") = 0
+            dictProperties("rejectRemoteRequests") = True
 
             Dim objChannel As New TcpChannel(dictProperties, objClientProvider, objServerProvider)
             ChannelServices.RegisterChannel(objChannel)
