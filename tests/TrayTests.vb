@@ -328,10 +328,9 @@ Public Class TrayTests
         End Try
     End Sub
 
-    ''' <summary>What the disc-insert message does: the drive in strDiscInserted, and DiscInserted on a thread of its own.</summary>
+    ''' <summary>What the disc-insert message does: DiscInsertedOnDrive on a thread of its own, handed the drive.</summary>
     Private Shared Sub InsertDisc(ByVal strDrive As String)
-        typForm.GetField("strDiscInserted", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, strDrive)
-        Dim thrInserted As New Thread(Sub() typForm.GetMethod("DiscInserted", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(OpenWindows().OfType(Of DefaultForm)().First(), Nothing))
+        Dim thrInserted As New Thread(Sub() typForm.GetMethod("DiscInsertedOnDrive", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(OpenWindows().OfType(Of DefaultForm)().First(), {strDrive}))
         thrInserted.Start()
     End Sub
 

@@ -62,6 +62,7 @@ Partial Public Class DefaultForm
     Private strProgramVersion As String = ""
     Private intMonitoringAdded As Integer = 0
     Private intMonitoringDeleted As Integer = 0
+    Private objMonitoringLock As New Object
     Private datMonitoringLastChange As Date = Nothing
     Private tmrCheckLibrary As New Timers.Timer
     Private TrayControl As New CDTrayControl
@@ -452,8 +453,9 @@ Partial Public Class DefaultForm
 
         If Not GetMachineConfiguration("BackupOrRestoreInProgress", , 0) = 1 Then
             'Connect to the database.
+            Dim cnnDB As Data.Common.DbConnection = Nothing
             Try
-                Dim cnnDB As Data.Common.DbConnection = Data.Common.DbProviderFactories.GetFactory(GetDatabaseProviderName).CreateConnection
+                cnnDB = Data.Common.DbProviderFactories.GetFactory(GetDatabaseProviderName).CreateConnection
                 cnnDB.ConnectionString = GetConnectionString(30)
                 Try
                     Database.OpenConn(cnnDB)
@@ -536,17 +538,19 @@ Partial Public Class DefaultForm
                                 ' one balloon. Each count is reset once it has been shown.
                                 If intMonitoringAdded > 0 Or intMonitoringDeleted > 0 Then
                                     If DateDiff(DateInterval.Second, datMonitoringLastChange, Now) >= 30 Then
-                                        If intMonitoringAdded > 0 And intMonitoringDeleted > 0 Then
-                                            ShowBalloonTip(3000, LocalizationString(23334), String.Format(LocalizationString(23333), intMonitoringAdded, intMonitoringDeleted), ToolTipIcon.Info)
-                                            intMonitoringAdded = 0
-                                            intMonitoringDeleted = 0
-                                        ElseIf intMonitoringAdded > 0 Then
-                                            ShowBalloonTip(3000, LocalizationString(23330), String.Format(LocalizationString(23331), intMonitoringAdded), ToolTipIcon.Info)
-                                            intMonitoringAdded = 0
-                                        ElseIf intMonitoringDeleted > 0 Then
-                                            ShowBalloonTip(3000, LocalizationString(23329), String.Format(LocalizationString(23332), intMonitoringDeleted), ToolTipIcon.Info)
-                                            intMonitoringDeleted = 0
-                                        End If
+                                        SyncLock objMonitoringLock
+                                            If intMonitoringAdded > 0 And intMonitoringDeleted > 0 Then
+                                                ShowBalloonTip(3000, LocalizationString(23334), String.Format(LocalizationString(23333), intMonitoringAdded, intMonitoringDeleted), ToolTipIcon.Info)
+                                                intMonitoringAdded = 0
+                                                intMonitoringDeleted = 0
+                                            ElseIf intMonitoringAdded > 0 Then
+                                                ShowBalloonTip(3000, LocalizationString(23330), String.Format(LocalizationString(23331), intMonitoringAdded), ToolTipIcon.Info)
+                                                intMonitoringAdded = 0
+                                            ElseIf intMonitoringDeleted > 0 Then
+                                                ShowBalloonTip(3000, LocalizationString(23329), String.Format(LocalizationString(23332), intMonitoringDeleted), ToolTipIcon.Info)
+                                                intMonitoringDeleted = 0
+                                            End If
+                                        End SyncLock
 
                                         'Check again in ten seconds.
                                         tmrCheckLibrary.Interval = 10000
@@ -582,6 +586,7 @@ Partial Public Class DefaultForm
                 WriteLog("Tray.CheckLibraryTimer_Elapsed - Exception occurred, trying again in one minute.")
 
                 'Catch error, and check again in one minute.
+                Database.CloseConn(cnnDB)
                 CaughtException(ex)
                 tmrCheckLibrary.Interval = 60000
                 tmrCheckLibrary.Enabled = True
@@ -625,8 +630,10 @@ Partial Public Class DefaultForm
         'Received the notification of an added title
         WriteLog("CollectionManagement.CreatedItem - Title added '" & strTitle & "'")
 
-        datMonitoringLastChange = Now
-        intMonitoringAdded += 1
+        SyncLock objMonitoringLock
+            datMonitoringLastChange = Now
+            intMonitoringAdded += 1
+        End SyncLock
 
         WriteLog("CollectionManagement.CreatedItem - Setting library time to check again in 10 seconds")
         ' Brings the next library pass forward to 10 seconds.
@@ -641,8 +648,10 @@ Partial Public Class DefaultForm
     ''' </summary>
     Private Sub DeletedItem(ByVal strType As String, ByVal strTitle As String, ByVal strBarcode As String)
         'Received the notification of a deleted title
-        datMonitoringLastChange = Now
-        intMonitoringDeleted += 1
+        SyncLock objMonitoringLock
+            datMonitoringLastChange = Now
+            intMonitoringDeleted += 1
+        End SyncLock
 
         WriteLog("CollectionManagement.CreatedItem - Setting library time to check again in 10 seconds")
         tmrCheckLibrary.Interval = 10000
@@ -1204,57 +1213,58 @@ Partial Public Class DefaultForm
         WriteLog("Tray.ReadDiscId")
 
         WriteLog("Tray.ReadDiscId - Locking Tray")
-        TrayControl.LockTray("//./" & strDrive.Substring(1, 2))
+        TrayControl.LockTray("//./" & strDrive.Substring(0, 2))
 
         Dim strDiscId As String = Nothing
+        Try
 
-        ' HD DVD and Blu-ray IDs are the SHA-1 of the first key or ID file found, written as 40
-        ' upper-case hex digits; DVD IDs come from GetDiscId. The candidate order decides which
-        ' file wins, so changing it changes the ID of discs that carry several.
-        If strType = "HD DVD" Or strType = "Blu-ray" Then
-            WriteLog("Tray.ReadDiscId - Reading disc id for HD-DVD or Blu-ray")
+            ' HD DVD and Blu-ray IDs are the SHA-1 of the first key or ID file found, written as 40
+            ' upper-case hex digits; DVD IDs come from GetDiscId. The candidate order decides which
+            ' file wins, so changing it changes the ID of discs that carry several.
+            If strType = "HD DVD" Or strType = "Blu-ray" Then
+                WriteLog("Tray.ReadDiscId - Reading disc id for HD-DVD or Blu-ray")
 
-            Dim sha As New System.Security.Cryptography.SHA1CryptoServiceProvider
-            Dim strmFileHDDVD As FileStream = Nothing
+                Dim sha As New System.Security.Cryptography.SHA1CryptoServiceProvider
+                Dim strmFileHDDVD As FileStream = Nothing
 
-            If strType = "HD DVD" Then
-                If File.Exists(strDrive & "\AACS\VTKF000.AACS") Then
-                    strmFileHDDVD = New FileStream(strDrive & "\AACS\VTKF000.AACS", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
-                ElseIf File.Exists(strDrive & "\AACS\VTKF.AACS") Then
-                    strmFileHDDVD = New FileStream(strDrive & "\AACS\VTKF.AACS", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
-                ElseIf File.Exists(strDrive & "\SLY!\VTKF000.AACS") Then
-                    strmFileHDDVD = New FileStream(strDrive & "\SLY!\VTKF000.AACS", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
-                ElseIf File.Exists(strDrive & "\ANY!\VTKF000.AACS") Then
-                    strmFileHDDVD = New FileStream(strDrive & "\ANY!\VTKF000.AACS", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
-                ElseIf File.Exists(strDrive & "\!ANY\VTKF000.AACS") Then
-                    strmFileHDDVD = New FileStream(strDrive & "\!ANY\VTKF000.AACS", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
-                ElseIf File.Exists(strDrive & "\!SLY\VTKF000.AACS") Then
-                    strmFileHDDVD = New FileStream(strDrive & "\!SLY\VTKF000.AACS", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
-                ElseIf File.Exists(strDrive & "\ADV_OBJ\DISCID.DAT") Then
-                    strmFileHDDVD = New FileStream(strDrive & "\ADV_OBJ\DISCID.DAT", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
+                If strType = "HD DVD" Then
+                    If File.Exists(strDrive & "\AACS\VTKF000.AACS") Then
+                        strmFileHDDVD = New FileStream(strDrive & "\AACS\VTKF000.AACS", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
+                    ElseIf File.Exists(strDrive & "\AACS\VTKF.AACS") Then
+                        strmFileHDDVD = New FileStream(strDrive & "\AACS\VTKF.AACS", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
+                    ElseIf File.Exists(strDrive & "\SLY!\VTKF000.AACS") Then
+                        strmFileHDDVD = New FileStream(strDrive & "\SLY!\VTKF000.AACS", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
+                    ElseIf File.Exists(strDrive & "\ANY!\VTKF000.AACS") Then
+                        strmFileHDDVD = New FileStream(strDrive & "\ANY!\VTKF000.AACS", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
+                    ElseIf File.Exists(strDrive & "\!ANY\VTKF000.AACS") Then
+                        strmFileHDDVD = New FileStream(strDrive & "\!ANY\VTKF000.AACS", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
+                    ElseIf File.Exists(strDrive & "\!SLY\VTKF000.AACS") Then
+                        strmFileHDDVD = New FileStream(strDrive & "\!SLY\VTKF000.AACS", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
+                    ElseIf File.Exists(strDrive & "\ADV_OBJ\DISCID.DAT") Then
+                        strmFileHDDVD = New FileStream(strDrive & "\ADV_OBJ\DISCID.DAT", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
+                    End If
+                Else
+                    If File.Exists(strDrive & "\AACS\Unit_Key_RO.inf") Then
+                        strmFileHDDVD = New FileStream(strDrive & "\AACS\Unit_Key_RO.inf", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
+                    ElseIf File.Exists(strDrive & "\SLY!\Unit_Key_RO.inf") Then
+                        strmFileHDDVD = New FileStream(strDrive & "\SLY!\Unit_Key_RO.inf", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
+                    ElseIf File.Exists(strDrive & "\ANY!\Unit_Key_RO.inf") Then
+                        strmFileHDDVD = New FileStream(strDrive & "\ANY!\Unit_Key_RO.inf", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
+                    ElseIf File.Exists(strDrive & "\!ANY\Unit_Key_RO.inf") Then
+                        strmFileHDDVD = New FileStream(strDrive & "\!ANY\Unit_Key_RO.inf", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
+                    ElseIf File.Exists(strDrive & "\!SLY\Unit_Key_RO.inf") Then
+                        strmFileHDDVD = New FileStream(strDrive & "\!SLY\Unit_Key_RO.inf", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
+                    End If
                 End If
-            Else
-                If File.Exists(strDrive & "\AACS\Unit_Key_RO.inf") Then
-                    strmFileHDDVD = New FileStream(strDrive & "\AACS\Unit_Key_RO.inf", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
-                ElseIf File.Exists(strDrive & "\SLY!\Unit_Key_RO.inf") Then
-                    strmFileHDDVD = New FileStream(strDrive & "\SLY!\Unit_Key_RO.inf", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
-                ElseIf File.Exists(strDrive & "\ANY!\Unit_Key_RO.inf") Then
-                    strmFileHDDVD = New FileStream(strDrive & "\ANY!\Unit_Key_RO.inf", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
-                ElseIf File.Exists(strDrive & "\!ANY\Unit_Key_RO.inf") Then
-                    strmFileHDDVD = New FileStream(strDrive & "\!ANY\Unit_Key_RO.inf", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
-                ElseIf File.Exists(strDrive & "\!SLY\Unit_Key_RO.inf") Then
-                    strmFileHDDVD = New FileStream(strDrive & "\!SLY\Unit_Key_RO.inf", FileMode.Open, FileAccess.Read, FileShare.Read, 4096)
-                End If
-            End If
 
-            ' When no candidate file exists, the ID stays Nothing.
-            If Not strmFileHDDVD Is Nothing Then
-                Dim hsh() As Byte
-                Try
-                    hsh = sha.ComputeHash(strmFileHDDVD)
+                ' When no candidate file exists, the ID stays Nothing.
+                If Not strmFileHDDVD Is Nothing Then
+                    Dim hsh() As Byte
+                    Try
+                        hsh = sha.ComputeHash(strmFileHDDVD)
                 Finally
-                    ' The stream is closed even when hashing throws.
-                    strmFileHDDVD.Dispose()
+                        ' The stream is closed even when hashing throws.
+                        strmFileHDDVD.Dispose()
                 End Try
 
                 strDiscId = BitConverter.ToString(hsh).Replace("-", "")
@@ -1270,8 +1280,10 @@ Partial Public Class DefaultForm
             End If
         End If
 
+        Finally
         WriteLog("Tray.ReadDiscId - Unlocking tray")
-        TrayControl.UnLockTray("//./" & strDrive.Substring(1, 2))
+        TrayControl.UnLockTray("//./" & strDrive.Substring(0, 2))
+        End Try
 
         Return strDiscId
     End Function
@@ -1305,15 +1317,15 @@ Partial Public Class DefaultForm
                                   msg.LParam, _
                                   GetType(DEV_BROADCAST_VOLUME)), _
                                   DEV_BROADCAST_VOLUME)
-                    ' Set before the thread starts because DiscInserted reads the drive from this
-                    ' shared field, for example "E:\".
+                    ' Set before the thread starts; the value is handed to the new thread, where
+                    ' DiscInserted reads the drive from this field, for example "E:\".
                     strDiscInserted = Chr(Me.FirstDriveFromMask(dbch_volume.dbcv_unitmask)) & ":\"
 
                     ' The lookup runs off the UI thread so the window keeps pumping messages while
                     ' the disc is read and the web service answers.
-                    Dim thrNewThread As New Threading.Thread(AddressOf DiscInserted)
+                    Dim thrNewThread As New Threading.Thread(AddressOf DiscInsertedOnDrive)
                     thrNewThread.Name = "DiscInserted-" & strDiscInserted & "-" & Guid.NewGuid.ToString
-                    thrNewThread.Start()
+                    thrNewThread.Start(strDiscInserted)
                 Else
                     WriteLog("Tray.OnDeviceChange - Prior event handled '" & CStr(intSecondsSinceLastEvent) & "' seconds ago.")
                 End If
@@ -1323,7 +1335,12 @@ Partial Public Class DefaultForm
         End If
     End Sub
 
-    Private Shared strDiscInserted As String
+    <ThreadStatic()> Private Shared strDiscInserted As String
+
+    Private Sub DiscInsertedOnDrive(ByVal objDrive As Object)
+        strDiscInserted = CStr(objDrive)
+        DiscInserted()
+    End Sub
 
     ''' <summary>
     ''' Maps the lowest set bit of a volume unit mask to its drive letter, bit 0 being A. For a mask
