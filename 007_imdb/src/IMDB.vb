@@ -646,7 +646,7 @@ Public Class IMDB
                             End If
 
                             'Get the next star
-                            If InStr(InStr(intStartPosition, strFullCreditsHTML, "<td class=""nm"">"), strFullCreditsHTML, "</tr>") > -1 Then
+                            If InStr(intStartPosition, strFullCreditsHTML, "<td class=""nm"">") > 0 AndAlso InStr(InStr(intStartPosition, strFullCreditsHTML, "<td class=""nm"">"), strFullCreditsHTML, "</tr>") > 0 Then
                                 intStartPosition = InStr(InStr(intStartPosition, strFullCreditsHTML, "<td class=""nm"">"), strFullCreditsHTML, "</tr>") + 5
                             Else
                                 intStartPosition = -1
@@ -674,47 +674,51 @@ Public Class IMDB
 
                 If strCoverURL <> "" Then
                     Try
-                        Dim strmDownload As Stream = Me.DownloadWebDataStream(strCoverURL)
-                        intCurrentProcessNumber = 5
-                        If strmDownload IsNot Nothing Then
-                            ' A failure to create the directory is ignored here and reported
-                            ' through the Exists check just below.
-                            If Not Directory.Exists(strTemporaryStorage) Then
-                                Try
-                                    Directory.CreateDirectory(strTemporaryStorage)
-                                Catch ex As Exception
+                        Using strmDownload As Stream = Me.DownloadWebDataStream(strCoverURL)
+                            intCurrentProcessNumber = 5
+                            If strmDownload IsNot Nothing Then
+                                ' A failure to create the directory is ignored here and reported
+                                ' through the Exists check just below.
+                                If Not Directory.Exists(strTemporaryStorage) Then
+                                    Try
+                                        Directory.CreateDirectory(strTemporaryStorage)
+                                    Catch ex As Exception
 
-                                End Try
-                            End If
-                            If Directory.Exists(strTemporaryStorage) Then
-                                Dim imgToSave As Image = Image.FromStream(strmDownload)
-                                ' A new GUID per image keeps names unique, so repeated retrievals
-                                ' never overwrite each other's files.
-                                Dim guiName As Guid = Guid.NewGuid()
-                                Dim strGUIDName As String = guiName.ToString()
-                                ' strTemporaryStorage is joined to the file name with no
-                                ' separator, so the path set through TemporaryStorage must end
-                                ' with a directory separator.
-                                Dim strImageName As String = strTemporaryStorage & strGUIDName & ".jpg"
+                                    End Try
+                                End If
+                                If Directory.Exists(strTemporaryStorage) Then
+                                    Dim imgToSave As Image = Image.FromStream(strmDownload)
+                                    ' A new GUID per image keeps names unique, so repeated retrievals
+                                    ' never overwrite each other's files.
+                                    Dim guiName As Guid = Guid.NewGuid()
+                                    Dim strGUIDName As String = guiName.ToString()
+                                    ' strTemporaryStorage is joined to the file name with no
+                                    ' separator, so the path set through TemporaryStorage must end
+                                    ' with a directory separator.
+                                    Dim strImageName As String = strTemporaryStorage & strGUIDName & ".jpg"
 
-                                imgToSave.Save(strImageName, ImageFormat.Jpeg)
-                                imgToSave.Dispose()
-                                strmDownload.Close()
+                                    Try
+                                        imgToSave.Save(strImageName, ImageFormat.Jpeg)
+                                    Finally
+                                        imgToSave.Dispose()
+                                    End Try
+                                    strmDownload.Close()
 
-                                arrReleaseFileTitles.Add(strImageName)
+                                    arrReleaseFileTitles.Add(strImageName)
 
-                                Dim nodImage As XmlNode = xmlDoc.CreateElement("Image")
-                                SetNodeAttribute(nodImage, "Type", "FrontCover")
-                                Dim nodImageLocation As XmlNode = xmlDoc.CreateElement("Location")
-                                nodImageLocation.InnerText = strImageName
-                                nodImage.AppendChild(nodImageLocation)
-                                nodImages.AppendChild(nodImage)
+                                    Dim nodImage As XmlNode = xmlDoc.CreateElement("Image")
+                                    SetNodeAttribute(nodImage, "Type", "FrontCover")
+                                    Dim nodImageLocation As XmlNode = xmlDoc.CreateElement("Location")
+                                    nodImageLocation.InnerText = strImageName
+                                    nodImage.AppendChild(nodImageLocation)
+                                    nodImages.AppendChild(nodImage)
+                                Else
+                                    strCurrentProcessDescription = "Download image failed, temporary storage not found."
+                                End If
                             Else
-                                strCurrentProcessDescription = "Download image failed, temporary storage not found."
+                                strCurrentProcessDescription = "Download image failed: " & strCoverURL
                             End If
-                        Else
-                            strCurrentProcessDescription = "Download image failed: " & strCoverURL
-                        End If
+                        End Using
                     Catch ex As Exception
                         strCurrentProcessDescription = "Download image failed: " & ex.Message
                     End Try
@@ -847,25 +851,29 @@ Public Class IMDB
                         ' A failed headshot download is ignored. The person is returned with no
                         ' Image node.
                         Try
-                            Dim strmDownload As Stream = Me.DownloadWebDataStream(strImageSource)
-                            If strmDownload IsNot Nothing Then
-                                Dim imgToSave As Image = Image.FromStream(strmDownload)
-                                Dim guiName As Guid = Guid.NewGuid()
-                                Dim strGUIDName As String = guiName.ToString()
-                                Dim strImageName As String = strTemporaryStorage & strGUIDName & ".jpg"
-                                imgToSave.Save(strImageName, ImageFormat.Jpeg)
-                                imgToSave.Dispose()
-                                strmDownload.Close()
+                            Using strmDownload As Stream = Me.DownloadWebDataStream(strImageSource)
+                                If strmDownload IsNot Nothing Then
+                                    Dim imgToSave As Image = Image.FromStream(strmDownload)
+                                    Dim guiName As Guid = Guid.NewGuid()
+                                    Dim strGUIDName As String = guiName.ToString()
+                                    Dim strImageName As String = strTemporaryStorage & strGUIDName & ".jpg"
+                                    Try
+                                        imgToSave.Save(strImageName, ImageFormat.Jpeg)
+                                    Finally
+                                        imgToSave.Dispose()
+                                    End Try
+                                    strmDownload.Close()
 
-                                arrReleaseFileTitles.Add(strImageName)
+                                    arrReleaseFileTitles.Add(strImageName)
 
-                                Dim nodImage As XmlNode = xmlDoc.CreateElement("Image")
-                                SetNodeAttribute(nodImage, "Type", "Headshot")
-                                Dim nodImageLocation As XmlNode = xmlDoc.CreateElement("Location")
-                                nodImageLocation.InnerText = strImageName
-                                nodImage.AppendChild(nodImageLocation)
-                                nodImages.AppendChild(nodImage)
-                            End If
+                                    Dim nodImage As XmlNode = xmlDoc.CreateElement("Image")
+                                    SetNodeAttribute(nodImage, "Type", "Headshot")
+                                    Dim nodImageLocation As XmlNode = xmlDoc.CreateElement("Location")
+                                    nodImageLocation.InnerText = strImageName
+                                    nodImage.AppendChild(nodImageLocation)
+                                    nodImages.AppendChild(nodImage)
+                                End If
+                            End Using
                         Catch ex As Exception
 
                         End Try
@@ -979,10 +987,13 @@ Public Class IMDB
                 ' read the web page:
                 Dim strOutput As String
 
-                strOutput = ioStreamReader.ReadToEnd()
-                strmResponse.Close()
-                ioStreamReader.Close()
-                httpResp.Close()
+                Try
+                    strOutput = ioStreamReader.ReadToEnd()
+                Finally
+                    strmResponse.Close()
+                    ioStreamReader.Close()
+                    httpResp.Close()
+                End Try
 
                 Return strOutput
             Else
