@@ -313,20 +313,27 @@ Public Class AddInTests
     Public Sub ParentalControlHidesTitlesUntilThePinUnlocksThem()
         Common.SetMachineConfiguration("Pin", "1234", "Parental Controls")
         Common.SetMachineConfiguration("MaxAllowed", 6, "Parental Controls")
+        ' A series above the TV limit, which the unlocked search finds too.
+        Common.SetMachineConfiguration("MaxTVAllowed", 2, "Parental Controls")
+        AddInFixture.Execute("INSERT INTO tblTitles (intId, nvcLocalTitle, bitTV, intCertification) VALUES (807, 'Doctor Who', 1, 5); INSERT INTO tblTitlePersonal (intTitle) VALUES (807)")
         Try
             Dim strOutput As String = RunHost("Movies", "MovieCollection.Items", "Application.ChangeParental()",
                                               "Application.CheckParentalControlPin(""4321"")", "Application.ParentalControlPINDeclined", "Application.ParentalControlsUnlocked",
                                               "Application.CheckParentalControlPin(""1234"")", "Application.ParentalControlPINConfirmed", "Application.UnlockParentalControls()",
-                                              "MovieCollection.Items", "Application.ChangeParental()", "MovieCollection.Items")
+                                              "MovieCollection.Items", "Application.Search(""Movies"", ""Doctor"")", "Application.SearchResults.SharedItems",
+                                              "Application.ChangeParental()", "MovieCollection.Items")
             Dim lstLists As List(Of String()) = Lists(strOutput)
             Assert.Equal({"Finding Nemo", "Heat", "The Matrix Trilogy"}, lstLists(0))
             Assert.Contains("[Page] resx://MyMovies/MyMovies.Resources/ParentalControlPinInput", strOutput)
             Assert.Contains("Nothing" & vbLf & "True" & vbLf & "False" & vbLf & "Nothing" & vbLf & "True", strOutput)
-            Assert.Equal({"Finding Nemo", "Heat", "John Wick", "The Matrix Trilogy"}, lstLists(1))
-            Assert.Equal({"Finding Nemo", "Heat", "The Matrix Trilogy"}, lstLists(2))
+            Assert.Equal({"Doctor Who", "Finding Nemo", "Heat", "John Wick", "The Matrix Trilogy"}, lstLists(1))
+            Assert.Equal({"Doctor Who"}, lstLists(2))
+            Assert.Equal({"Finding Nemo", "Heat", "The Matrix Trilogy"}, lstLists(3))
         Finally
             Common.SetMachineConfiguration("Pin", Nothing, "Parental Controls")
             Common.SetMachineConfiguration("MaxAllowed", Nothing, "Parental Controls")
+            Common.SetMachineConfiguration("MaxTVAllowed", Nothing, "Parental Controls")
+            AddInFixture.Execute("DELETE FROM tblTitles WHERE intId = 807")
         End Try
     End Sub
 

@@ -845,6 +845,7 @@ Public Class Application
                             ' Local copies, so the unlock override below changes only this
                             ' query and never the stored limits.
                             Dim intParentalLevel As Integer = Me.intParentalLevel
+                            Dim intParentalTVLevel As Integer = Me.intParentalTVLevel
                             Dim bolBlockUnrated As Boolean = Me.bolBlockUnrated
                             Dim intCategoryRestrict As Integer = Me.intCategoryRestriction
                             Dim intCategoryExclude As Integer = Me.intCategoryExclude
@@ -853,6 +854,7 @@ Public Class Application
                             'Check if unlocked, if so disable all parental controls
                             If Me.ParentalControlsUnlocked = True Then
                                 intParentalLevel = 8
+                                intParentalTVLevel = 8
                                 bolBlockUnrated = False
                                 intCategoryRestrict = 0
                                 intCategoryExclude = 0
@@ -882,21 +884,27 @@ Public Class Application
                             prmSearch.ParameterName = "@Search"
                             prmSearch.Value = strString
                             cmdDatabase.Parameters.Add(prmSearch)
-                            Dim rdrDatabase As DbDataReader = Database.ExecuteReader(cmdDatabase)
-                            While rdrDatabase.Read
-                                Dim intId As Integer = rdrDatabase.GetInt32(0)
-                                Dim strTitle As String = rdrDatabase.GetString(1)
+                            Dim rdrDatabase As DbDataReader = Nothing
+                            Try
+                                rdrDatabase = Database.ExecuteReader(cmdDatabase)
+                                While rdrDatabase.Read
+                                    Dim intId As Integer = rdrDatabase.GetInt32(0)
+                                    Dim strTitle As String = rdrDatabase.GetString(1)
 
-                                ' The item's value is the title id. SearchMovieInvoked reads
-                                ' it back through the command owner, so the owner has to be
-                                ' this item.
-                                Dim objSearchResult = New BelneBex.MenuItem(intId, strTitle)
-                                objSearchResult.Command = New Microsoft.MediaCenter.UI.Command(objSearchResult, AddressOf SearchMovieInvoked)
-                                mndSearchResults.SharedItems.Add(objSearchResult)
+                                    ' The item's value is the title id. SearchMovieInvoked reads
+                                    ' it back through the command owner, so the owner has to be
+                                    ' this item.
+                                    Dim objSearchResult = New BelneBex.MenuItem(intId, strTitle)
+                                    objSearchResult.Command = New Microsoft.MediaCenter.UI.Command(objSearchResult, AddressOf SearchMovieInvoked)
+                                    mndSearchResults.SharedItems.Add(objSearchResult)
 
-                            End While
-                            rdrDatabase.Close()
-                            Database.CloseConn(conDatabase)
+                                End While
+                            Finally
+                                If rdrDatabase IsNot Nothing Then
+                                    rdrDatabase.Close()
+                                End If
+                                Database.CloseConn(conDatabase)
+                            End Try
                         End If
                     Case "MovieTrailers"
                         ' The setting is in seconds. The default 10 becomes a 10000 ms timeout
@@ -975,18 +983,24 @@ Public Class Application
                             prmSearch.ParameterName = "@Search"
                             prmSearch.Value = strString
                             cmdDatabase.Parameters.Add(prmSearch)
-                            Dim rdrDatabase As DbDataReader = Database.ExecuteReader(cmdDatabase)
-                            While rdrDatabase.Read
-                                Dim intId As Integer = rdrDatabase.GetInt32(0)
-                                Dim strName As String = rdrDatabase.GetString(1)
+                            Dim rdrDatabase As DbDataReader = Nothing
+                            Try
+                                rdrDatabase = Database.ExecuteReader(cmdDatabase)
+                                While rdrDatabase.Read
+                                    Dim intId As Integer = rdrDatabase.GetInt32(0)
+                                    Dim strName As String = rdrDatabase.GetString(1)
 
-                                Dim objSearchResult = New BelneBex.MenuItem(intId, strName)
-                                objSearchResult.Command = New Microsoft.MediaCenter.UI.Command(objSearchResult, AddressOf SearchPersonInvoked)
-                                mndSearchResults.SharedItems.Add(objSearchResult)
+                                    Dim objSearchResult = New BelneBex.MenuItem(intId, strName)
+                                    objSearchResult.Command = New Microsoft.MediaCenter.UI.Command(objSearchResult, AddressOf SearchPersonInvoked)
+                                    mndSearchResults.SharedItems.Add(objSearchResult)
 
-                            End While
-                            rdrDatabase.Close()
-                            Database.CloseConn(conDatabase)
+                                End While
+                            Finally
+                                If rdrDatabase IsNot Nothing Then
+                                    rdrDatabase.Close()
+                                End If
+                                Database.CloseConn(conDatabase)
+                            End Try
                         End If
                 End Select
             End If
