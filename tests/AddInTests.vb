@@ -508,6 +508,8 @@ Public Class AddInTests
     <Fact>
     Public Sub ANewerReleaseIsOfferedDownloadedAndStarted()
         Common.SetUserConfiguration("AutomaticReleaseUpdates", Nothing, "MCML Interface")
+        ' The release is offered, and not the pre-release that the web service also has, to a user who takes pre-releases.
+        Common.SetUserConfiguration("AutomaticPreReleaseUpdates", 1, "MCML Interface")
         Dim strUpdate As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "My Movies", "Temp", "My Movies 3.3-Update", "MyMovies-3.3.exe")
         If File.Exists(strUpdate) Then File.Delete(strUpdate)
         Try
@@ -523,6 +525,7 @@ Public Class AddInTests
             End Using
         Finally
             Common.SetUserConfiguration("AutomaticReleaseUpdates", 0, "MCML Interface")
+            Common.SetUserConfiguration("AutomaticPreReleaseUpdates", 0, "MCML Interface")
         End Try
     End Sub
 

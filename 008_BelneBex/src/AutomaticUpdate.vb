@@ -104,7 +104,7 @@ Public Class AutomaticUpdate
 
                 End If
 
-                If CInt(GetUserConfiguration("AutomaticPreReleaseUpdates", "MCML Interface", 0)) = 1 Then
+                If xnRelease Is Nothing AndAlso CInt(GetUserConfiguration("AutomaticPreReleaseUpdates", "MCML Interface", 0)) = 1 Then
 
                     xnRelease = xnReply.SelectSingleNode("Release[@prerelease = '" & True.ToString & "']")
 
