@@ -230,128 +230,141 @@ Public Class CategoryCollection
             ' If opening fails, the error is reported and nothing is loaded. bolLoad stays
             ' True so the next Load retries, but Items already holds the new empty list and no
             ' "Items" change is raised.
-            If cnn.State = ConnectionState.Open Then
-                cmd = cnn.CreateCommand
+            Try
+                If cnn.State = ConnectionState.Open Then
+                    cmd = cnn.CreateCommand
 
-                Dim strParental As String
-                strParental = ""
-                If Application.Current.ParentalBlockUnrated Then
-                    ' When unrated titles are blocked, certification 0 and below is excluded
-                    ' as well as anything above the limit. With ParentalLevel 4 this gives
-                    ' "intCertification > 0 AND intCertification <= 4"; otherwise only
-                    ' "intCertification <= 4".
-                    strParental = "intCertification > 0 AND intCertification <= " & Application.Current.ParentalLevel
-                Else
-                    strParental = "intCertification <= " & Application.Current.ParentalLevel
-                End If
-
-                Dim strType As String = ""
-                Select Case enuFilter
-                    Case FilterType.Categories
-                        strType = "Category"
-                        cmd.CommandText = "SELECT intId, nvcName FROM tblCategories WHERE intId IN (SELECT intCategory FROM tblTitleCategory WHERE intTitle IN (SELECT intId FROM tblTitles WHERE " & strParental & ")) ORDER BY nvcName"
-                    Case FilterType.Genres
-                        strType = "Genre"
-                        Dim cnnGenres As Data.Common.DbConnection = Data.Common.DbProviderFactories.GetFactory(GetDatabaseProviderName).CreateConnection
-                        cnnGenres.ConnectionString = GetConnectionString()
-                        Try
-                            Database.OpenConn(cnnGenres)
-                        Catch ex As Exception
-                            Application.Current.CaughtException(ex)
-                        End Try
-                        If cnnGenres.State = ConnectionState.Open Then
-                            ' This first genre pass rewrites nvcLocalizedName for every genre
-                            ' linked to any title, so the final query below sorts by names in
-                            ' the current language. It must finish before that query runs.
-                            cmd.CommandText = "SELECT intId, nvcName FROM tblGenres WHERE intId IN (SELECT intGenre FROM tblTitleGenre) ORDER BY nvcLocalizedName"
-                            Dim rdr2 As Data.Common.DbDataReader = Database.ExecuteReader(cmd)
-                            While rdr2.Read
-                                Dim ID As Integer = rdr2.GetInt32(0)
-                                Dim strGenre As String = rdr2.GetString(1)
-                                strGenre = LocalizationListString(strGenre)
-
-                                ' The update runs on the second connection because the first
-                                ' one is still busy with rdr2. Reassigning cmd does not affect
-                                ' rdr2, which keeps reading from the earlier command.
-                                cmd = cnnGenres.CreateCommand
-                                ' The localized text goes into a quoted SQL literal, so it is
-                                ' passed through SecureSQL first.
-                                cmd.CommandText = "UPDATE tblGenres SET nvcLocalizedName = '" & SecureSQL(strGenre) & "' WHERE intId = " & ID
-                                Database.ExecuteNonQuery(cmd)
-                            End While
-                            rdr2.Close()
-                        End If
-                        Database.CloseConn(cnnGenres)
-                        ' cmd still points at the closed genre connection, so a new command is
-                        ' created on cnn for the real query.
-                        cmd = cnn.CreateCommand
-                        ' Unlike the update pass, this query applies the parental filter, so
-                        ' only genres with at least one allowed title are listed.
-                        cmd.CommandText = "SELECT intId, nvcName FROM tblGenres WHERE intId IN (SELECT intGenre FROM tblTitleGenre WHERE intTitle IN (SELECT intId FROM tblTitles WHERE " & strParental & ")) ORDER BY nvcLocalizedName"
-                    Case FilterType.Filters
-                        strType = "Filter"
-                        cmd.CommandText = "SELECT intId, nvcName FROM tblFilters ORDER BY nvcName"
-                    ' Any unexpected filter value is handled the same way as Categories.
-                    Case Else
-                        strType = "Category"
-                        cmd.CommandText = "SELECT intId, nvcName FROM tblCategories WHERE intId IN (SELECT intCategory FROM tblTitleCategory WHERE intTitle IN (SELECT intId FROM tblTitles WHERE " & strParental & ")) ORDER BY nvcName"
-                End Select
-
-                WriteLog(cmd.CommandText, DebugLevel.full)
-
-                Dim rdr As Data.Common.DbDataReader = Database.ExecuteReader(cmd)
-                Dim bolUserImage As Boolean
-                Dim strImg As String
-
-                While rdr.Read
-                    Dim ID As Integer = rdr.GetInt32(0)
-                    Dim strName As String = rdr.GetString(1)
-                    Dim strCleanName As String = ""
-                    ' The file name is taken from the stored name before genre localization,
-                    ' so artwork files stay keyed by the database name whatever the language.
-                    strCleanName = SecureFileName(strName)
-
-                    ' Genre names are localized for display only; strCleanName above still
-                    ' uses the stored name.
-                    If strType = "Genre" Then strName = LocalizationListString(strName)
-
-                    'Create each item and add it to the list
-                    bolUserImage = False
-                    Dim strFolder As String = Nothing
-                    Dim strUserFolder As String = Nothing
-                    Select Case strType
-                        Case "Genre"
-                            strFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\My Movies\Genres"
-                            strUserFolder = GetFilePath() & "User Customization\Genres"
-                        Case "Category"
-                            strFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\My Movies\Categories"
-                            strUserFolder = GetFilePath() & "User Customization\Categories"
-                        Case "Filter"
-                            strFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\My Movies\Filters"
-                            strUserFolder = GetFilePath() & "User Customization\Filters"
-                    End Select
-
-                    ' Artwork is searched in this order: user png, user jpg, shared png,
-                    ' shared jpg. The first hit decides. bolUserImage is True only when that
-                    ' hit is a .png, and False for a .jpg or when no file exists.
-                    If IO.File.Exists(strUserFolder & "\" & strCleanName & ".png") Then
-                        bolUserImage = True
-                    ElseIf IO.File.Exists(strUserFolder & "\" & strCleanName & ".jpg") Then
-                        bolUserImage = False
-                    ElseIf IO.File.Exists(strFolder & "\" & strCleanName & ".png") Then
-                        bolUserImage = True
-                    ElseIf IO.File.Exists(strFolder & "\" & strCleanName & ".jpg") Then
-                        bolUserImage = False
+                    Dim strParental As String
+                    strParental = ""
+                    If Application.Current.ParentalBlockUnrated Then
+                        ' When unrated titles are blocked, certification 0 and below is excluded
+                        ' as well as anything above the limit. With ParentalLevel 4 this gives
+                        ' "intCertification > 0 AND intCertification <= 4"; otherwise only
+                        ' "intCertification <= 4".
+                        strParental = "intCertification > 0 AND intCertification <= " & Application.Current.ParentalLevel
+                    Else
+                        strParental = "intCertification <= " & Application.Current.ParentalLevel
                     End If
 
-                    lstVirtualItems.Add(New CategoryItem(Me, ID, strName, strType, strCleanName, bolUserImage))
-                End While
-                Database.CloseConn(cnn)
-                FirePropertyChanged("Items")
-                WriteLog("MCML.CategoryCollection.LoadCategories - Done", DebugLevel.full)
-                ' The reload flag is cleared only here, after a complete successful read.
-                bolLoad = False
-            End If
+                    Dim strType As String = ""
+                    Select Case enuFilter
+                        Case FilterType.Categories
+                            strType = "Category"
+                            cmd.CommandText = "SELECT intId, nvcName FROM tblCategories WHERE intId IN (SELECT intCategory FROM tblTitleCategory WHERE intTitle IN (SELECT intId FROM tblTitles WHERE " & strParental & ")) ORDER BY nvcName"
+                        Case FilterType.Genres
+                            strType = "Genre"
+                            Dim cnnGenres As Data.Common.DbConnection = Data.Common.DbProviderFactories.GetFactory(GetDatabaseProviderName).CreateConnection
+                            cnnGenres.ConnectionString = GetConnectionString()
+                            Try
+                                Database.OpenConn(cnnGenres)
+                            Catch ex As Exception
+                                Application.Current.CaughtException(ex)
+                            End Try
+                            Try
+                                If cnnGenres.State = ConnectionState.Open Then
+                                    ' This first genre pass rewrites nvcLocalizedName for every genre
+                                    ' linked to any title, so the final query below sorts by names in
+                                    ' the current language. It must finish before that query runs.
+                                    cmd.CommandText = "SELECT intId, nvcName FROM tblGenres WHERE intId IN (SELECT intGenre FROM tblTitleGenre) ORDER BY nvcLocalizedName"
+                                    Dim rdr2 As Data.Common.DbDataReader = Database.ExecuteReader(cmd)
+                                    Try
+                                        While rdr2.Read
+                                            Dim ID As Integer = rdr2.GetInt32(0)
+                                            Dim strGenre As String = rdr2.GetString(1)
+                                            strGenre = LocalizationListString(strGenre)
+
+                                            ' The update runs on the second connection because the first
+                                            ' one is still busy with rdr2. Reassigning cmd does not affect
+                                            ' rdr2, which keeps reading from the earlier command.
+                                            cmd = cnnGenres.CreateCommand
+                                            ' The localized text goes into a quoted SQL literal, so it is
+                                            ' passed through SecureSQL first.
+                                            cmd.CommandText = "UPDATE tblGenres SET nvcLocalizedName = '" & SecureSQL(strGenre) & "' WHERE intId = " & ID
+                                            Database.ExecuteNonQuery(cmd)
+                                        End While
+                                    Finally
+                                        rdr2.Close()
+                                    End Try
+                                End If
+                            Finally
+                                Database.CloseConn(cnnGenres)
+                            End Try
+                            ' cmd still points at the closed genre connection, so a new command is
+                            ' created on cnn for the real query.
+                            cmd = cnn.CreateCommand
+                            ' Unlike the update pass, this query applies the parental filter, so
+                            ' only genres with at least one allowed title are listed.
+                            cmd.CommandText = "SELECT intId, nvcName FROM tblGenres WHERE intId IN (SELECT intGenre FROM tblTitleGenre WHERE intTitle IN (SELECT intId FROM tblTitles WHERE " & strParental & ")) ORDER BY nvcLocalizedName"
+                        Case FilterType.Filters
+                            strType = "Filter"
+                            cmd.CommandText = "SELECT intId, nvcName FROM tblFilters ORDER BY nvcName"
+                        ' Any unexpected filter value is handled the same way as Categories.
+                        Case Else
+                            strType = "Category"
+                            cmd.CommandText = "SELECT intId, nvcName FROM tblCategories WHERE intId IN (SELECT intCategory FROM tblTitleCategory WHERE intTitle IN (SELECT intId FROM tblTitles WHERE " & strParental & ")) ORDER BY nvcName"
+                    End Select
+
+                    WriteLog(cmd.CommandText, DebugLevel.full)
+
+                    Dim rdr As Data.Common.DbDataReader = Database.ExecuteReader(cmd)
+                    Try
+                        Dim bolUserImage As Boolean
+                        Dim strImg As String
+
+                        While rdr.Read
+                            Dim ID As Integer = rdr.GetInt32(0)
+                            Dim strName As String = rdr.GetString(1)
+                            Dim strCleanName As String = ""
+                            ' The file name is taken from the stored name before genre localization,
+                            ' so artwork files stay keyed by the database name whatever the language.
+                            strCleanName = SecureFileName(strName)
+
+                            ' Genre names are localized for display only; strCleanName above still
+                            ' uses the stored name.
+                            If strType = "Genre" Then strName = LocalizationListString(strName)
+
+                            'Create each item and add it to the list
+                            bolUserImage = False
+                            Dim strFolder As String = Nothing
+                            Dim strUserFolder As String = Nothing
+                            Select Case strType
+                                Case "Genre"
+                                    strFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\My Movies\Genres"
+                                    strUserFolder = GetFilePath() & "User Customization\Genres"
+                                Case "Category"
+                                    strFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\My Movies\Categories"
+                                    strUserFolder = GetFilePath() & "User Customization\Categories"
+                                Case "Filter"
+                                    strFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\My Movies\Filters"
+                                    strUserFolder = GetFilePath() & "User Customization\Filters"
+                            End Select
+
+                            ' Artwork is searched in this order: user png, user jpg, shared png,
+                            ' shared jpg. The first hit decides. bolUserImage is True only when that
+                            ' hit is a .png, and False for a .jpg or when no file exists.
+                            If IO.File.Exists(strUserFolder & "\" & strCleanName & ".png") Then
+                                bolUserImage = True
+                            ElseIf IO.File.Exists(strUserFolder & "\" & strCleanName & ".jpg") Then
+                                bolUserImage = False
+                            ElseIf IO.File.Exists(strFolder & "\" & strCleanName & ".png") Then
+                                bolUserImage = True
+                            ElseIf IO.File.Exists(strFolder & "\" & strCleanName & ".jpg") Then
+                                bolUserImage = False
+                            End If
+
+                            lstVirtualItems.Add(New CategoryItem(Me, ID, strName, strType, strCleanName, bolUserImage))
+                        End While
+                    Finally
+                        rdr.Close()
+                    End Try
+                    FirePropertyChanged("Items")
+                    WriteLog("MCML.CategoryCollection.LoadCategories - Done", DebugLevel.full)
+                    ' The reload flag is cleared only here, after a complete successful read.
+                    bolLoad = False
+                End If
+            Finally
+                If cnn.State <> ConnectionState.Closed Then Database.CloseConn(cnn)
+            End Try
         Catch ex As Exception
             Application.Current.CaughtException(ex)
         End Try
