@@ -599,6 +599,7 @@ Public Class CopyDisc
                 env.Dialog(LocalizationString(50747), LocalizationString(50746), Microsoft.MediaCenter.DialogButtons.Ok, 0, True)
             End If
         Catch ex As Exception
+            Application.Current.DisplayWaitCursor = False
             Application.Current.CaughtException(ex)
         End Try
     End Sub
@@ -635,9 +636,9 @@ Public Class CopyDisc
                 ' finished state from an earlier copy never shows alongside the new one.
                 IsCopyInProgress = True
                 If objUpdateCopyProgressThread Is Nothing Then
-                    Dim objProgressThread As New Thread(AddressOf UpdateCopyProgress)
-                    objProgressThread.Name = "UpdateProgress"
-                    objProgressThread.Start()
+                    objUpdateCopyProgressThread = New Thread(AddressOf UpdateCopyProgress)
+                    objUpdateCopyProgressThread.Name = "UpdateProgress"
+                    objUpdateCopyProgressThread.Start()
                 End If
             End If
         Catch ex As Exception
