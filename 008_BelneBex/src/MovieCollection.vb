@@ -734,6 +734,7 @@ Partial Public Class MovieCollection
 
       Dim bolLoadSlowData As Boolean = False
       ' Set that we wish to load directly from the database for the details of the titles
+      strView = View
       If strView = "CoverRowAndDetails" Or
        strView = "CoversAndDetails" Or
        strView = "CoversCentered" Or
@@ -746,7 +747,7 @@ Partial Public Class MovieCollection
 
       Dim cmdDB As DbCommand
       Dim connDB As DbConnection = DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection
-      Dim dtrDB As DbDataReader
+      Dim dtrDB As DbDataReader = Nothing
 
       connDB.ConnectionString = GetConnectionString(10, Nothing)
 
@@ -758,155 +759,160 @@ Partial Public Class MovieCollection
 
       If connDB.State = ConnectionState.Open Then
 
-        For Each intTitle As Integer In aryTitles
-          cmdDB = connDB.CreateCommand
-          cmdDB.CommandText = "SELECT tblTitles.intId, tblTitles.guidMovie, " &
-            "ISNULL(tblTitlePersonal.nvcTitle, tblTitles.nvcLocalTitle), " &
-            "(SELECT nvcName FROM tblTypes WHERE intId = tblTitles.intType), " &
-            "tblTitles.intProductionYear, " &
-            "ISNULL(tblTitlePersonal.intRating, tblTitles.intRating), " &
-            "tblTitles.intCertification, " &
-            "tblTitlePersonal.intCollectionNumber, " &
-            "tblTitles.nvcCover, " &
-            "tblTitles.nvcCertificationCause, " &
-            "(SELECT nvcName FROM tblCountries WHERE intId = tblTitles.intCountry), " &
-            "intRuntime, " &
-            "ISNULL(tblTitlePersonal.nvcSortTitle, tblTitles.nvcSortTitle), " &
-            "(SELECT COUNT(intTitleSerie) FROM tblTitleSeries WHERE intTitle = tblTitles.intId), " &
-            "(SELECT TOP (1) intLocation FROM tblDiscs WHERE tblDiscs.intTitle = tblTitles.intId AND bitHideSideA = 0 ORDER BY tblDiscs.intId, tblDiscs.intLocation) As intLocation, " &
-            "tblTitlePersonal.datAdded, " &
-            "tblTitles.datDataChanged, " &
-            "tblTitles.datCoverChanged, " &
-            "tblTitles.bitLockData, " &
-            "tblTitles.bitLockCovers, " &
-            "tblTitles.datUpdateCheck, " &
-            "tblTitles.nvcWebServiceId, " &
-            "tblTitlePersonal.nvcLentTo, " &
-            "tblTitles.bit3D " &
-            "FROM tblTitles, tblTitlePersonal " &
-            "WHERE tblTitles.intId = tblTitlePersonal.intTitle AND tblTitles.intId = " & CStr(intTitle)
-          dtrDB = ExecuteReader(cmdDB)
-          If dtrDB.Read Then
-            Dim intId As Integer = dtrDB.GetInt32(0)
-            Dim strGUID As String = ""
-            If Not dtrDB.IsDBNull(1) Then
-              strGUID = dtrDB.GetValue(1).ToString
+        Try
+          For Each intTitle As Integer In aryTitles
+            cmdDB = connDB.CreateCommand
+            cmdDB.CommandText = "SELECT tblTitles.intId, tblTitles.guidMovie, " &
+              "ISNULL(tblTitlePersonal.nvcTitle, tblTitles.nvcLocalTitle), " &
+              "(SELECT nvcName FROM tblTypes WHERE intId = tblTitles.intType), " &
+              "tblTitles.intProductionYear, " &
+              "ISNULL(tblTitlePersonal.intRating, tblTitles.intRating), " &
+              "tblTitles.intCertification, " &
+              "tblTitlePersonal.intCollectionNumber, " &
+              "tblTitles.nvcCover, " &
+              "tblTitles.nvcCertificationCause, " &
+              "(SELECT nvcName FROM tblCountries WHERE intId = tblTitles.intCountry), " &
+              "intRuntime, " &
+              "ISNULL(tblTitlePersonal.nvcSortTitle, tblTitles.nvcSortTitle), " &
+              "(SELECT COUNT(intTitleSerie) FROM tblTitleSeries WHERE intTitle = tblTitles.intId), " &
+              "(SELECT TOP (1) intLocation FROM tblDiscs WHERE tblDiscs.intTitle = tblTitles.intId AND bitHideSideA = 0 ORDER BY tblDiscs.intId, tblDiscs.intLocation) As intLocation, " &
+              "tblTitlePersonal.datAdded, " &
+              "tblTitles.datDataChanged, " &
+              "tblTitles.datCoverChanged, " &
+              "tblTitles.bitLockData, " &
+              "tblTitles.bitLockCovers, " &
+              "tblTitles.datUpdateCheck, " &
+              "tblTitles.nvcWebServiceId, " &
+              "tblTitlePersonal.nvcLentTo, " &
+              "tblTitles.bit3D " &
+              "FROM tblTitles, tblTitlePersonal " &
+              "WHERE tblTitles.intId = tblTitlePersonal.intTitle AND tblTitles.intId = " & CStr(intTitle)
+            dtrDB = ExecuteReader(cmdDB)
+            If dtrDB.Read Then
+              Dim intId As Integer = dtrDB.GetInt32(0)
+              Dim strGUID As String = ""
+              If Not dtrDB.IsDBNull(1) Then
+                strGUID = dtrDB.GetValue(1).ToString
+              End If
+              ' Column 2 is read without a null check. The ISNULL over the personal and local title
+              ' supplies it.
+              Dim strTitle As String = dtrDB.GetString(2)
+              Dim strMovieType As String = ""
+              If Not dtrDB.IsDBNull(3) Then
+                strMovieType = dtrDB.GetString(3)
+              End If
+              Dim intYear As Integer = 0
+              If Not dtrDB.IsDBNull(4) Then
+                intYear = dtrDB.GetInt32(4)
+              End If
+              ' -1 marks a missing value. Certification, collection number and location use -1 the
+              ' same way.
+              Dim intRating As Integer = -1
+              If Not dtrDB.IsDBNull(5) Then
+                intRating = dtrDB.GetInt32(5)
+              End If
+              Dim intCertification As Integer = -1
+              If Not dtrDB.IsDBNull(6) Then
+                intCertification = dtrDB.GetInt32(6)
+              End If
+              Dim intCollectionNumber As Integer = -1
+              If Not dtrDB.IsDBNull(7) Then
+                intCollectionNumber = dtrDB.GetInt32(7)
+              End If
+              Dim strCover As String = Nothing
+              If Not dtrDB.IsDBNull(8) Then
+                strCover = dtrDB.GetString(8)
+              End If
+              Dim strCertificationCause As String = ""
+              If Not dtrDB.IsDBNull(9) Then
+                strCertificationCause = dtrDB.GetString(9)
+              End If
+              Dim strCountry As String = ""
+              If Not dtrDB.IsDBNull(10) Then
+                strCountry = dtrDB.GetString(10)
+              End If
+              Dim intRuntime As Integer = 0
+              If Not dtrDB.IsDBNull(11) Then
+                intRuntime = dtrDB.GetInt32(11)
+              End If
+              Dim strSortTitle As String = ""
+              If Not dtrDB.IsDBNull(12) Then
+                strSortTitle = dtrDB.GetString(12)
+              End If
+              Dim intSerieCount As Integer = 0
+              If Not dtrDB.IsDBNull(13) Then
+                intSerieCount = dtrDB.GetInt32(13)
+              End If
+              Dim intLocation As Integer = -1
+              If Not dtrDB.IsDBNull(14) Then
+                intLocation = dtrDB.GetInt32(14)
+              End If
+              ' A title without an added date gets DateTime.MinValue.
+              Dim datAdded As DateTime = DateTime.MinValue
+              If Not dtrDB.IsDBNull(15) Then
+                datAdded = dtrDB.GetDateTime(15)
+              End If
+              ' NULL dates become SqlDateTime.MinValue, which stays inside the SQL Server datetime
+              ' range. datAdded uses DateTime.MinValue instead.
+              Dim datDataChanged As DateTime = SqlTypes.SqlDateTime.MaxValue.Value
+              If Not dtrDB.IsDBNull(16) Then
+                datDataChanged = dtrDB.GetDateTime(16)
+              Else
+                datDataChanged = SqlTypes.SqlDateTime.MinValue.Value
+              End If
+              Dim datCoverChanged As DateTime = SqlTypes.SqlDateTime.MaxValue.Value
+              If Not dtrDB.IsDBNull(17) Then
+                datCoverChanged = dtrDB.GetDateTime(17)
+              Else
+                datCoverChanged = SqlTypes.SqlDateTime.MinValue.Value
+              End If
+              Dim bolLockData As Boolean = False
+              If Not dtrDB.IsDBNull(18) Then
+                bolLockData = dtrDB.GetBoolean(18)
+              End If
+              Dim bolLockCovers As Boolean = False
+              If Not dtrDB.IsDBNull(19) Then
+                bolLockCovers = dtrDB.GetBoolean(19)
+              End If
+              Dim datUpdateCheck As DateTime = SqlTypes.SqlDateTime.MaxValue.Value
+              If Not dtrDB.IsDBNull(20) Then
+                datUpdateCheck = dtrDB.GetDateTime(20)
+              Else
+                datUpdateCheck = SqlTypes.SqlDateTime.MinValue.Value
+              End If
+              Dim strWebService As String = Nothing
+              If Not dtrDB.IsDBNull(21) Then
+                strWebService = dtrDB.GetString(21)
+              End If
+              Dim strLentTo As String = ""
+              If Not dtrDB.IsDBNull(22) Then
+                strLentTo = dtrDB.GetString(22)
+              End If
+              Dim bit3D As Boolean = False
+              If Not dtrDB.IsDBNull(23) Then
+                bit3D = dtrDB.GetBoolean(23)
+              End If
+              lstVirtualItems.Add(New MovieDatabaseItem(Me, intId, strGUID, strTitle, strSortTitle, strMovieType,
+                                                   intYear, intRating, intRuntime, intCertification,
+                                                   strCertificationCause, strCountry, intCollectionNumber, intSerieCount,
+                                                   bolSeriesBoxSet, intLocation, datAdded, strLentTo, bit3D,
+                                                   strCover, strWebService, datDataChanged, datCoverChanged,
+                                                           bolLockData, bolLockCovers, datUpdateCheck, bolLoadSlowData))
             End If
-            ' Column 2 is read without a null check. The ISNULL over the personal and local title
-            ' supplies it.
-            Dim strTitle As String = dtrDB.GetString(2)
-            Dim strMovieType As String = ""
-            If Not dtrDB.IsDBNull(3) Then
-              strMovieType = dtrDB.GetString(3)
-            End If
-            Dim intYear As Integer = 0
-            If Not dtrDB.IsDBNull(4) Then
-              intYear = dtrDB.GetInt32(4)
-            End If
-            ' -1 marks a missing value. Certification, collection number and location use -1 the
-            ' same way.
-            Dim intRating As Integer = -1
-            If Not dtrDB.IsDBNull(5) Then
-              intRating = dtrDB.GetInt32(5)
-            End If
-            Dim intCertification As Integer = -1
-            If Not dtrDB.IsDBNull(6) Then
-              intCertification = dtrDB.GetInt32(6)
-            End If
-            Dim intCollectionNumber As Integer = -1
-            If Not dtrDB.IsDBNull(7) Then
-              intCollectionNumber = dtrDB.GetInt32(7)
-            End If
-            Dim strCover As String = Nothing
-            If Not dtrDB.IsDBNull(8) Then
-              strCover = dtrDB.GetString(8)
-            End If
-            Dim strCertificationCause As String = ""
-            If Not dtrDB.IsDBNull(9) Then
-              strCertificationCause = dtrDB.GetString(9)
-            End If
-            Dim strCountry As String = ""
-            If Not dtrDB.IsDBNull(10) Then
-              strCountry = dtrDB.GetString(10)
-            End If
-            Dim intRuntime As Integer = 0
-            If Not dtrDB.IsDBNull(11) Then
-              intRuntime = dtrDB.GetInt32(11)
-            End If
-            Dim strSortTitle As String = ""
-            If Not dtrDB.IsDBNull(12) Then
-              strSortTitle = dtrDB.GetString(12)
-            End If
-            Dim intSerieCount As Integer = 0
-            If Not dtrDB.IsDBNull(13) Then
-              intSerieCount = dtrDB.GetInt32(13)
-            End If
-            Dim intLocation As Integer = -1
-            If Not dtrDB.IsDBNull(14) Then
-              intLocation = dtrDB.GetInt32(14)
-            End If
-            ' A title without an added date gets DateTime.MinValue.
-            Dim datAdded As DateTime = DateTime.MinValue
-            If Not dtrDB.IsDBNull(15) Then
-              datAdded = dtrDB.GetDateTime(15)
-            End If
-            ' NULL dates become SqlDateTime.MinValue, which stays inside the SQL Server datetime
-            ' range. datAdded uses DateTime.MinValue instead.
-            Dim datDataChanged As DateTime = SqlTypes.SqlDateTime.MaxValue.Value
-            If Not dtrDB.IsDBNull(16) Then
-              datDataChanged = dtrDB.GetDateTime(16)
-            Else
-              datDataChanged = SqlTypes.SqlDateTime.MinValue.Value
-            End If
-            Dim datCoverChanged As DateTime = SqlTypes.SqlDateTime.MaxValue.Value
-            If Not dtrDB.IsDBNull(17) Then
-              datCoverChanged = dtrDB.GetDateTime(17)
-            Else
-              datCoverChanged = SqlTypes.SqlDateTime.MinValue.Value
-            End If
-            Dim bolLockData As Boolean = False
-            If Not dtrDB.IsDBNull(18) Then
-              bolLockData = dtrDB.GetBoolean(18)
-            End If
-            Dim bolLockCovers As Boolean = False
-            If Not dtrDB.IsDBNull(19) Then
-              bolLockCovers = dtrDB.GetBoolean(19)
-            End If
-            Dim datUpdateCheck As DateTime = SqlTypes.SqlDateTime.MaxValue.Value
-            If Not dtrDB.IsDBNull(20) Then
-              datUpdateCheck = dtrDB.GetDateTime(20)
-            Else
-              datUpdateCheck = SqlTypes.SqlDateTime.MinValue.Value
-            End If
-            Dim strWebService As String = Nothing
-            If Not dtrDB.IsDBNull(21) Then
-              strWebService = dtrDB.GetString(21)
-            End If
-            Dim strLentTo As String = ""
-            If Not dtrDB.IsDBNull(22) Then
-              strLentTo = dtrDB.GetString(22)
-            End If
-            Dim bit3D As Boolean = False
-            If Not dtrDB.IsDBNull(23) Then
-              bit3D = dtrDB.GetBoolean(23)
-            End If
-            lstVirtualItems.Add(New MovieDatabaseItem(Me, intId, strGUID, strTitle, strSortTitle, strMovieType,
-                                                 intYear, intRating, intRuntime, intCertification,
-                                                 strCertificationCause, strCountry, intCollectionNumber, intSerieCount,
-                                                 bolSeriesBoxSet, intLocation, datAdded, strLentTo, bit3D,
-                                                 strCover, strWebService, datDataChanged, datCoverChanged,
-                                                         bolLockData, bolLockCovers, datUpdateCheck, bolLoadSlowData))
-          End If
-          ' The reader is closed on every pass, so the same connection can run the next command.
-          dtrDB.Close()
-        Next
-        WriteLog("MCML.MovieCollection.AddTitleIds - Done Creating Titles")
-        CloseConn(connDB)
-        WriteLog("MCML.MovieCollection.AddTitleIds - FirePropertyChanged - Items")
-        FirePropertyChanged("Items")
-        WriteLog("MCML.MovieCollection.AddTitleIds - Done")
-        ' This is set only when the connection opened and every id was read.
-        bolLoadRequired = False
+            ' The reader is closed on every pass, so the same connection can run the next command.
+            dtrDB.Close()
+          Next
+          WriteLog("MCML.MovieCollection.AddTitleIds - Done Creating Titles")
+          CloseConn(connDB)
+          WriteLog("MCML.MovieCollection.AddTitleIds - FirePropertyChanged - Items")
+          FirePropertyChanged("Items")
+          WriteLog("MCML.MovieCollection.AddTitleIds - Done")
+          ' This is set only when the connection opened and every id was read.
+          bolLoadRequired = False
+        Finally
+          If dtrDB IsNot Nothing AndAlso Not dtrDB.IsClosed Then dtrDB.Close()
+          If connDB.State = ConnectionState.Open Then CloseConn(connDB)
+        End Try
       End If
     Catch ex As Exception
       Application.Current.CaughtException(ex)
@@ -978,7 +984,7 @@ Partial Public Class MovieCollection
 
       Dim sqlComm As DbCommand
       Dim sqlConn As DbConnection = DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection
-      Dim sqlDR As DbDataReader
+      Dim sqlDR As DbDataReader = Nothing
 
       sqlConn.ConnectionString = GetConnectionString(10, Nothing)
 
@@ -1536,132 +1542,137 @@ Partial Public Class MovieCollection
 
       Dim intTitleIndex As Integer = 0
 
-      WriteLog("MCML.MovieCollection.LoadTitles - Executing Reader")
-      WriteLog(sqlComm.CommandText)
-      sqlDR = ExecuteReader(sqlComm)
-      WriteLog("MCML.MovieCollection.LoadTitles - Creating Titles")
+      Try
+        WriteLog("MCML.MovieCollection.LoadTitles - Executing Reader")
+        WriteLog(sqlComm.CommandText)
+        sqlDR = ExecuteReader(sqlComm)
+        WriteLog("MCML.MovieCollection.LoadTitles - Creating Titles")
 
-      ' Ordinals 0 to 23 follow the SELECT list shared by every branch above. To add or move a
-      ' column, change every branch, the query in LoadByTitleIds and both reader loops together.
-      ' If any one is missed, GetInt32 or GetString reads the wrong column or throws.
-      While sqlDR.Read
+        ' Ordinals 0 to 23 follow the SELECT list shared by every branch above. To add or move a
+        ' column, change every branch, the query in LoadByTitleIds and both reader loops together.
+        ' If any one is missed, GetInt32 or GetString reads the wrong column or throws.
+        While sqlDR.Read
 
-        Dim intId As Integer = sqlDR.GetInt32(0)
-        Dim strGUID As String = ""
-        If Not sqlDR.IsDBNull(1) Then
-          strGUID = sqlDR.GetValue(1).ToString
-        End If
-        Dim strTitle As String = sqlDR.GetString(2)
-        Dim strMovieType As String = ""
-        If Not sqlDR.IsDBNull(3) Then
-          strMovieType = sqlDR.GetString(3)
-        End If
-        Dim intYear As Integer = 0
-        If Not sqlDR.IsDBNull(4) Then
-          intYear = sqlDR.GetInt32(4)
-        End If
-        Dim intRating As Integer = -1
-        If Not sqlDR.IsDBNull(5) Then
-          intRating = sqlDR.GetInt32(5)
-        End If
-        Dim intCertification As Integer = -1
-        If Not sqlDR.IsDBNull(6) Then
-          intCertification = sqlDR.GetInt32(6)
-        End If
-        Dim intCollectionNumber As Integer = -1
-        If Not sqlDR.IsDBNull(7) Then
-          intCollectionNumber = sqlDR.GetInt32(7)
-        End If
-        Dim strCover As String = Nothing
-        If Not sqlDR.IsDBNull(8) Then
-          strCover = sqlDR.GetString(8)
-        End If
-        Dim strCertificationCause As String = ""
-        If Not sqlDR.IsDBNull(9) Then
-          strCertificationCause = sqlDR.GetString(9)
-        End If
-        Dim strCountry As String = ""
-        If Not sqlDR.IsDBNull(10) Then
-          strCountry = sqlDR.GetString(10)
-        End If
-        Dim intRuntime As Integer = 0
-        If Not sqlDR.IsDBNull(11) Then
-          intRuntime = sqlDR.GetInt32(11)
-        End If
-        Dim strSortTitle As String = ""
-        If Not sqlDR.IsDBNull(12) Then
-          strSortTitle = sqlDR.GetString(12)
-        End If
-        Dim intSerieCount As Integer = 0
-        If Not sqlDR.IsDBNull(13) Then
-          intSerieCount = sqlDR.GetInt32(13)
-        End If
-        Dim intLocation As Integer = -1
-        If Not sqlDR.IsDBNull(14) Then
-          intLocation = sqlDR.GetInt32(14)
-        End If
-        Dim datAdded As DateTime = DateTime.MinValue
-        If Not sqlDR.IsDBNull(15) Then
-          datAdded = sqlDR.GetDateTime(15)
-        End If
-        ' NULL dates become SqlDateTime.MinValue, in step with LoadByTitleIds.
-        Dim datDataChanged As DateTime = SqlTypes.SqlDateTime.MaxValue.Value
-        If Not sqlDR.IsDBNull(16) Then
-          datDataChanged = sqlDR.GetDateTime(16)
-        Else
-          datDataChanged = SqlTypes.SqlDateTime.MinValue.Value
-        End If
-        Dim datCoverChanged As DateTime = SqlTypes.SqlDateTime.MaxValue.Value
-        If Not sqlDR.IsDBNull(17) Then
-          datCoverChanged = sqlDR.GetDateTime(17)
-        Else
-          datCoverChanged = SqlTypes.SqlDateTime.MinValue.Value
-        End If
-        Dim bolLockData As Boolean = False
-        If Not sqlDR.IsDBNull(18) Then
-          bolLockData = sqlDR.GetBoolean(18)
-        End If
-        Dim bolLockCovers As Boolean = False
-        If Not sqlDR.IsDBNull(19) Then
-          bolLockCovers = sqlDR.GetBoolean(19)
-        End If
-        Dim datUpdateCheck As DateTime = SqlTypes.SqlDateTime.MaxValue.Value
-        If Not sqlDR.IsDBNull(20) Then
-          datUpdateCheck = sqlDR.GetDateTime(20)
-        Else
-          datUpdateCheck = SqlTypes.SqlDateTime.MinValue.Value
-        End If
-        Dim strWebService As String = Nothing
-        If Not sqlDR.IsDBNull(21) Then
-          strWebService = sqlDR.GetString(21)
-        End If
-        Dim strLentTo As String = ""
-        If Not sqlDR.IsDBNull(22) Then
-          strLentTo = sqlDR.GetString(22)
-        End If
-        Dim bit3D As Boolean = False
-        If Not sqlDR.IsDBNull(23) Then
-          bit3D = sqlDR.GetBoolean(23)
-        End If
-        lstVirtualItems.Add(New MovieDatabaseItem(Me, intId, strGUID, strTitle, strSortTitle, strMovieType,
-                                               intYear, intRating, intRuntime, intCertification,
-                                               strCertificationCause, strCountry, intCollectionNumber, intSerieCount,
-                                               bolSeriesBoxSet, intLocation, datAdded, strLentTo, bit3D,
-                                               strCover, strWebService, datDataChanged, datCoverChanged,
-                                               bolLockData, bolLockCovers, datUpdateCheck, bolLoadSlowData))
+          Dim intId As Integer = sqlDR.GetInt32(0)
+          Dim strGUID As String = ""
+          If Not sqlDR.IsDBNull(1) Then
+            strGUID = sqlDR.GetValue(1).ToString
+          End If
+          Dim strTitle As String = sqlDR.GetString(2)
+          Dim strMovieType As String = ""
+          If Not sqlDR.IsDBNull(3) Then
+            strMovieType = sqlDR.GetString(3)
+          End If
+          Dim intYear As Integer = 0
+          If Not sqlDR.IsDBNull(4) Then
+            intYear = sqlDR.GetInt32(4)
+          End If
+          Dim intRating As Integer = -1
+          If Not sqlDR.IsDBNull(5) Then
+            intRating = sqlDR.GetInt32(5)
+          End If
+          Dim intCertification As Integer = -1
+          If Not sqlDR.IsDBNull(6) Then
+            intCertification = sqlDR.GetInt32(6)
+          End If
+          Dim intCollectionNumber As Integer = -1
+          If Not sqlDR.IsDBNull(7) Then
+            intCollectionNumber = sqlDR.GetInt32(7)
+          End If
+          Dim strCover As String = Nothing
+          If Not sqlDR.IsDBNull(8) Then
+            strCover = sqlDR.GetString(8)
+          End If
+          Dim strCertificationCause As String = ""
+          If Not sqlDR.IsDBNull(9) Then
+            strCertificationCause = sqlDR.GetString(9)
+          End If
+          Dim strCountry As String = ""
+          If Not sqlDR.IsDBNull(10) Then
+            strCountry = sqlDR.GetString(10)
+          End If
+          Dim intRuntime As Integer = 0
+          If Not sqlDR.IsDBNull(11) Then
+            intRuntime = sqlDR.GetInt32(11)
+          End If
+          Dim strSortTitle As String = ""
+          If Not sqlDR.IsDBNull(12) Then
+            strSortTitle = sqlDR.GetString(12)
+          End If
+          Dim intSerieCount As Integer = 0
+          If Not sqlDR.IsDBNull(13) Then
+            intSerieCount = sqlDR.GetInt32(13)
+          End If
+          Dim intLocation As Integer = -1
+          If Not sqlDR.IsDBNull(14) Then
+            intLocation = sqlDR.GetInt32(14)
+          End If
+          Dim datAdded As DateTime = DateTime.MinValue
+          If Not sqlDR.IsDBNull(15) Then
+            datAdded = sqlDR.GetDateTime(15)
+          End If
+          ' NULL dates become SqlDateTime.MinValue, in step with LoadByTitleIds.
+          Dim datDataChanged As DateTime = SqlTypes.SqlDateTime.MaxValue.Value
+          If Not sqlDR.IsDBNull(16) Then
+            datDataChanged = sqlDR.GetDateTime(16)
+          Else
+            datDataChanged = SqlTypes.SqlDateTime.MinValue.Value
+          End If
+          Dim datCoverChanged As DateTime = SqlTypes.SqlDateTime.MaxValue.Value
+          If Not sqlDR.IsDBNull(17) Then
+            datCoverChanged = sqlDR.GetDateTime(17)
+          Else
+            datCoverChanged = SqlTypes.SqlDateTime.MinValue.Value
+          End If
+          Dim bolLockData As Boolean = False
+          If Not sqlDR.IsDBNull(18) Then
+            bolLockData = sqlDR.GetBoolean(18)
+          End If
+          Dim bolLockCovers As Boolean = False
+          If Not sqlDR.IsDBNull(19) Then
+            bolLockCovers = sqlDR.GetBoolean(19)
+          End If
+          Dim datUpdateCheck As DateTime = SqlTypes.SqlDateTime.MaxValue.Value
+          If Not sqlDR.IsDBNull(20) Then
+            datUpdateCheck = sqlDR.GetDateTime(20)
+          Else
+            datUpdateCheck = SqlTypes.SqlDateTime.MinValue.Value
+          End If
+          Dim strWebService As String = Nothing
+          If Not sqlDR.IsDBNull(21) Then
+            strWebService = sqlDR.GetString(21)
+          End If
+          Dim strLentTo As String = ""
+          If Not sqlDR.IsDBNull(22) Then
+            strLentTo = sqlDR.GetString(22)
+          End If
+          Dim bit3D As Boolean = False
+          If Not sqlDR.IsDBNull(23) Then
+            bit3D = sqlDR.GetBoolean(23)
+          End If
+          lstVirtualItems.Add(New MovieDatabaseItem(Me, intId, strGUID, strTitle, strSortTitle, strMovieType,
+                                                 intYear, intRating, intRuntime, intCertification,
+                                                 strCertificationCause, strCountry, intCollectionNumber, intSerieCount,
+                                                 bolSeriesBoxSet, intLocation, datAdded, strLentTo, bit3D,
+                                                 strCover, strWebService, datDataChanged, datCoverChanged,
+                                                 bolLockData, bolLockCovers, datUpdateCheck, bolLoadSlowData))
 
-      End While
-      WriteLog("MCML.MovieCollection.LoadTitles - Done Creating Titles")
-      ' The reader is closed before the connection it uses.
-      sqlDR.Close()
-      WriteLog("MCML.MovieCollection.LoadTitles - Done Creating Titles")
-      CloseConn(sqlConn)
-      WriteLog("MCML.MovieCollection.LoadTitles - FirePropertyChanged - Items")
-      FirePropertyChanged("Items")
-      WriteLog("MCML.MovieCollection.LoadTitles - Done")
-      ' The flag is cleared only after a full load. An exception, or a connection that never
-      ' opened, leaves it set, so the next Load tries again.
-      bolLoadRequired = False
+        End While
+        WriteLog("MCML.MovieCollection.LoadTitles - Done Creating Titles")
+        ' The reader is closed before the connection it uses.
+        sqlDR.Close()
+        WriteLog("MCML.MovieCollection.LoadTitles - Done Creating Titles")
+        CloseConn(sqlConn)
+        WriteLog("MCML.MovieCollection.LoadTitles - FirePropertyChanged - Items")
+        FirePropertyChanged("Items")
+        WriteLog("MCML.MovieCollection.LoadTitles - Done")
+        ' The flag is cleared only after a full load. An exception, or a connection that never
+        ' opened, leaves it set, so the next Load tries again.
+        bolLoadRequired = False
+      Finally
+        If sqlDR IsNot Nothing AndAlso Not sqlDR.IsClosed Then sqlDR.Close()
+        If sqlConn.State = ConnectionState.Open Then CloseConn(sqlConn)
+      End Try
     End If
     Catch ex As Exception
       Application.Current.CaughtException(ex)
@@ -1879,7 +1890,7 @@ Partial Public Class MovieCollection
 
       Dim cmdDB As DbCommand
       Dim connDB As DbConnection
-      Dim dtrDB As DbDataReader
+      Dim dtrDB As DbDataReader = Nothing
 
       WriteLog("MovieCollection.New")
 
@@ -1898,20 +1909,25 @@ Partial Public Class MovieCollection
         mndFilters.CancelCommand = New Command(Me, AddressOf FiltersCancel)
         cmdDB = connDB.CreateCommand
         cmdDB.CommandText = "SELECT intId, nvcName FROM tblFilters ORDER BY nvcName"
-        dtrDB = ExecuteReader(cmdDB)
-        While dtrDB.Read
-          Dim intValue As Integer = dtrDB.GetInt32(0)
-          Dim strName As String = dtrDB.GetString(1)
-          Dim mnuItem As New MenuItem(intValue, strName)
-          mnuItem.Command = New Command(mnuItem, AddressOf FilterInvoked)
-          mndFilters.UniqueItems.Add(mnuItem)
-        End While
-        dtrDB.Close()
-        ' The shared item runs the same cancel command as the menu's CancelCommand.
-        mndFilters.SharedItems.Add(New MenuItem(Nothing, LocalizationString(50024), New Command(Me, AddressOf FiltersCancel)))
-        ' The connection is needed only for the filter list. The remaining menus are built from
-        ' enums and localized strings.
-        CloseConn(connDB)
+        Try
+          dtrDB = ExecuteReader(cmdDB)
+          While dtrDB.Read
+            Dim intValue As Integer = dtrDB.GetInt32(0)
+            Dim strName As String = dtrDB.GetString(1)
+            Dim mnuItem As New MenuItem(intValue, strName)
+            mnuItem.Command = New Command(mnuItem, AddressOf FilterInvoked)
+            mndFilters.UniqueItems.Add(mnuItem)
+          End While
+          dtrDB.Close()
+          ' The shared item runs the same cancel command as the menu's CancelCommand.
+          mndFilters.SharedItems.Add(New MenuItem(Nothing, LocalizationString(50024), New Command(Me, AddressOf FiltersCancel)))
+          ' The connection is needed only for the filter list. The remaining menus are built from
+          ' enums and localized strings.
+          CloseConn(connDB)
+        Finally
+          If dtrDB IsNot Nothing AndAlso Not dtrDB.IsClosed Then dtrDB.Close()
+          If connDB.State = ConnectionState.Open Then CloseConn(connDB)
+        End Try
 
         mndOptions = New MenuData
         mndOptions.CancelCommand = New Command(Me, AddressOf OptionsCancel)
@@ -2042,91 +2058,103 @@ Partial Public Class MovieCollection
     End If
 
     If objConn.State = ConnectionState.Open Then
-
-      Dim mndNewGenres As New MenuData
-      mndNewGenres.CancelCommand = New Command(Me, AddressOf GenresCancel)
-
-      ' A second connection is needed because objConn stays busy with the open reader while each
-      ' row is updated.
-      Dim connDB As DbConnection = DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection
-
-      connDB.ConnectionString = GetConnectionString(10, Nothing)
-
       Try
-        OpenConn(connDB)
-      Catch ex As Exception
-        Application.Current.CaughtException(ex)
-      End Try
 
-      If connDB.State = ConnectionState.Open Then
+        Dim mndNewGenres As New MenuData
+        mndNewGenres.CancelCommand = New Command(Me, AddressOf GenresCancel)
 
-        Dim cmdDB As DbCommand = objConn.CreateCommand
-        ' The first pass writes each genre's name in the current language into nvcLocalizedName,
-        ' so the menu query below can order by it. This pass's own ORDER BY still sees the names
-        ' stored before it ran.
-        cmdDB.CommandText = "SELECT intId, nvcName FROM tblGenres WHERE intId IN (SELECT intGenre FROM tblTitleGenre) ORDER BY nvcLocalizedName"
-        Dim dtrDB As DbDataReader = ExecuteReader(cmdDB)
+        ' A second connection is needed because objConn stays busy with the open reader while each
+        ' row is updated.
+        Dim connDB As DbConnection = DbProviderFactories.GetFactory(GetDatabaseProviderName()).CreateConnection
 
-        While dtrDB.Read
-          Dim intGenre As Integer = dtrDB.GetInt32(0)
-          Dim strGenre As String = dtrDB.GetString(1)
-          strGenre = LocalizationListString(strGenre, "", "/genres/genre")
-          cmdDB = connDB.CreateCommand
-          ' The localized name goes in as a parameter, so quotes in the text do not break the
-          ' statement.
-          cmdDB.CommandText = "UPDATE tblGenres SET nvcLocalizedName = @LocalizedName WHERE intId = " & intGenre
-          Dim prmLocalizedName As DbParameter = cmdDB.CreateParameter
-          prmLocalizedName.ParameterName = "@LocalizedName"
-          prmLocalizedName.Value = strGenre
-          cmdDB.Parameters.Add(prmLocalizedName)
-          ExecuteNonQuery(cmdDB)
-        End While
-        dtrDB.Close()
+        connDB.ConnectionString = GetConnectionString(10, Nothing)
 
-      End If
-      ' CloseConn runs even when the open failed.
-      CloseConn(connDB)
+        Try
+          OpenConn(connDB)
+        Catch ex As Exception
+          Application.Current.CaughtException(ex)
+        End Try
 
-      ' Check for unlocked parental controls
-      If Not Application.Current Is Nothing Then
-        ' This is the same reset as in LoadTitles. It persists on the instance and does not mark a
-        ' reload.
-        If Application.Current.ParentalControlsUnlocked Then
-          intParentalLevel = 8
-          intParentalTVLevel = 8
-          bolBlockUnrated = False
-          intParentalCategoryRestrict = 0
-          intParentalCategoryExclude = 0
-          intParentalCategoryInclude = 0
+        Try
+          If connDB.State = ConnectionState.Open Then
+
+            Dim cmdDB As DbCommand = objConn.CreateCommand
+            ' The first pass writes each genre's name in the current language into nvcLocalizedName,
+            ' so the menu query below can order by it. This pass's own ORDER BY still sees the names
+            ' stored before it ran.
+            cmdDB.CommandText = "SELECT intId, nvcName FROM tblGenres WHERE intId IN (SELECT intGenre FROM tblTitleGenre) ORDER BY nvcLocalizedName"
+            Dim dtrDB As DbDataReader = ExecuteReader(cmdDB)
+            Try
+
+              While dtrDB.Read
+                Dim intGenre As Integer = dtrDB.GetInt32(0)
+                Dim strGenre As String = dtrDB.GetString(1)
+                strGenre = LocalizationListString(strGenre, "", "/genres/genre")
+                cmdDB = connDB.CreateCommand
+                ' The localized name goes in as a parameter, so quotes in the text do not break the
+                ' statement.
+                cmdDB.CommandText = "UPDATE tblGenres SET nvcLocalizedName = @LocalizedName WHERE intId = " & intGenre
+                Dim prmLocalizedName As DbParameter = cmdDB.CreateParameter
+                prmLocalizedName.ParameterName = "@LocalizedName"
+                prmLocalizedName.Value = strGenre
+                cmdDB.Parameters.Add(prmLocalizedName)
+                ExecuteNonQuery(cmdDB)
+              End While
+            Finally
+              dtrDB.Close()
+            End Try
+
+          End If
+        Finally
+          ' CloseConn runs even when the open failed.
+          CloseConn(connDB)
+        End Try
+
+        ' Check for unlocked parental controls
+        If Not Application.Current Is Nothing Then
+          ' This is the same reset as in LoadTitles. It persists on the instance and does not mark a
+          ' reload.
+          If Application.Current.ParentalControlsUnlocked Then
+            intParentalLevel = 8
+            intParentalTVLevel = 8
+            bolBlockUnrated = False
+            intParentalCategoryRestrict = 0
+            intParentalCategoryExclude = 0
+            intParentalCategoryInclude = 0
+          End If
         End If
-      End If
 
-      ' Only the movie level and the unrated rule narrow this list. With BlockUnrated, a level of
-      ' 4 allows certifications 1 to 4. Without it, everything up to 4 is allowed, including 0 and
-      ' -1.
-      Dim strRating As String = ""
-      If BlockUnrated Then
-        strRating = "intCertification > 0 AND intCertification <= " & ParentalLevel
-      Else
-        strRating = "intCertification <= " & ParentalLevel
-      End If
-      Dim cmd As DbCommand = objConn.CreateCommand
-      cmd.CommandText = "SELECT intId, nvcName FROM tblGenres WHERE intId IN (SELECT intGenre FROM tblTitleGenre WHERE intTitle IN (SELECT intId FROM tblTitles WHERE " & strRating & ")) ORDER BY nvcLocalizedName"
-      Dim dtr As DbDataReader = ExecuteReader(cmd)
-      While dtr.Read
-        Dim intGenre As Integer = dtr.GetInt32(0)
-        Dim strGenre As String = dtr.GetString(1)
-        Dim mnuGenre As New MenuItem(intGenre, LocalizationListString(strGenre, "", "/genres/genre"))
-        mnuGenre.Command = New Command(mnuGenre, AddressOf GenreInvoked)
-        mndNewGenres.UniqueItems.Add(mnuGenre)
-      End While
-      dtr.Close()
-      mndNewGenres.SharedItems.Add(New MenuItem(Nothing, LocalizationString(50024), New Command(Me, AddressOf GenresCancel)))
-      Genres = mndNewGenres
+        ' Only the movie level and the unrated rule narrow this list. With BlockUnrated, a level of
+        ' 4 allows certifications 1 to 4. Without it, everything up to 4 is allowed, including 0 and
+        ' -1.
+        Dim strRating As String = ""
+        If BlockUnrated Then
+          strRating = "intCertification > 0 AND intCertification <= " & ParentalLevel
+        Else
+          strRating = "intCertification <= " & ParentalLevel
+        End If
+        Dim cmd As DbCommand = objConn.CreateCommand
+        cmd.CommandText = "SELECT intId, nvcName FROM tblGenres WHERE intId IN (SELECT intGenre FROM tblTitleGenre WHERE intTitle IN (SELECT intId FROM tblTitles WHERE " & strRating & ")) ORDER BY nvcLocalizedName"
+        Dim dtr As DbDataReader = ExecuteReader(cmd)
+        Try
+          While dtr.Read
+            Dim intGenre As Integer = dtr.GetInt32(0)
+            Dim strGenre As String = dtr.GetString(1)
+            Dim mnuGenre As New MenuItem(intGenre, LocalizationListString(strGenre, "", "/genres/genre"))
+            mnuGenre.Command = New Command(mnuGenre, AddressOf GenreInvoked)
+            mndNewGenres.UniqueItems.Add(mnuGenre)
+          End While
+        Finally
+          dtr.Close()
+        End Try
+        mndNewGenres.SharedItems.Add(New MenuItem(Nothing, LocalizationString(50024), New Command(Me, AddressOf GenresCancel)))
+        Genres = mndNewGenres
 
-      If bolCloseConn Then
-        CloseConn(objConn)
-      End If
+      Finally
+        If bolCloseConn Then
+          CloseConn(objConn)
+        End If
+      End Try
     End If
 
   End Sub
