@@ -33,86 +33,90 @@ Partial Public Class MovieDatabaseItem
           ' Any exception from OpenConn is discarded above, so a connection that did not open
           ' skips every database read and the item keeps its current values.
           If connMyMovies.State = ConnectionState.Open Then
-            Dim objSqlCommand As DbCommand = connMyMovies.CreateCommand
-            objSqlCommand.CommandText = "SELECT nvcOriginalTitle, nvcEdition, ntxDescription, datDVDRelease, intRuntime, tblTitlePersonal.bitWatched, bitAdult, (SELECT nvcName FROM tblCountries WHERE intId = tblTitles.intCountry), nvcIMDB FROM tblTitles, tblTitlePersonal WHERE tblTitlePersonal.intTitle = tblTitles.intId AND intId = " & CInt(objId)
+            Dim drMyMovies As DbDataReader = Nothing
+            Try
+              Dim objSqlCommand As DbCommand = connMyMovies.CreateCommand
+              objSqlCommand.CommandText = "SELECT nvcOriginalTitle, nvcEdition, ntxDescription, datDVDRelease, intRuntime, tblTitlePersonal.bitWatched, bitAdult, (SELECT nvcName FROM tblCountries WHERE intId = tblTitles.intCountry), nvcIMDB FROM tblTitles, tblTitlePersonal WHERE tblTitlePersonal.intTitle = tblTitles.intId AND intId = " & CInt(objId)
 
-            Dim drMyMovies As DbDataReader = Database.ExecuteReader(objSqlCommand)
+              drMyMovies = Database.ExecuteReader(objSqlCommand)
 
-            ' Read movie external data
-            If drMyMovies.Read Then
-              If Not drMyMovies.IsDBNull(0) Then OriginalTitle = drMyMovies.GetString(0)
-              If Not drMyMovies.IsDBNull(1) Then Edition = drMyMovies.GetString(1)
-              If Not drMyMovies.IsDBNull(2) Then Description = drMyMovies.GetString(2)
-              If Not drMyMovies.IsDBNull(3) Then ReleaseDate = drMyMovies.GetDateTime(3)
-              If Not drMyMovies.IsDBNull(4) Then Runtime = drMyMovies.GetInt32(4)
+              ' Read movie external data
+              If drMyMovies.Read Then
+                If Not drMyMovies.IsDBNull(0) Then OriginalTitle = drMyMovies.GetString(0)
+                If Not drMyMovies.IsDBNull(1) Then Edition = drMyMovies.GetString(1)
+                If Not drMyMovies.IsDBNull(2) Then Description = drMyMovies.GetString(2)
+                If Not drMyMovies.IsDBNull(3) Then ReleaseDate = drMyMovies.GetDateTime(3)
+                If Not drMyMovies.IsDBNull(4) Then Runtime = drMyMovies.GetInt32(4)
 
-              ' Read movie personal data
-              If Not drMyMovies.IsDBNull(5) Then Watched = drMyMovies.GetBoolean(5)
-              If Not drMyMovies.IsDBNull(6) Then Adult = drMyMovies.GetBoolean(6)
+                ' Read movie personal data
+                If Not drMyMovies.IsDBNull(5) Then Watched = drMyMovies.GetBoolean(5)
+                If Not drMyMovies.IsDBNull(6) Then Adult = drMyMovies.GetBoolean(6)
 
-              If Not drMyMovies.IsDBNull(7) Then Country = drMyMovies.GetString(7)
+                If Not drMyMovies.IsDBNull(7) Then Country = drMyMovies.GetString(7)
 
-              If strCountry <> "" Then
-                ' The resource name is built from the country and the rating, with spaces and
-                ' "-1" mapped to underscores. For example, "United States" with rating -1 gives
-                ' "ParentalControls_United_States__1". When no such resource exists, the Default
-                ' image for that rating is used.
-                If Global.BelneBex.My.Resources.Resources.ResourceManager.GetObject("ParentalControls_" & strCountry.Replace(" ", "_") & "_" & intParentalRating.ToString.Replace("-1", "_1")) IsNot Nothing Then
-                  ParentalImage = New Image("resx://MyMovies/MyMovies.Resources/ParentalControls_" & strCountry.Replace(" ", "_") & "_" & intParentalRating.ToString.Replace("-1", "_1"))
+                If strCountry <> "" Then
+                  ' The resource name is built from the country and the rating, with spaces and
+                  ' "-1" mapped to underscores. For example, "United States" with rating -1 gives
+                  ' "ParentalControls_United_States__1". When no such resource exists, the Default
+                  ' image for that rating is used.
+                  If Global.BelneBex.My.Resources.Resources.ResourceManager.GetObject("ParentalControls_" & strCountry.Replace(" ", "_") & "_" & intParentalRating.ToString.Replace("-1", "_1")) IsNot Nothing Then
+                    ParentalImage = New Image("resx://MyMovies/MyMovies.Resources/ParentalControls_" & strCountry.Replace(" ", "_") & "_" & intParentalRating.ToString.Replace("-1", "_1"))
+                  Else
+                    ParentalImage = New Image("resx://MyMovies/MyMovies.Resources/ParentalControls_Default_" & intParentalRating.ToString.Replace("-1", "_1"))
+                  End If
                 Else
                   ParentalImage = New Image("resx://MyMovies/MyMovies.Resources/ParentalControls_Default_" & intParentalRating.ToString.Replace("-1", "_1"))
                 End If
-              Else
-                ParentalImage = New Image("resx://MyMovies/MyMovies.Resources/ParentalControls_Default_" & intParentalRating.ToString.Replace("-1", "_1"))
+
+                Common.WriteLog("MCML.MovieDatabaseItem.LoadQuickInfo - Done", Common.LogLevel.Normal, "log.txt")
               End If
+              drMyMovies.Close()
 
-              Common.WriteLog("MCML.MovieDatabaseItem.LoadQuickInfo - Done", Common.LogLevel.Normal, "log.txt")
-            End If
-            drMyMovies.Close()
+              ' Read Actors and Directors
+              aryTopActors = New ArrayList
+              aryDirectors = New ArrayList
+              ' Type 1 rows are actors and type 2 rows are directors. Ordering by intSort means
+              ' the five kept for each type are the first five in that sort order.
+              objSqlCommand.CommandText = "SELECT tblPersons.nvcName, tblTitlePerson.intType FROM tblPersons, tblTitlePerson WHERE tblPersons.intId = tblTitlePerson.intPerson AND tblTitlePerson.intTitle = " & CInt(Id) & " AND (tblTitlePerson.intType = 1 OR tblTitlePerson.intType = 2) ORDER BY tblTitlePerson.intSort"
 
-            ' Read Actors and Directors
-            aryTopActors = New ArrayList
-            aryDirectors = New ArrayList
-            ' Type 1 rows are actors and type 2 rows are directors. Ordering by intSort means
-            ' the five kept for each type are the first five in that sort order.
-            objSqlCommand.CommandText = "SELECT tblPersons.nvcName, tblTitlePerson.intType FROM tblPersons, tblTitlePerson WHERE tblPersons.intId = tblTitlePerson.intPerson AND tblTitlePerson.intTitle = " & CInt(Id) & " AND (tblTitlePerson.intType = 1 OR tblTitlePerson.intType = 2) ORDER BY tblTitlePerson.intSort"
+              drMyMovies = Database.ExecuteReader(objSqlCommand)
 
-            drMyMovies = Database.ExecuteReader(objSqlCommand)
+              ' Read cast/director
+              While drMyMovies.Read
+                Dim strName As String = drMyMovies.GetString(0)
+                Dim intType As Int32 = drMyMovies.GetInt32(1)
 
-            ' Read cast/director
-            While drMyMovies.Read
-              Dim strName As String = drMyMovies.GetString(0)
-              Dim intType As Int32 = drMyMovies.GetInt32(1)
+                If intType = 1 And aryTopActors.Count < 5 Then
+                  aryTopActors.Add(strName)
+                ElseIf intType = 2 And aryDirectors.Count < 5 Then
+                  aryDirectors.Add(strName)
+                End If
+              End While
+              drMyMovies.Close()
 
-              If intType = 1 And aryTopActors.Count < 5 Then
-                aryTopActors.Add(strName)
-              ElseIf intType = 2 And aryDirectors.Count < 5 Then
-                aryDirectors.Add(strName)
-              End If
-            End While
-            drMyMovies.Close()
+              ' Fired only after both lists are replaced, so listeners read the new lists.
+              FireTopActorsChanged()
+              FireDirectorsChanged()
 
-            ' Fired only after both lists are replaced, so listeners read the new lists.
-            FireTopActorsChanged()
-            FireDirectorsChanged()
+              ' Read Genres
+              aryGenres = New ArrayList
+              ' There is no ORDER BY here, so genres keep whatever order the database returns.
+              objSqlCommand.CommandText = "SELECT nvcName FROM tblGenres, tblTitleGenre WHERE tblGenres.intId = tblTitleGenre.intGenre AND tblTitleGenre.intTitle = " & CInt(objId)
+              drMyMovies = Database.ExecuteReader(objSqlCommand)
 
-            ' Read Genres
-            aryGenres = New ArrayList
-            ' There is no ORDER BY here, so genres keep whatever order the database returns.
-            objSqlCommand.CommandText = "SELECT nvcName FROM tblGenres, tblTitleGenre WHERE tblGenres.intId = tblTitleGenre.intGenre AND tblTitleGenre.intTitle = " & CInt(objId)
-            drMyMovies = Database.ExecuteReader(objSqlCommand)
+              While drMyMovies.Read
+                Dim strGenre As String = drMyMovies.GetString(0)
 
-            While drMyMovies.Read
-              Dim strGenre As String = drMyMovies.GetString(0)
+                aryGenres.Add(strGenre)
+              End While
+              drMyMovies.Close()
 
-              aryGenres.Add(strGenre)
-            End While
-            drMyMovies.Close()
-
-            FireGenresTextChanged()
-
-            ' Close the database connection
-            Database.CloseConn(connMyMovies)
+              FireGenresTextChanged()
+            Finally
+              If drMyMovies IsNot Nothing AndAlso Not drMyMovies.IsClosed Then drMyMovies.Close()
+              ' Close the database connection
+              Database.CloseConn(connMyMovies)
+            End Try
           End If
         Else
           Common.WriteLog("MCML.MovieDatabaseItem.LoadQuickInfo - Movie Item is a disc in drive.", Common.LogLevel.Normal, "log.txt")
