@@ -143,48 +143,51 @@ Partial Public Class MovieDatabaseItem
                 End Try
 
                 If objConn.State = System.Data.ConnectionState.Open Then
+                    Try
 
-                    If strTrailer Is Nothing Then
-                        Dim objCommand As System.Data.Common.DbCommand = objConn.CreateCommand()
-                        objCommand.CommandText = "SELECT nvcLocalTrailer FROM tblTitlePersonal WHERE intTitle = " & CInt(objId).ToString
-                        Dim objDataReader As System.Data.Common.DbDataReader = Database.ExecuteReader(objCommand)
-                        If objDataReader.Read Then
-                            ' A NULL column leaves an empty path, which neither existence
-                            ' check accepts, so strTrailer stays Nothing.
-                            Dim nvcTrailer As String = ""
-
-                            If Not objDataReader.IsDBNull(0) Then
-                                nvcTrailer = objDataReader.GetString(0)
-                            End If
-                            If File.Exists(nvcTrailer) Then
-                                strTrailer = nvcTrailer
-                            Else
-                                ' A folder is accepted as a trailer as well as a single file.
-                                If Directory.Exists(nvcTrailer) Then
-                                    strTrailer = nvcTrailer
-                                End If
-                            End If
-                        End If
-                        objDataReader.Close()
-                    End If
-
-                    If strTrailer Is Nothing Then
-                        ' In VB, Nothing = "" is True, so a strIMDB that was never set also
-                        ' triggers the lookup.
-                        If strIMDB = "" Then
+                        If strTrailer Is Nothing Then
                             Dim objCommand As System.Data.Common.DbCommand = objConn.CreateCommand()
-                            objCommand.CommandText = "SELECT nvcIMDB FROM tblTitles WHERE intId = " & CInt(objId).ToString
+                            objCommand.CommandText = "SELECT nvcLocalTrailer FROM tblTitlePersonal WHERE intTitle = " & CInt(objId).ToString
                             Dim objDataReader As System.Data.Common.DbDataReader = Database.ExecuteReader(objCommand)
                             If objDataReader.Read Then
+                                ' A NULL column leaves an empty path, which neither existence
+                                ' check accepts, so strTrailer stays Nothing.
+                                Dim nvcTrailer As String = ""
+
                                 If Not objDataReader.IsDBNull(0) Then
-                                    strIMDB = objDataReader.GetString(0)
+                                    nvcTrailer = objDataReader.GetString(0)
+                                End If
+                                If File.Exists(nvcTrailer) Then
+                                    strTrailer = nvcTrailer
+                                Else
+                                    ' A folder is accepted as a trailer as well as a single file.
+                                    If Directory.Exists(nvcTrailer) Then
+                                        strTrailer = nvcTrailer
+                                    End If
                                 End If
                             End If
                             objDataReader.Close()
                         End If
-                    End If
 
-                    Database.CloseConn(objConn)
+                        If strTrailer Is Nothing Then
+                            ' In VB, Nothing = "" is True, so a strIMDB that was never set also
+                            ' triggers the lookup.
+                            If strIMDB = "" Then
+                                Dim objCommand As System.Data.Common.DbCommand = objConn.CreateCommand()
+                                objCommand.CommandText = "SELECT nvcIMDB FROM tblTitles WHERE intId = " & CInt(objId).ToString
+                                Dim objDataReader As System.Data.Common.DbDataReader = Database.ExecuteReader(objCommand)
+                                If objDataReader.Read Then
+                                    If Not objDataReader.IsDBNull(0) Then
+                                        strIMDB = objDataReader.GetString(0)
+                                    End If
+                                End If
+                                objDataReader.Close()
+                            End If
+                        End If
+
+                    Finally
+                        Database.CloseConn(objConn)
+                    End Try
                 End If
             End If
 
