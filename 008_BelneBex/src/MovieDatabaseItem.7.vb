@@ -121,7 +121,7 @@ Partial Public Class MovieDatabaseItem
                                     SortTitle = objDocument.SelectSingleNode("Title/SortTitle").InnerText
                                 Else
                                     If objDocument.SelectSingleNode("Title/LocalTitle").InnerText <> "" Then
-                                        Title = objDocument.SelectSingleNode("Title/LocalTitle").InnerText
+                                        SortTitle = objDocument.SelectSingleNode("Title/LocalTitle").InnerText
                                     End If
                                 End If
                             End If
@@ -252,78 +252,84 @@ Partial Public Class MovieDatabaseItem
                                         ' A failed open is swallowed above, so this state check is
                                         ' the only gate.
                                         If objConn.State = ConnectionState.Open Then
-                                            Dim objCommand As System.Data.Common.DbCommand
+                                            Try
+                                                Dim objCommand As System.Data.Common.DbCommand
 
-                                            If GetNodeAttribute(objTitle, "status", "") = "ok" Then
-                                                If Not objTitle.SelectSingleNode("Title") Is Nothing Then
-                                                    'American date time format
-                                                    Dim provider As New System.Globalization.CultureInfo("en-US")
-                                                    ' A Title element without DataChanged or
-                                                    ' CoverChanged throws here. Complete then ends
-                                                    ' before datUpdateCheck is written.
-                                                    Dim datTitleDataChanged As DateTime = DateTime.Parse(objTitle.SelectSingleNode("Title/DataChanged").InnerText, provider.DateTimeFormat)
-                                                    Dim datTitleCoversChanged As DateTime = DateTime.Parse(objTitle.SelectSingleNode("Title/CoverChanged").InnerText, provider.DateTimeFormat)
+                                                If GetNodeAttribute(objTitle, "status", "") = "ok" Then
+                                                    If Not objTitle.SelectSingleNode("Title") Is Nothing Then
+                                                        'American date time format
+                                                        Dim provider As New System.Globalization.CultureInfo("en-US")
+                                                        ' A Title element without DataChanged or
+                                                        ' CoverChanged throws here. Complete then ends
+                                                        ' before datUpdateCheck is written.
+                                                        Dim datTitleDataChanged As DateTime = DateTime.Parse(objTitle.SelectSingleNode("Title/DataChanged").InnerText, provider.DateTimeFormat)
+                                                        Dim datTitleCoversChanged As DateTime = DateTime.Parse(objTitle.SelectSingleNode("Title/CoverChanged").InnerText, provider.DateTimeFormat)
 
-                                                    ' VB's And binds tighter than Or, so this reads
-                                                    ' (data newer And data not locked) Or (covers newer
-                                                    ' And covers not locked). Either part alone is
-                                                    ' enough to refresh the profile.
-                                                    If datTitleDataChanged > DataChanged And Not DataLocked Or datTitleCoversChanged > CoversChanged And Not CoversLocked Then
-                                                        WriteLog("MCML.MovieDatabaseItem.CompleteTitle - There is an updated profile available, updating it.", 255, "log.txt")
+                                                        ' VB's And binds tighter than Or, so this reads
+                                                        ' (data newer And data not locked) Or (covers newer
+                                                        ' And covers not locked). Either part alone is
+                                                        ' enough to refresh the profile.
+                                                        If datTitleDataChanged > DataChanged And Not DataLocked Or datTitleCoversChanged > CoversChanged And Not CoversLocked Then
+                                                            WriteLog("MCML.MovieDatabaseItem.CompleteTitle - There is an updated profile available, updating it.", 255, "log.txt")
 
-                                                        ' The profile is refreshed first, then nvcCover is
-                                                        ' read back, since the refresh may change the cover
-                                                        ' name.
-                                                        UpdateTitleFromWebService(CInt(objId), intCollectionNumber, strWebServiceId)
+                                                            ' The profile is refreshed first, then nvcCover is
+                                                            ' read back, since the refresh may change the cover
+                                                            ' name.
+                                                            UpdateTitleFromWebService(CInt(objId), intCollectionNumber, strWebServiceId)
 
-                                                        objCommand = objConn.CreateCommand
-                                                        objCommand.CommandText = "SELECT tblTitles.nvcCover FROM tblTitles WHERE tblTitles.intId = @intId"
-                                                        Dim objSelectIdParameter As System.Data.Common.DbParameter = objCommand.CreateParameter
-                                                        objSelectIdParameter.ParameterName = "@intId"
-                                                        objSelectIdParameter.DbType = DbType.Int32
-                                                        objSelectIdParameter.Value = CInt(objId)
-                                                        objCommand.Parameters.Add(objSelectIdParameter)
-                                                        Dim objReader As System.Data.Common.DbDataReader = ExecuteReader(objCommand)
-                                                        ' If there is no row or the value is NULL, strImage
-                                                        ' keeps the name it had before.
-                                                        If objReader.Read Then
-                                                            If Not objReader.IsDBNull(0) Then
-                                                                strImage = objReader.GetString(0)
+                                                            objCommand = objConn.CreateCommand
+                                                            objCommand.CommandText = "SELECT tblTitles.nvcCover FROM tblTitles WHERE tblTitles.intId = @intId"
+                                                            Dim objSelectIdParameter As System.Data.Common.DbParameter = objCommand.CreateParameter
+                                                            objSelectIdParameter.ParameterName = "@intId"
+                                                            objSelectIdParameter.DbType = DbType.Int32
+                                                            objSelectIdParameter.Value = CInt(objId)
+                                                            objCommand.Parameters.Add(objSelectIdParameter)
+                                                            Dim objReader As System.Data.Common.DbDataReader = ExecuteReader(objCommand)
+                                                            Try
+                                                                ' If there is no row or the value is NULL, strImage
+                                                                ' keeps the name it had before.
+                                                                If objReader.Read Then
+                                                                    If Not objReader.IsDBNull(0) Then
+                                                                        strImage = objReader.GetString(0)
 
-                                                                ImageFile = strImage
-                                                            End If
+                                                                        ImageFile = strImage
+                                                                    End If
+                                                                End If
+
+                                                            Finally
+                                                                ' The reader is closed before the UPDATE runs on the
+                                                                ' same connection, because some providers allow only
+                                                                ' one open reader per connection.
+                                                                objReader.Close()
+                                                            End Try
                                                         End If
-
-                                                        ' The reader is closed before the UPDATE runs on the
-                                                        ' same connection, because some providers allow only
-                                                        ' one open reader per connection.
-                                                        objReader.Close()
                                                     End If
                                                 End If
-                                            End If
 
-                                            ' This runs whenever the service answered, even when
-                                            ' the status is not ok or nothing is newer. The next
-                                            ' check then waits another seven days. If the service
-                                            ' did not answer, nothing is written and the check is
-                                            ' retried on the next call.
-                                            objCommand = objConn.CreateCommand
-                                            objCommand.CommandText = "UPDATE tblTitles SET datUpdateCheck = @datUpdateCheck WHERE intId = @intId"
-                                            Dim objDateParameter As System.Data.Common.DbParameter = objCommand.CreateParameter
-                                            objDateParameter.ParameterName = "@datUpdateCheck"
-                                            objDateParameter.DbType = DbType.DateTime
-                                            ' This is local time, matching the Now used in the
-                                            ' seven-day test.
-                                            objDateParameter.Value = Now
-                                            objCommand.Parameters.Add(objDateParameter)
-                                            Dim objUpdateIdParameter As System.Data.Common.DbParameter = objCommand.CreateParameter
-                                            objUpdateIdParameter.ParameterName = "@intId"
-                                            objUpdateIdParameter.DbType = DbType.Int32
-                                            objUpdateIdParameter.Value = CInt(objId)
-                                            objCommand.Parameters.Add(objUpdateIdParameter)
-                                            ExecuteNonQuery(objCommand)
+                                                ' This runs whenever the service answered, even when
+                                                ' the status is not ok or nothing is newer. The next
+                                                ' check then waits another seven days. If the service
+                                                ' did not answer, nothing is written and the check is
+                                                ' retried on the next call.
+                                                objCommand = objConn.CreateCommand
+                                                objCommand.CommandText = "UPDATE tblTitles SET datUpdateCheck = @datUpdateCheck WHERE intId = @intId"
+                                                Dim objDateParameter As System.Data.Common.DbParameter = objCommand.CreateParameter
+                                                objDateParameter.ParameterName = "@datUpdateCheck"
+                                                objDateParameter.DbType = DbType.DateTime
+                                                ' This is local time, matching the Now used in the
+                                                ' seven-day test.
+                                                objDateParameter.Value = Now
+                                                objCommand.Parameters.Add(objDateParameter)
+                                                Dim objUpdateIdParameter As System.Data.Common.DbParameter = objCommand.CreateParameter
+                                                objUpdateIdParameter.ParameterName = "@intId"
+                                                objUpdateIdParameter.DbType = DbType.Int32
+                                                objUpdateIdParameter.Value = CInt(objId)
+                                                objCommand.Parameters.Add(objUpdateIdParameter)
+                                                ExecuteNonQuery(objCommand)
 
-                                            CloseConn(objConn)
+                                            Finally
+                                                CloseConn(objConn)
+                                            End Try
                                         End If
                                     End If
                                 End If
