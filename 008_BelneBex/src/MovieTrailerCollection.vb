@@ -355,9 +355,8 @@ Public Class MovieTrailerCollection
 
             ' get trailer list from web service
             Dim nodRoot As XmlNode = Nothing
-            ' Any service error is swallowed and leaves nodRoot as Nothing. The list then loads
-            ' empty and bolLoadRequired is still cleared, so Load will not retry until a setting
-            ' changes.
+            ' Any service error is passed on to the outer handler, which reports it and leaves
+            ' bolLoadRequired set, so the next Load tries again.
             Try
                 Select Case enuFilter
                     Case FilterType.ListType
@@ -379,6 +378,7 @@ Public Class MovieTrailerCollection
                         End If
                 End Select
             Catch ex As Exception
+                Throw
             End Try
 
             If Not nodRoot Is Nothing Then
