@@ -351,10 +351,12 @@ Public Class MovieTrailerItem : Inherits MovieItem
 
     Public Property Backdrop() As Image
         Get
-            ' The flag is set by LoadBackdrop on the worker thread, not here. This getter returns
+            ' The flag is set here before the worker thread starts, so later reads start no
+            ' second load. This getter returns
             ' the current image at once, possibly Nothing, and a loaded image arrives later
             ' through the Backdrop change notification.
             If Not bolBackdropLoaded Then
+                bolBackdropLoaded = True
                 Common.WriteLog("MCML.MovieTrailerItem.Backdrop.Get - Starting 'LoadBackdrop' Thread", 255, "log.txt")
                 Dim th As New System.Threading.Thread(AddressOf LoadBackdrop)
                 th.Name = "LoadBackdrop"
