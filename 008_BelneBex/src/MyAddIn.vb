@@ -313,10 +313,12 @@ Public Class MyAddIn
                                                             Else
                                                                 Common.WriteLog("MCML.Launch.Launch." & Thread.CurrentThread.Name & " - AppId is My Movies copy, ignoring.", 255, "log.txt")
                                                             End If
+                                                            objRegistryKey.Close()
                                                         Else
                                                             Common.WriteLog("MCML.Launch.Launch." & Thread.CurrentThread.Name & " - AutoPlayKey key not found", 255, "log.txt")
                                                         End If
                                                     Next
+                                                    objRegistrySource.Close()
                                                 Else
                                                     Common.WriteLog("MCML.Launch.Launch." & Thread.CurrentThread.Name & " - AutoPlay key not found", 255, "log.txt")
                                                 End If
