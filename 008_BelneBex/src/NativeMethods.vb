@@ -7,7 +7,7 @@ Public Class NativeMethods
     ''' Returns IntPtr.Zero when no window matches. Either argument may be Nothing to match any
     ''' class or any title.
     ''' </summary>
-    Public Declare Function FindWindow Lib "user32.dll" Alias "FindWindow" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
+    Public Declare Auto Function FindWindow Lib "user32.dll" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
     ''' <summary>
     ''' Fills the RECT passed by reference with client coordinates, so Left and Top are 0, and
     ''' returns nonzero on success.
