@@ -193,65 +193,68 @@ Public Class PersonItem
                        prmId.Value = Me.intId
                        cmdSQL.Parameters.Add(prmId)
                        Dim drRecordset As DbDataReader = ExecuteReader(cmdSQL)
-                       If drRecordset.Read Then
-                           ' A NULL biography leaves the field unchanged, so Biography falls back
-                           ' to the localized text.
-                           If Not drRecordset.IsDBNull(0) Then Me.strBiography = drRecordset.GetValue(0).ToString
+                       Try
+                           If drRecordset.Read Then
+                               ' A NULL biography leaves the field unchanged, so Biography falls back
+                               ' to the localized text.
+                               If Not drRecordset.IsDBNull(0) Then Me.strBiography = drRecordset.GetValue(0).ToString
 
-                           Dim arrTabs As New ArrayList
-                           arrTabs.Add(New ListItem(LocalizationString(50334, "", False), "biography"))
+                               Dim arrTabs As New ArrayList
+                               arrTabs.Add(New ListItem(LocalizationString(50334, "", False), "biography"))
 
-                           ' Each collection copies the current parental settings, so a person's
-                           ' films follow the same restrictions as the main library.
-                           colStarringIn = New MovieCollection
-                           colStarringIn.ParentalLevel = Application.Current.ParentalLevel
-                           colStarringIn.ParentalTVLevel = Application.Current.ParentalTVLevel
-                           colStarringIn.BlockUnrated = Application.Current.ParentalBlockUnrated
-                           colStarringIn.ParentalCategoryRestrict = Application.Current.ParentalCategoryRestriction
-                           colStarringIn.ParentalCategoryExclude = Application.Current.ParentalCategoryExclude
-                           colStarringIn.ParentalCategoryInclude = Application.Current.ParentalCategoryInclude
-                           colStarringIn.Filter = MovieCollection.FilterType.Person
-                           colStarringIn.FilterValue = Me.intId
-                           colStarringIn.Filter2 = MovieCollection.Filter2Type.PersonType
-                           ' 1 selects acting credits, matching the actor value of strType;
-                           ' Directing below uses 2.
-                           colStarringIn.Filter2Value = 1
-                           ' Discs sitting in drives are left out, while items inside series box
-                           ' sets are included.
-                           colStarringIn.DisplayDiscsInDrives = False
-                           colStarringIn.IncludeSeriesBoxSetItems = True
-                           colStarringIn.Load()
+                               ' Each collection copies the current parental settings, so a person's
+                               ' films follow the same restrictions as the main library.
+                               colStarringIn = New MovieCollection
+                               colStarringIn.ParentalLevel = Application.Current.ParentalLevel
+                               colStarringIn.ParentalTVLevel = Application.Current.ParentalTVLevel
+                               colStarringIn.BlockUnrated = Application.Current.ParentalBlockUnrated
+                               colStarringIn.ParentalCategoryRestrict = Application.Current.ParentalCategoryRestriction
+                               colStarringIn.ParentalCategoryExclude = Application.Current.ParentalCategoryExclude
+                               colStarringIn.ParentalCategoryInclude = Application.Current.ParentalCategoryInclude
+                               colStarringIn.Filter = MovieCollection.FilterType.Person
+                               colStarringIn.FilterValue = Me.intId
+                               colStarringIn.Filter2 = MovieCollection.Filter2Type.PersonType
+                               ' 1 selects acting credits, matching the actor value of strType;
+                               ' Directing below uses 2.
+                               colStarringIn.Filter2Value = 1
+                               ' Discs sitting in drives are left out, while items inside series box
+                               ' sets are included.
+                               colStarringIn.DisplayDiscsInDrives = False
+                               colStarringIn.IncludeSeriesBoxSetItems = True
+                               colStarringIn.Load()
 
-                           colDirecting = New MovieCollection
-                           colDirecting.ParentalLevel = Application.Current.ParentalLevel
-                           colDirecting.ParentalTVLevel = Application.Current.ParentalTVLevel
-                           colDirecting.BlockUnrated = Application.Current.ParentalBlockUnrated
-                           colDirecting.ParentalCategoryRestrict = Application.Current.ParentalCategoryRestriction
-                           colDirecting.ParentalCategoryExclude = Application.Current.ParentalCategoryExclude
-                           colDirecting.ParentalCategoryInclude = Application.Current.ParentalCategoryInclude
-                           colDirecting.Filter = MovieCollection.FilterType.Person
-                           colDirecting.FilterValue = Me.intId
-                           colDirecting.Filter2 = MovieCollection.Filter2Type.PersonType
-                           colDirecting.Filter2Value = 2
-                           colDirecting.DisplayDiscsInDrives = False
-                           colDirecting.IncludeSeriesBoxSetItems = True
-                           colDirecting.Load()
+                               colDirecting = New MovieCollection
+                               colDirecting.ParentalLevel = Application.Current.ParentalLevel
+                               colDirecting.ParentalTVLevel = Application.Current.ParentalTVLevel
+                               colDirecting.BlockUnrated = Application.Current.ParentalBlockUnrated
+                               colDirecting.ParentalCategoryRestrict = Application.Current.ParentalCategoryRestriction
+                               colDirecting.ParentalCategoryExclude = Application.Current.ParentalCategoryExclude
+                               colDirecting.ParentalCategoryInclude = Application.Current.ParentalCategoryInclude
+                               colDirecting.Filter = MovieCollection.FilterType.Person
+                               colDirecting.FilterValue = Me.intId
+                               colDirecting.Filter2 = MovieCollection.Filter2Type.PersonType
+                               colDirecting.Filter2Value = 2
+                               colDirecting.DisplayDiscsInDrives = False
+                               colDirecting.IncludeSeriesBoxSetItems = True
+                               colDirecting.Load()
 
-                           ' Tabs are only added for non-empty collections, so the details view
-                           ' never offers an empty page.
-                           If Me.colStarringIn.Items.Count > 0 Then
-                               arrTabs.Add(New ListItem(LocalizationString(50116, "", False), "starringin"))
+                               ' Tabs are only added for non-empty collections, so the details view
+                               ' never offers an empty page.
+                               If Me.colStarringIn.Items.Count > 0 Then
+                                   arrTabs.Add(New ListItem(LocalizationString(50116, "", False), "starringin"))
+                               End If
+                               If Me.colDirecting.Items.Count > 0 Then
+                                   arrTabs.Add(New ListItem(LocalizationString(50117, "", False), "directing"))
+                               End If
+
+                               Me.choVisiblePages = New Choice
+                               Me.choVisiblePages.Options = arrTabs
                            End If
-                           If Me.colDirecting.Items.Count > 0 Then
-                               arrTabs.Add(New ListItem(LocalizationString(50117, "", False), "directing"))
-                           End If
+                       Finally
+                           drRecordset.Close()
 
-                           Me.choVisiblePages = New Choice
-                           Me.choVisiblePages.Options = arrTabs
-                       End If
-                       drRecordset.Close()
-
-                       CloseConn(connConnection)
+                           CloseConn(connConnection)
+                       End Try
                    End If
                End If
 		Catch excErr As Exception
@@ -315,67 +318,70 @@ Public Class PersonItem
 								Application.Current.CaughtException(excErr)
 							End Try
 							If connConnection.State = ConnectionState.Open Then
-								' Only an "ok" status triggers a profile update, but any
-								' non-null response still stamps UpdateCheck below.
-								If GetNodeAttribute(xmlPerson, "status", "") = "ok" Then 'Check the webservice returned a success response
-									Dim xmlPersonNode As XmlNode = xmlPerson.SelectSingleNode("Person")
-									If Not xmlPersonNode Is Nothing Then
-										' Create a culture info so we can parse the US dates from the web service
-										Dim UKCulture As New CultureInfo("en-US")
+								Try
+									' Only an "ok" status triggers a profile update, but any
+									' non-null response still stamps UpdateCheck below.
+									If GetNodeAttribute(xmlPerson, "status", "") = "ok" Then 'Check the webservice returned a success response
+										Dim xmlPersonNode As XmlNode = xmlPerson.SelectSingleNode("Person")
+										If Not xmlPersonNode Is Nothing Then
+											' Create a culture info so we can parse the US dates from the web service
+											Dim UKCulture As New CultureInfo("en-US")
 
-										' Dates are parsed with en-US rules whatever the
-										' machine culture is. A missing node or bad date jumps
-										' to the outer handler, and UpdateCheck is not
-										' stamped.
-										Dim datDataChanged As DateTime = DateTime.Parse(xmlPerson.SelectSingleNode("Person/DataChanged").InnerText, UKCulture.DateTimeFormat)
-										Dim datPhotoChanged As DateTime = DateTime.Parse(xmlPerson.SelectSingleNode("Person/PhotoChanged").InnerText, UKCulture.DateTimeFormat)
-										' One part that is newer and unlocked is enough to
-										' request the full profile update.
-										If (datDataChanged > Me.DataChanged And Me.DataLocked = False) Or (datPhotoChanged > Me.PhotoChanged And Me.PhotoLocked = False) Then
-											UpdatePersonProfileFromWebService(Me.Name, Application.Current.strWebServiceHandShake) 'If the web service has an updated profile then update the local profile
+											' Dates are parsed with en-US rules whatever the
+											' machine culture is. A missing node or bad date jumps
+											' to the outer handler, and UpdateCheck is not
+											' stamped.
+											Dim datDataChanged As DateTime = DateTime.Parse(xmlPerson.SelectSingleNode("Person/DataChanged").InnerText, UKCulture.DateTimeFormat)
+											Dim datPhotoChanged As DateTime = DateTime.Parse(xmlPerson.SelectSingleNode("Person/PhotoChanged").InnerText, UKCulture.DateTimeFormat)
+											' One part that is newer and unlocked is enough to
+											' request the full profile update.
+											If (datDataChanged > Me.DataChanged And Me.DataLocked = False) Or (datPhotoChanged > Me.PhotoChanged And Me.PhotoLocked = False) Then
+												UpdatePersonProfileFromWebService(Me.Name, Application.Current.strWebServiceHandShake) 'If the web service has an updated profile then update the local profile
 
-											' The image name is read again because the update
-											' may have changed it; the lookup matches by name,
-											' not Id.
-											Dim cmdSelect As DbCommand = connConnection.CreateCommand()
-											cmdSelect.CommandText = "SELECT tblPersons.nvcImage FROM tblPersons WHERE tblPersons.nvcName = @nvcName"
-											Dim prmName As DbParameter = cmdSelect.CreateParameter()
-											prmName.ParameterName = "@nvcName"
-											prmName.DbType = DbType.String
-											prmName.Value = If(Me.Name, "")
-											cmdSelect.Parameters.Add(prmName)
-											Dim drRecordset As DbDataReader = ExecuteReader(cmdSelect)
-											If drRecordset.Read Then
-												If Not drRecordset.IsDBNull(0) Then
-													strImageFile = drRecordset.GetString(0)
-                                                       Me.ImageFile = strImageFile
-                                                   End If
-                                               End If
-											drRecordset.Close()
+												' The image name is read again because the update
+												' may have changed it; the lookup matches by name,
+												' not Id.
+												Dim cmdSelect As DbCommand = connConnection.CreateCommand()
+												cmdSelect.CommandText = "SELECT tblPersons.nvcImage FROM tblPersons WHERE tblPersons.nvcName = @nvcName"
+												Dim prmName As DbParameter = cmdSelect.CreateParameter()
+												prmName.ParameterName = "@nvcName"
+												prmName.DbType = DbType.String
+												prmName.Value = If(Me.Name, "")
+												cmdSelect.Parameters.Add(prmName)
+												Dim drRecordset As DbDataReader = ExecuteReader(cmdSelect)
+												If drRecordset.Read Then
+													If Not drRecordset.IsDBNull(0) Then
+														strImageFile = drRecordset.GetString(0)
+	                                                       Me.ImageFile = strImageFile
+	                                                   End If
+	                                               End If
+												drRecordset.Close()
+											End If
 										End If
 									End If
-								End If
 
-								' Stamped even when the status was not "ok", so a failing
-								' service is not asked again about this person for a week.
-								Dim cmdUpdate As DbCommand = connConnection.CreateCommand()
-								cmdUpdate.CommandText = "UPDATE tblPersons SET datUpdateCheck = @datUpdateCheck WHERE nvcName = @nvcName"
-								Dim prmParameter As DbParameter
-                                   prmParameter = cmdUpdate.CreateParameter()
-								prmParameter.ParameterName = "@datUpdateCheck"
-                                   prmParameter.DbType = DbType.DateTime
-                                   ' Local time, matching the Now used in the weekly DateDiff
-                                   ' check.
-                                   prmParameter.Value = Now
-                                   cmdUpdate.Parameters.Add(prmParameter)
-								Dim prmNameUpdate As DbParameter = cmdUpdate.CreateParameter()
-								prmNameUpdate.ParameterName = "@nvcName"
-								prmNameUpdate.DbType = DbType.String
-								prmNameUpdate.Value = If(Me.Name, "")
-								cmdUpdate.Parameters.Add(prmNameUpdate)
-								ExecuteNonQuery(cmdUpdate)
+									' Stamped even when the status was not "ok", so a failing
+									' service is not asked again about this person for a week.
+									Dim cmdUpdate As DbCommand = connConnection.CreateCommand()
+									cmdUpdate.CommandText = "UPDATE tblPersons SET datUpdateCheck = @datUpdateCheck WHERE nvcName = @nvcName"
+									Dim prmParameter As DbParameter
+	                                   prmParameter = cmdUpdate.CreateParameter()
+									prmParameter.ParameterName = "@datUpdateCheck"
+	                                   prmParameter.DbType = DbType.DateTime
+	                                   ' Local time, matching the Now used in the weekly DateDiff
+	                                   ' check.
+	                                   prmParameter.Value = Now
+	                                   cmdUpdate.Parameters.Add(prmParameter)
+									Dim prmNameUpdate As DbParameter = cmdUpdate.CreateParameter()
+									prmNameUpdate.ParameterName = "@nvcName"
+									prmNameUpdate.DbType = DbType.String
+									prmNameUpdate.Value = If(Me.Name, "")
+									cmdUpdate.Parameters.Add(prmNameUpdate)
+									ExecuteNonQuery(cmdUpdate)
 
-								CloseConn(connConnection)
+								Finally
+									CloseConn(connConnection)
+								End Try
 							End If
 						End If
 					End If
