@@ -22,9 +22,11 @@ Public Class ScreenHelper
             Dim objTVSettings As RegistryKey
             objTVSettings = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Media Center\Settings\DisplayService")
             If Not objTVSettings Is Nothing Then
-                If CStr(objTVSettings.GetValue("TvMode", "Off")) = "On" Then
-                    Return True
-                End If
+                Using objTVSettings
+                    If CStr(objTVSettings.GetValue("TvMode", "Off")) = "On" Then
+                        Return True
+                    End If
+                End Using
             End If
             Return False
         End Get
@@ -89,8 +91,8 @@ Public Class ScreenHelper
         Get
             WriteLog("MCML.ScreenHelper.ScreenWidth", 255, "log.txt")
             Dim rectDimensions As Drawing.Rectangle = Me.GetMediaCenterClientRectangle()
-            ' Example: 1280x720 gives 1280 * 720 / 768 = 1200.
-            Dim intWidth As Integer = CInt(Math.Round(rectDimensions.Width * (rectDimensions.Height / 768)))
+            ' Example: 1280x720 gives 1280 * 768 / 720 = 1365.
+            Dim intWidth As Integer = CInt(Math.Round(rectDimensions.Width * (768 / rectDimensions.Height)))
             WriteLog("MCML.ScreenHelper.ScreenWidth - Return '" & intWidth & "', Width '" & rectDimensions.Width & "', Height '" & rectDimensions.Height & "'", 255, "log.txt")
             Return intWidth
         End Get
