@@ -50,7 +50,7 @@ Partial Public Class MyMovies_BackgroundServiceX
             datMonitoringLastChange = Now()
 
             'Add number of added titles
-            intMonitoringAdded += 1
+            Interlocked.Increment(intMonitoringAdded)
 
             WriteLog("CollectionManagement.CreatedItem - Setting library time to check again in 10 seconds", 255, "log.txt")
 
@@ -68,7 +68,7 @@ Partial Public Class MyMovies_BackgroundServiceX
             datMonitoringLastChange = Now()
 
             'Add number of deleted titles
-            intMonitoringDeleted += 1
+            Interlocked.Increment(intMonitoringDeleted)
 
             WriteLog("CollectionManagement.CreatedItem - Setting library time to check again in 10 seconds", 255, "log.txt")
 
@@ -316,18 +316,18 @@ Partial Public Class MyMovies_BackgroundServiceX
                         'More than 30 seconds since database was updated, so update OK
                         If intMonitoringAdded > 0 And intMonitoringDeleted > 0 Then
                             'Both deletions and improts have occured
-                            objHost.HostControl.Dialog(String.Format(LocalizationString(23423, "", False), intMonitoringAdded, intMonitoringDeleted), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
-                            intMonitoringAdded = 0
-                            intMonitoringDeleted = 0
+                            Dim intAdded As Integer = Interlocked.Exchange(intMonitoringAdded, 0)
+                            Dim intDeleted As Integer = Interlocked.Exchange(intMonitoringDeleted, 0)
+                            objHost.HostControl.Dialog(String.Format(LocalizationString(23423, "", False), intAdded, intDeleted), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
                         Else
                             If intMonitoringAdded > 0 Then
                                 'Only new items have been added
-                                objHost.HostControl.Dialog(String.Format(LocalizationString(23424, "", False), intMonitoringAdded), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
-                                intMonitoringAdded = 0
+                                Dim intAdded As Integer = Interlocked.Exchange(intMonitoringAdded, 0)
+                                objHost.HostControl.Dialog(String.Format(LocalizationString(23424, "", False), intAdded), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
                             ElseIf intMonitoringDeleted > 0 Then
                                 'Only items have been deleted
-                                objHost.HostControl.Dialog(String.Format(LocalizationString(23425, "", False), intMonitoringDeleted), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
-                                intMonitoringDeleted = 0
+                                Dim intDeleted As Integer = Interlocked.Exchange(intMonitoringDeleted, 0)
+                                objHost.HostControl.Dialog(String.Format(LocalizationString(23425, "", False), intDeleted), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
                             End If
                         End If
 
