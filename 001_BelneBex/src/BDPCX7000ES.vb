@@ -250,6 +250,7 @@ Public Class BDPCX7000ES
             ' Settings are read again on each play, so switcher settings changed in the registry
             ' apply without calling Initialize again.
             regBelneBex = regBelneBex32.OpenSubKey("DVD Changers\" + strCurrentChangerName, False)
+            regBelneBex32.Close()
             If Not regBelneBex Is Nothing Then
                 ' Type
                 Dim strType As String = CStr(regBelneBex.GetValue("Type", ""))
@@ -288,6 +289,7 @@ Public Class BDPCX7000ES
                         End If
                     End If
                 End If
+                regBelneBex.Close()
             End If
         End If
     End Sub
@@ -309,6 +311,7 @@ Public Class BDPCX7000ES
                 regBelneBex32 = Registry.LocalMachine.OpenSubKey("SOFTWARE\BelneBex", False)
             End If
             regBelneBex = regBelneBex32.OpenSubKey("DVD Changers\" + strCurrentChangerName, False)
+            regBelneBex32.Close()
             If Not regBelneBex Is Nothing Then
                 ' Type
                 Dim strType As String = CStr(regBelneBex.GetValue("Type", ""))
@@ -339,6 +342,7 @@ Public Class BDPCX7000ES
                         End If
                     End If
                 End If
+                regBelneBex.Close()
             End If
         Else
             Common.WriteLog("BDPCX7000ES.StopInvoked - Input have not been switched for play", 255, "log.txt")
