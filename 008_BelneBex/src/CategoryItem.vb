@@ -77,6 +77,7 @@ Public Class CategoryItem
    ' The first read starts a background load and returns the current value at once, usually
    ' Nothing. The loaded image arrives later through the Backdrop change notification.
    If bolBackdropLoaded = False Then
+    bolBackdropLoaded = True
     WriteLog("MCML.MovieDatabaseItem.Backdrop.Get - Starting 'LoadBackdrop' Thread", Logging.Log.Frequency.Verbose, "log.txt")
     Dim thLoadBackdrop As New Threading.Thread(AddressOf LoadBackdrop)
     thLoadBackdrop.Name = "LoadBackdrop"

@@ -416,6 +416,7 @@ Partial Public Class MovieDatabaseItem
             'Has the Backdrop been loaded before ?
             If bolBackdropLoaded = False Then
                 'No we haven't
+                bolBackdropLoaded = True
                 WriteLog("MCML.MovieDatabaseItem.Backdrop.Get - Starting 'LoadBackdrop' Thread", 255, "log.txt")
                 'Load full background in a thread
                 Dim theBackdropThread As New System.Threading.Thread(AddressOf LoadBackdrop)
