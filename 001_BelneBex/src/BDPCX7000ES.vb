@@ -391,8 +391,8 @@ Public Class BDPCX7000ES
         Dim objTypes() As System.Type
         Dim intCounter As Integer
         Dim tConstructor As ConstructorInfo
-        Dim objOnlineData As Object
-        Dim strOnlineDataName As String
+        Dim objInputSwitcher As Object
+        Dim strInputSwitcherName As String
 
         Common.WriteLog("BDPCX7000ES.LoadInputSwitchers - Loading Input Switchers", 255, "log.txt")
         If Directory.Exists(Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\BelneBex\FileStorage\User Customization\Input Switchers") Then
@@ -416,25 +416,25 @@ Public Class BDPCX7000ES
                     If Not tConstructor Is Nothing Then
 
                         ' Create a new Object
-                        objOnlineData = tConstructor.Invoke(Type.EmptyTypes)
+                        objInputSwitcher = tConstructor.Invoke(Type.EmptyTypes)
 
                         ' Get Name
-                        strOnlineDataName = Nothing
+                        strInputSwitcherName = Nothing
                         Try
-                            strOnlineDataName = objOnlineData.Name
+                            strInputSwitcherName = objInputSwitcher.Name
                         Catch
-                            ' strOnlineDataName is still Nothing at this point, so the log shows
+                            ' strInputSwitcherName is still Nothing at this point, so the log shows
                             ' an empty name.
-                            Common.WriteLog("BDPCX7000ES.LoadInputSwitchers - Exception loading name '" & strOnlineDataName & "'", 255, "log.txt")
+                            Common.WriteLog("BDPCX7000ES.LoadInputSwitchers - Exception loading name '" & strInputSwitcherName & "'", 255, "log.txt")
                         End Try
 
                         ' Insert Interface object into the hashtable
-                        If Not strOnlineDataName Is Nothing Then
+                        If Not strInputSwitcherName Is Nothing Then
                             Try
-                                Common.WriteLog("BDPCX7000ES.LoadInputSwitchers - Trying to add switcher: " & strOnlineDataName, 255, "log.txt")
+                                Common.WriteLog("BDPCX7000ES.LoadInputSwitchers - Trying to add switcher: " & strInputSwitcherName, 255, "log.txt")
                                 ' Names are the hashtable keys. With a duplicate name, Add throws
                                 ' and is caught, so the first one loaded stays.
-                                hshInputSwitchers.Add(strOnlineDataName, objOnlineData)
+                                hshInputSwitchers.Add(strInputSwitcherName, objInputSwitcher)
                                 Common.WriteLog("BDPCX7000ES.LoadInputSwitchers - Added successfull", 255, "log.txt")
                             Catch ex As Exception
                                 Common.WriteLog("BDPCX7000ES.LoadInputSwitchers - Adding failed.", 255, "log.txt")

@@ -71,7 +71,7 @@ Public Class DVPCX777ES
             'Get registry info
             Dim oMyMovieskey As Microsoft.Win32.RegistryKey
             Dim oMyMoviesSubKey As Microsoft.Win32.RegistryKey
-            Dim oChangersRoot As Microsoft.Win32.RegistryKey
+            Dim oChangerKey As Microsoft.Win32.RegistryKey
             'My Movies 3.2
             oMyMovieskey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\My Movies", False)
             ' The Wow6432Node path is tried first. The native SOFTWARE\My Movies path is only used
@@ -86,24 +86,24 @@ Public Class DVPCX777ES
             Common.WriteLog("DVPCX777ES.LoadDisc - Opening key 'DVD Changers\" & strCurrentChangerName & "'.", 255, "log.txt")
             ' Each changer's settings live under DVD Changers\<name>, opened read-only. A missing
             ' key returns -2.
-            oChangersRoot = oMyMoviesSubKey.OpenSubKey("DVD Changers\" & strCurrentChangerName, False)
+            oChangerKey = oMyMoviesSubKey.OpenSubKey("DVD Changers\" & strCurrentChangerName, False)
             oMyMoviesSubKey.Close()
-            If Not oChangersRoot Is Nothing Then
+            If Not oChangerKey Is Nothing Then
                 Common.WriteLog("DVPCX777ES.LoadDisc - The changer was found.", 255, "log.txt")
                 ' The default "" makes a missing Type fail the check below and return -3.
-                Dim strChangerName As String = CType(oChangersRoot.GetValue("Type", ""), String)
-                If strChangerName = "Sony DVP-CX777ES" Then
+                Dim strType As String = CType(oChangerKey.GetValue("Type", ""), String)
+                If strType = "Sony DVP-CX777ES" Then
                     'Load information about the changer
-                    Dim iCom As Integer = CType(oChangersRoot.GetValue("COM", 0), Integer)
+                    Dim iCom As Integer = CType(oChangerKey.GetValue("COM", 0), Integer)
                     ' GetValue with no default returns Nothing when a value is missing. A missing
                     ' Switcher compares equal to "" in VB, so the switch step is skipped.
-                    Dim strSwitcher As String = CType(oChangersRoot.GetValue("Switcher"), String)
+                    Dim strSwitcher As String = CType(oChangerKey.GetValue("Switcher"), String)
                     ' A missing SwitcherCOM converts to 0.
-                    Dim dwSwitcherCom As Integer = CType(oChangersRoot.GetValue("SwitcherCOM"), Integer)
-                    Dim strSwitcherIP As String = CType(oChangersRoot.GetValue("SwitcherIP"), String)
-                    Dim strChangerInput As String = CType(oChangersRoot.GetValue("ChangerInput"), String)
-                    Dim strPCInput As String = CType(oChangersRoot.GetValue("PCInput"), String)
-                    oChangersRoot.Close()
+                    Dim dwSwitcherCom As Integer = CType(oChangerKey.GetValue("SwitcherCOM"), Integer)
+                    Dim strSwitcherIP As String = CType(oChangerKey.GetValue("SwitcherIP"), String)
+                    Dim strChangerInput As String = CType(oChangerKey.GetValue("ChangerInput"), String)
+                    Dim strPCInput As String = CType(oChangerKey.GetValue("PCInput"), String)
+                    oChangerKey.Close()
                     ' Only a positive port number is tried. A missing COM value reads as 0 and
                     ' returns -4.
                     If iCom > 0 Then
@@ -169,7 +169,7 @@ Public Class DVPCX777ES
                         Return -4
                     End If
                 Else
-                    oChangersRoot.Close()
+                    oChangerKey.Close()
                     strLastError = "Incorrect changer type."
                     Return -3
                 End If

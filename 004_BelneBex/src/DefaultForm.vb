@@ -164,7 +164,7 @@ Public Class DefaultForm
 
                     If Not File.Exists(GetInstallPath() & "MyMoviesStripVista.xml") And File.Exists(GetInstallPath() & "MyMoviesStrip.xml") And File.Exists(GetInstallPath() & "MyMoviesStrip2.xml") Then
 
-                        Dim strAppKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Media Center\Extensibility\Categories\Custom Start Menu", True)
+                        Dim objAppKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Media Center\Extensibility\Categories\Custom Start Menu", True)
 
                         Dim docStrip As New XmlDocument
                         Dim docStrip2 As New XmlDocument
@@ -178,8 +178,8 @@ Public Class DefaultForm
                         SetNodeAttribute(appEntryStrip, "StartMenuStripTitle", GetMachineConfiguration("Line1Label", "Media Center Strip", LocalizationString(50959, strCulture, False)))
                         SetNodeAttribute(appEntryStrip, "StartMenuStripCategory", "Custom Start Menu\MyMovies")
 
-                        If Not strAppKey Is Nothing AndAlso Not strAppKey.OpenSubKey("MyMovies") Is Nothing Then
-                            strAppKey.DeleteSubKeyTree("MyMovies")
+                        If Not objAppKey Is Nothing AndAlso Not objAppKey.OpenSubKey("MyMovies") Is Nothing Then
+                            objAppKey.DeleteSubKeyTree("MyMovies")
                         End If
 
                         Dim appEntryStrip2 As XmlNode = docStrip2.CreateElement("application")
@@ -191,8 +191,8 @@ Public Class DefaultForm
                         SetNodeAttribute(appEntryStrip2, "StartMenuStripTitle", GetMachineConfiguration("Line2Label", "Media Center Strip", LocalizationString(50959, strCulture, False)))
                         SetNodeAttribute(appEntryStrip2, "StartMenuStripCategory", "Custom Start Menu\MyMovies2")
 
-                        If Not strAppKey Is Nothing AndAlso Not strAppKey.OpenSubKey("MyMovies2") Is Nothing Then
-                            strAppKey.DeleteSubKeyTree("MyMovies2")
+                        If Not objAppKey Is Nothing AndAlso Not objAppKey.OpenSubKey("MyMovies2") Is Nothing Then
+                            objAppKey.DeleteSubKeyTree("MyMovies2")
                         End If
 
                         Dim blnStrip As Boolean = False

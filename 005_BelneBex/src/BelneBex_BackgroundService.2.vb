@@ -573,16 +573,16 @@ Partial Public Class BelneBex_BackgroundService
             ' Check if a rescan is in progress
             If Not BelneBex_BackgroundService.bolRescanInProgress Then
                 ' Define a new thread
-                Dim thrRunSystemCommandTimer As New System.Threading.Thread(AddressOf ThreadCheckLibraryTimer_Elapsed)
+                Dim thrCheckLibraryTimer As New System.Threading.Thread(AddressOf ThreadCheckLibraryTimer_Elapsed)
 
                 ' Set the priority of the thread
-                thrRunSystemCommandTimer.Priority = Threading.ThreadPriority.Highest
+                thrCheckLibraryTimer.Priority = Threading.ThreadPriority.Highest
 
                 ' Set the name of the thread
-                thrRunSystemCommandTimer.Name = "CheckLibraryTimer"
+                thrCheckLibraryTimer.Name = "CheckLibraryTimer"
 
                 ' Start the thread
-                thrRunSystemCommandTimer.Start()
+                thrCheckLibraryTimer.Start()
             End If
         End Sub
 

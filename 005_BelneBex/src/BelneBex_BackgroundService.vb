@@ -121,17 +121,17 @@ Partial Public Class BelneBex_BackgroundService
                 ' Extender sessions are told apart by user name. Console and terminal sessions use
                 ' offset 0, while each extender listens at its own offset above the default port.
                 If strUserName.ToLower.StartsWith("mcx") Then
-                    Dim strIndex As Integer = -1
+                    Dim intUserNumber As Integer = -1
                     Try
                         ' Only the fourth character of Environment.UserName is read, so the offset
                         ' is a single digit. For example, "Mcx2" gives 2. A non-digit fails the
                         ' Integer conversion, is caught, and leaves -1, so no remoting is started.
-                        strIndex = Environment.UserName.Substring(3, 1)
+                        intUserNumber = Environment.UserName.Substring(3, 1)
                     Catch ee As Exception
                     End Try
-                    If strIndex > -1 Then
-                        WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Extender session detected with username '" & strUserName & "', starting remoting port " & strIndex & " numbers higher than default port.", Levels.Development)
-                        Remoting_Start(strIndex)
+                    If intUserNumber > -1 Then
+                        WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Extender session detected with username '" & strUserName & "', starting remoting port " & intUserNumber & " numbers higher than default port.", Levels.Development)
+                        Remoting_Start(intUserNumber)
                     Else
                         WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Extender session detected, but user number could not be found. Remoting was not started.", Levels.Development)
                     End If
@@ -494,11 +494,11 @@ Partial Public Class BelneBex_BackgroundService
                                 ' wrote exactly "Success" to BelneBex-UAC-Task-Return. A missing
                                 ' value or any other text, logged just below, leads to the same
                                 ' dialogs.
-                                Dim blnSuccess As Boolean = True
+                                Dim blnFailed As Boolean = True
 
                                 If GetMyMoviesVariable("MyMovies-UAC-Task-Return") IsNot Nothing Then
                                     If GetMyMoviesVariable("MyMovies-UAC-Task-Return") = "Success" Then
-                                        blnSuccess = False
+                                        blnFailed = False
                                     Else
                                         WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - UAC process did not return well, the error was '" & GetMyMoviesVariable("MyMovies-UAC-Task-Return") & "'", Levels.Development)
                                     End If
@@ -506,7 +506,7 @@ Partial Public Class BelneBex_BackgroundService
                                     WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - UAC process did not return a proccess status", Levels.Development)
                                 End If
 
-                                If blnSuccess Then
+                                If blnFailed Then
                                     If blnError Then
                                         objHost.MediaCenterEnvironment.Dialog(LocalizationString(52293), LocalizationString(52288), DialogButtons.Ok, 0, True)
                                     Else
@@ -598,11 +598,11 @@ Partial Public Class BelneBex_BackgroundService
 
                         ' The dialogs below are shown, and Launch ends, unless the helper wrote
                         ' exactly "Success" to BelneBex-UAC-Task-Return.
-                        Dim blnSuccess As Boolean = True
+                        Dim blnFailed As Boolean = True
 
                         If GetMyMoviesVariable("MyMovies-UAC-Task-Return") IsNot Nothing Then
                             If GetMyMoviesVariable("MyMovies-UAC-Task-Return") = "Success" Then
-                                blnSuccess = False
+                                blnFailed = False
                             Else
                                 WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - UAC process did not return well, the error was '" & GetMyMoviesVariable("MyMovies-UAC-Task-Return") & "'", Levels.Development)
                             End If
@@ -610,7 +610,7 @@ Partial Public Class BelneBex_BackgroundService
                             WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - UAC process did not return a proccess status", Levels.Development)
                         End If
 
-                        If blnSuccess Then
+                        If blnFailed Then
                             If blnError Then
                                 objHost.MediaCenterEnvironment.Dialog(LocalizationString(52293), LocalizationString(52800), DialogButtons.Ok, 0, True)
                             Else
@@ -681,15 +681,15 @@ Partial Public Class BelneBex_BackgroundService
                         ' Unlike the two prompts above, a missing or unsuccessful helper result
                         ' does not end Launch here. Only the message differs, and the changer
                         ' checks and timers still follow.
-                        Dim blnSuccess As Boolean = True
+                        Dim blnFailed As Boolean = True
 
                         If GetMyMoviesVariable("MyMovies-UAC-Task-Return") IsNot Nothing Then
                             If GetMyMoviesVariable("MyMovies-UAC-Task-Return") = "Success" Then
-                                blnSuccess = False
+                                blnFailed = False
                             End If
                         End If
 
-                        If blnSuccess Then
+                        If blnFailed Then
 
                             If blnError Then
                                 objHost.MediaCenterEnvironment.Dialog(LocalizationString(23289), GrantedInstallerProductName, New Integer() {DialogButtons.Ok}, 0, True, GetInstallPath() & GrantedInstallerWindowsMediaCenterImage)

@@ -92,7 +92,7 @@ Partial Public Class BelneBex_BackgroundService
                 ' Status is -1 only for errors. Cancel and success both leave 0, so callers can't
                 ' tell those two apart by status alone.
                 intCopyDVDReturnStatus = -1
-                intCopyDVDReturnMessage = "The process ended with an error: '" + e.Error.Message + "'"
+                strCopyDVDReturnMessage = "The process ended with an error: '" + e.Error.Message + "'"
             ElseIf (e.Cancelled) Then
                 Common.WriteLog("AddIn.bgwWorker_RunWorkerCompleted - The process was cancelled", 255, "log.txt")
                 If (Not (strCopyDVDTargetFolder Is Nothing)) Then
@@ -106,7 +106,7 @@ Partial Public Class BelneBex_BackgroundService
             Else
                 Common.WriteLog("AddIn.bgwWorker_RunWorkerCompleted - The process finished successfully", 255, "log.txt")
                 Dim xmlDoc As XmlDocument
-                Dim nowTitle As Integer
+                Dim intTitleId As Integer
                 Dim newTitle As AddQueueItem
 
                 Common.WriteLog("AddIn.bgwWorker_RunWorkerCompleted - Adding the title to the database", 255, "log.txt")
@@ -126,9 +126,9 @@ Partial Public Class BelneBex_BackgroundService
                 xmlDoc = Common.CollectTitleXml(newTitle, New ArrayList, True)
                 If (xmlDoc IsNot Nothing) Then
                     Common.WriteLog("AddIn.bgwWorker_RunWorkerCompleted - Saving title to database.", 255, "log.txt")
-                    nowTitle = Common.SaveTitleToDatabase(xmlDoc, False, True, True, -1, Nothing, 0, CBool(Common.GetNextCollectionNumber(Nothing)), -1, 0)
-                    Call Common.CreateTitleEvent(nowTitle, 1, 3, 0, "", Nothing)
-                    Call EventHandling.TitleAdded(nowTitle, 3, 0)
+                    intTitleId = Common.SaveTitleToDatabase(xmlDoc, False, True, True, -1, Nothing, 0, CBool(Common.GetNextCollectionNumber(Nothing)), -1, 0)
+                    Call Common.CreateTitleEvent(intTitleId, 1, 3, 0, "", Nothing)
+                    Call EventHandling.TitleAdded(intTitleId, 3, 0)
                     Common.WriteLog("AddIn.bgwWorker_RunWorkerCompleted - Title saved successfully.", 255, "log.txt")
                 Else
                     'Not Found
@@ -162,7 +162,7 @@ Partial Public Class BelneBex_BackgroundService
         ''' reach only a caller in the same application domain.
         ''' </summary>
         <OneWay()> _
-        Public Sub CopyDVD_Start(ByVal strSourceDrive As String, ByVal strTargetFolder As String, ByVal intMovieId As String, ByVal strMovieTitle As String, ByRef bolStarted As Boolean)
+        Public Sub CopyDVD_Start(ByVal strSourceDrive As String, ByVal strTargetFolder As String, ByVal strMovieId As String, ByVal strMovieTitle As String, ByRef bolStarted As Boolean)
 
             Common.WriteLog("AddIn.CopyDVD_Start - Source '" + strSourceDrive + "', Target '" + strTargetFolder + "'", 255, "log.txt")
             Dim strSourceType As String
@@ -224,7 +224,7 @@ Partial Public Class BelneBex_BackgroundService
 
             ' Kept for the completion handler, which builds the database entry and cleans up from
             ' these.
-            strCopyDVDMovieId = intMovieId
+            strCopyDVDMovieId = strMovieId
             strCopyDVDMovieTitle = strMovieTitle
             strCopyDVDSourceDrive = strSourceDrive
             strCopyDVDTargetFolder = strDestinationFolder

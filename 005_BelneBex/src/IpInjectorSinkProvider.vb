@@ -13,7 +13,7 @@ Class IpInjectorSinkProvider
     ''' Remoting calls this signature when the provider is listed in a configuration file, so it
     ''' stays even though both arguments go unused.
     ''' </summary>
-    Public Sub New(ByVal properties As IDictionary, ByVal ByValproviderdata As ICollection)
+    Public Sub New(ByVal properties As IDictionary, ByVal providerData As ICollection)
         ' Note: Do nothing
     End Sub
 
