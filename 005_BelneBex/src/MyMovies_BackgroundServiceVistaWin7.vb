@@ -39,7 +39,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
 
             bolCopyDVDInProgress = True
             intCopyDVDReturnStatus = 0
-            intCopyDVDReturnMessage = ""
+            strCopyDVDReturnMessage = ""
 
             ' HD DVD is checked before Blu-ray. A disc with neither HVDVD_TS nor BDMV is treated
             ' as a DVD and copied from VIDEO_TS.
@@ -56,7 +56,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
             ' failure there overwrites this status and message.
             If GetConfirmedPoints() < 1250 Then
                 intCopyDVDReturnStatus = -5
-                intCopyDVDReturnMessage = "Points not confirmed"
+                strCopyDVDReturnMessage = "Points not confirmed"
             End If
 
             WriteLog("AddIn.CopyDVD - Checking if target directory '" & strCopyDVDTargetFolder & "' exists", LogImportance.INFO, "log.txt")
@@ -68,7 +68,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                     bolCreatedTargetFolder = True
                 Catch ex As Exception
                     intCopyDVDReturnStatus = -2
-                    intCopyDVDReturnMessage = "Creating target directory failed, '" & strCopyDVDTargetFolder & "'."
+                    strCopyDVDReturnMessage = "Creating target directory failed, '" & strCopyDVDTargetFolder & "'."
                 End Try
             Else
                 WriteLog("AddIn.CopyDVD - Target directory already exists", LogImportance.INFO, "log.txt")
@@ -85,7 +85,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                 WriteLog("AddIn.CopyDVD - Created", LogImportance.INFO, "log.txt")
             Catch ex As Exception
                 intCopyDVDReturnStatus = -2
-                intCopyDVDReturnMessage = "Creating 'mymovies.ign' failed, full path '" & strCopyDVDTargetFolder & "mymovies.ign" & "', message '" & ex.Message & "'."
+                strCopyDVDReturnMessage = "Creating 'mymovies.ign' failed, full path '" & strCopyDVDTargetFolder & "mymovies.ign" & "', message '" & ex.Message & "'."
             End Try
 
             ' Any negative status from the steps above (-2 or -5) skips both sizing and copying.
@@ -195,7 +195,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                 objHost.MediaCenterEnvironment.Dialog(LocalizationString(22386, "", False), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
             End If
 
-            WriteLog("AddIn.CopyDVD - Ending with status '" & intCopyDVDReturnStatus & "', and message '" & intCopyDVDReturnMessage & "'", LogImportance.INFO, "log.txt")
+            WriteLog("AddIn.CopyDVD - Ending with status '" & intCopyDVDReturnStatus & "', and message '" & strCopyDVDReturnMessage & "'", LogImportance.INFO, "log.txt")
 
             ' A value of -1 in both counters marks that no copy is running. 0 is a valid value
             ' during a copy.
@@ -220,7 +220,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                     Directory.CreateDirectory(strTargetDirectory)
                 Catch ex As Exception
                     intCopyDVDReturnStatus = -1
-                    intCopyDVDReturnMessage = "Creating target folder '" & strTargetDirectory & "' failed."
+                    strCopyDVDReturnMessage = "Creating target folder '" & strTargetDirectory & "' failed."
                     WriteLog("AddIn.CopyDVD.CopyDirectory - Creation failed", LogImportance.INFO, "log.txt")
                 End Try
             End If
@@ -270,7 +270,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                                             hDestination.Write(Buffer, 0, bytesRead)
                                         Catch ex As Exception
                                             intCopyDVDReturnStatus = -3
-                                            intCopyDVDReturnMessage = "Writing sector " & intCurrentSector & " to disc failed."
+                                            strCopyDVDReturnMessage = "Writing sector " & intCurrentSector & " to disc failed."
                                             Exit Do
                                         End Try
                                         intTotalTransferredBytes += bytesRead
@@ -288,7 +288,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                                         If bytesRead <= 0 Then Exit Do
                                     Else
                                         intCopyDVDReturnStatus = -4
-                                        intCopyDVDReturnMessage = String.Format(LocalizationString(23319, "", False), intCurrentSector)
+                                        strCopyDVDReturnMessage = String.Format(LocalizationString(23319, "", False), intCurrentSector)
                                         Exit Do
                                     End If
                                 End If
@@ -297,7 +297,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                             ' This shares status -5 with the points check in CopyDVD, so only the
                             ' message tells the two apart.
                             intCopyDVDReturnStatus = -5
-                            intCopyDVDReturnMessage = String.Format(LocalizationString(23318, "", False), ex.Message)
+                            strCopyDVDReturnMessage = String.Format(LocalizationString(23318, "", False), ex.Message)
                         End Try
                         ' Each stream is closed in its own Try, so a failing close on one stream
                         ' still lets the other be closed.
@@ -318,7 +318,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                         If intCopyDVDReturnStatus < 0 Or bolCopyDVDCancel = True Then
                             If bolCopyDVDCancel = True Then
                                 intCopyDVDReturnStatus = 0
-                                intCopyDVDReturnMessage = LocalizationString(23317, "", False)
+                                strCopyDVDReturnMessage = LocalizationString(23317, "", False)
                             End If
                             Exit For
                         End If

@@ -34,18 +34,18 @@ Partial Public Class MyMovies_BackgroundServiceX
             Dim intReturnValue As Integer
             Dim bgwWorkerLocal As BackgroundWorker
             Dim objInfoLocal As Object
-            Dim objSource As Object
+            Dim objDiscCopy As Object
             ' This choice must match the one CopyDVD_Start made when it built the argument. Both
             ' read the Shared strDestinationType, so the CType only succeeds if that value is
             ' unchanged between starting the worker and this point.
             If strDestinationType = "ISO" Then
                 Common.WriteLog("AddIn.bgwWorker_DoWork - Destination type is ISO", 255, "log.txt")
-                objSource = New Iso9660
+                objDiscCopy = New Iso9660
                 objInfoLocal = CType(e.Argument, IsoInfo)
                 Common.WriteLog("AddIn.bgwWorker_DoWork - Information set to IsoInfo", 255, "log.txt")
             Else
                 Common.WriteLog("AddIn.bgwWorker_DoWork - Destination type is Folder", 255, "log.txt")
-                objSource = New Folder
+                objDiscCopy = New Folder
                 objInfoLocal = CType(e.Argument, FolderInfo)
                 Common.WriteLog("AddIn.bgwWorker_DoWork - Information set to FolderInfo", 255, "log.txt")
             End If
@@ -56,7 +56,7 @@ Partial Public Class MyMovies_BackgroundServiceX
 
             bgwWorkerLocal = CType(sender, BackgroundWorker)
 
-            intReturnValue = objSource.CopyFolderFromDisc(objInfoLocal.Source, _
+            intReturnValue = objDiscCopy.CopyFolderFromDisc(objInfoLocal.Source, _
                     objInfoLocal.Destination, bgwWorkerLocal, e, objInfoLocal)
 
             ' An exception thrown here reaches RunWorkerCompleted as e.Error. Return codes not
@@ -118,7 +118,7 @@ Partial Public Class MyMovies_BackgroundServiceX
 
                 ' Cancel and success both leave status 0. Only an error gives -1.
                 intCopyDVDReturnStatus = -1
-                intCopyDVDReturnMessage = "The process ended with an error: '" & e.Error.Message & "'"
+                strCopyDVDReturnMessage = "The process ended with an error: '" & e.Error.Message & "'"
 
             Else
 
@@ -218,7 +218,7 @@ Partial Public Class MyMovies_BackgroundServiceX
         ''' folder creation succeeded.
         ''' </summary>
         <OneWay()> _
-        Public Sub CopyDVD_Start(ByVal strSourceDrive As String, ByVal strTargetFolder As String, ByVal intMovieId As String, ByVal strMovieTitle As String, ByRef bolStarted As Boolean)
+        Public Sub CopyDVD_Start(ByVal strSourceDrive As String, ByVal strTargetFolder As String, ByVal strMovieId As String, ByVal strMovieTitle As String, ByRef bolStarted As Boolean)
 
             Common.WriteLog("AddIn.CopyDVD_Start - Source '" & strSourceDrive & "', Target '" & strTargetFolder & "'", 255, "log.txt")
 
@@ -273,7 +273,7 @@ Partial Public Class MyMovies_BackgroundServiceX
             Common.WriteLog("AddIn.CopyDVD_Start - Destination Folder is '" & strDestinationFolder & "'", 255, "log.txt")
 
             ' Save parameters to be returned when the background worker has completed its job
-            strCopyDVDMovieId = intMovieId
+            strCopyDVDMovieId = strMovieId
             strCopyDVDMovieTitle = strMovieTitle
             strCopyDVDSourceDrive = strSourceDrive
             strCopyDVDTargetFolder = strDestinationFolder

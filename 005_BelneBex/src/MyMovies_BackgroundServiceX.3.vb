@@ -34,7 +34,7 @@ Partial Public Class MyMovies_BackgroundServiceX
             bolCopyDVDInProgress = True
             ' The status must start at 0, because every later step only runs while it is still 0.
             intCopyDVDReturnStatus = 0
-            intCopyDVDReturnMessage = ""
+            strCopyDVDReturnMessage = ""
 
             '------------------------------------------------------------------------------------------------------------------
             'Determine whether the disc being copied is a DVD, HD DVD or Blu-ray
@@ -54,7 +54,7 @@ Partial Public Class MyMovies_BackgroundServiceX
             '------------------------------------------------------------------------------------------------------------------
             If Common.GetConfirmedPoints() < 1250 Then
                 intCopyDVDReturnStatus = -5
-                intCopyDVDReturnMessage = "Points not confirmed"
+                strCopyDVDReturnMessage = "Points not confirmed"
             End If
 
             '------------------------------------------------------------------------------------------------------------------
@@ -72,7 +72,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                     bolCreatedTargetFolder = True
                 Catch ex As Exception
                     intCopyDVDReturnStatus = -2
-                    intCopyDVDReturnMessage = "Creating target directory failed, '" & strCopyDVDTargetFolder & "'."
+                    strCopyDVDReturnMessage = "Creating target directory failed, '" & strCopyDVDTargetFolder & "'."
                 End Try
             Else
                 Common.WriteLog("AddIn.CopyDVD - Target directory already exists", 255, "log.txt")
@@ -90,7 +90,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                 Common.WriteLog("AddIn.CopyDVD - Created", 255, "log.txt")
             Catch ex As Exception
                 intCopyDVDReturnStatus = -2
-                intCopyDVDReturnMessage = "Creating 'mymovies.ign' failed, full path '" & strCopyDVDTargetFolder & "mymovies.ign', message '" & ex.Message & "'."
+                strCopyDVDReturnMessage = "Creating 'mymovies.ign' failed, full path '" & strCopyDVDTargetFolder & "mymovies.ign', message '" & ex.Message & "'."
             End Try
 
             '------------------------------------------------------------------------------------------------------------------
@@ -219,7 +219,7 @@ Partial Public Class MyMovies_BackgroundServiceX
             End If
 
             'Copy finished
-            Common.WriteLog("AddIn.CopyDVD - Ending with status '" & intCopyDVDReturnStatus & "', and message '" & intCopyDVDReturnMessage & "'", 255, "log.txt")
+            Common.WriteLog("AddIn.CopyDVD - Ending with status '" & intCopyDVDReturnStatus & "', and message '" & strCopyDVDReturnMessage & "'", 255, "log.txt")
             ' Clearing the in-progress flag lets the user start another copy.
             bolCopyDVDInProgress = False
             ' The totals go back to -1 once the copy has ended, whatever its result.
@@ -241,7 +241,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                     Directory.CreateDirectory(strTargetDirectory)
                 Catch ex As Exception
                     intCopyDVDReturnStatus = -1
-                    intCopyDVDReturnMessage = "Creating target folder '" & strTargetDirectory & "' failed."
+                    strCopyDVDReturnMessage = "Creating target folder '" & strTargetDirectory & "' failed."
                     Common.WriteLog("AddIn.CopyDVD.CopyDirectory - Creation failed", 255, "log.txt")
                 End Try
             End If
@@ -313,7 +313,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                                             objTargetFileStream.Write(bytContents, 0, intBytesRead)
                                         Catch ex As Exception
                                             intCopyDVDReturnStatus = -3
-                                            intCopyDVDReturnMessage = "Writing sector " & intCurrentSector & " to disc failed."
+                                            strCopyDVDReturnMessage = "Writing sector " & intCurrentSector & " to disc failed."
                                             Exit While
                                         End Try
 
@@ -336,7 +336,7 @@ Partial Public Class MyMovies_BackgroundServiceX
 
                                         'Throw and error and quit the copy at this point
                                         intCopyDVDReturnStatus = -4
-                                        intCopyDVDReturnMessage = String.Format(Common.LocalizationString(23319, "", False), intCurrentSector)
+                                        strCopyDVDReturnMessage = String.Format(Common.LocalizationString(23319, "", False), intCurrentSector)
                                         Exit While
 
                                     End If
@@ -347,7 +347,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                             ' This status -5 comes from an unexpected error during the copy loop,
                             ' not from the points check; the message tells them apart.
                             intCopyDVDReturnStatus = -5
-                            intCopyDVDReturnMessage = String.Format(Common.LocalizationString(23318, "", False), ex.Message)
+                            strCopyDVDReturnMessage = String.Format(Common.LocalizationString(23318, "", False), ex.Message)
                         End Try
 
                         If Not objSourceFileStream Is Nothing Then
@@ -369,7 +369,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                         If intCopyDVDReturnStatus < 0 Or bolCopyDVDCancel = True Then
                             If bolCopyDVDCancel Then
                                 intCopyDVDReturnStatus = 0
-                                intCopyDVDReturnMessage = Common.LocalizationString(23317, "", False)
+                                strCopyDVDReturnMessage = Common.LocalizationString(23317, "", False)
                             End If
                             Exit For
                         End If

@@ -477,15 +477,15 @@ Partial Public Class MyMovies_BackgroundServiceX
                     SetMyMoviesVariable("MyMovies-UAC-Task-Return", "")
 
                     Dim boolStartException As Boolean = False
-                    Dim pPlayer As Process
+                    Dim objProcess As Process
                     Try
-                        pPlayer = Process.Start(pstartiStartupInfo)
+                        objProcess = Process.Start(pstartiStartupInfo)
                         ' This wait has no upper limit and logs every 10000 ms (10 seconds). The
                         ' rest of Launch, including starting the library timer, waits until the
                         ' helper exits. Process.Start can return Nothing when shell execution
                         ' hands the file to an existing process. WaitForExit then throws, and that
                         ' case is counted as a start failure.
-                        While Not pPlayer.WaitForExit(10000)
+                        While Not objProcess.WaitForExit(10000)
                             Common.WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - Waiting for UAC process to exit", 255, "log.txt")
                         End While
                     Catch excStartEx As Exception

@@ -299,7 +299,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                     Dim objDR As DbDataReader = Database.ExecuteReader(objComm)
                     objComm.Dispose()
                     If objDR.Read() = True Then
-                        Dim titleId As Integer = CInt(objDR.GetValue(0))
+                        Dim discRowId As Integer = CInt(objDR.GetValue(0))
                         Dim nvcDiscIdSideA2 As String = ""
                         If objDR.IsDBNull(1) = False Then
                             nvcDiscIdSideA2 = CStr(objDR.GetValue(1))
@@ -316,7 +316,7 @@ Partial Public Class MyMovies_BackgroundServiceX
 
                         If nvcDiscIdSideA2.ToUpper = Replace(addDisc.DiscId, "|", "-").ToUpper Then
                             objComm = objConnNew.CreateCommand()
-                            objComm.CommandText = "UPDATE tblDiscs SET nvcLocation = '" & CStr(addDisc.Changer) & "', nvcSlot = '" & CStr(addDisc.Slot) & "', intLocation = 5, nvcDiscIdStored = '" & Replace(addDisc.DiscId, "|", "-").ToUpper() & "' WHERE intId = " & CStr(titleId)
+                            objComm.CommandText = "UPDATE tblDiscs SET nvcLocation = '" & CStr(addDisc.Changer) & "', nvcSlot = '" & CStr(addDisc.Slot) & "', intLocation = 5, nvcDiscIdStored = '" & Replace(addDisc.DiscId, "|", "-").ToUpper() & "' WHERE intId = " & CStr(discRowId)
                             WriteLog("AddIn." & strUserName & "." & objComm.CommandText, 255, "log.txt")
                             Database.ExecuteNonQuery(objComm)
                             objComm.Dispose()
@@ -324,7 +324,7 @@ Partial Public Class MyMovies_BackgroundServiceX
 
                         If nvcDiscIdSideB2.ToUpper = Replace(addDisc.DiscId, "|", "-").ToUpper Then
                             objComm = objConnNew.CreateCommand()
-                            objComm.CommandText = "UPDATE tblDiscs SET nvcLocationSideB = '" & CStr(addDisc.Changer) & "', nvcSlot = '" & CStr(addDisc.Slot) & "', intLocationSideB = 5, nvcDiscIdStored = '" & Replace(addDisc.DiscId, "|", "-").ToUpper() & "' WHERE intId = " & CStr(titleId)
+                            objComm.CommandText = "UPDATE tblDiscs SET nvcLocationSideB = '" & CStr(addDisc.Changer) & "', nvcSlot = '" & CStr(addDisc.Slot) & "', intLocationSideB = 5, nvcDiscIdStored = '" & Replace(addDisc.DiscId, "|", "-").ToUpper() & "' WHERE intId = " & CStr(discRowId)
                             WriteLog("AddIn." & strUserName & "." & objComm.CommandText, 255, "log.txt")
                             Database.ExecuteNonQuery(objComm)
                             objComm.Dispose()
@@ -386,10 +386,10 @@ Partial Public Class MyMovies_BackgroundServiceX
                                 WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Cache file is being used, updating all locations of the discs.", 255, "log.txt")
 
                                 Dim discs As XmlNodeList = titleXMLDoc.SelectNodes("Title/Discs/Disc")
-                                Dim xmlNumber1 As Integer = 0
+                                Dim intDiscNumber As Integer = 0
 
                                 For Each discNode As XmlNode In discs
-                                    xmlNumber1 += 1
+                                    intDiscNumber += 1
 
                                     'side A
                                     Dim locationSideA As String = ""
@@ -398,7 +398,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                                     Dim locationTypeSideB As Integer = -1
 
                                     Dim chosen As Boolean = False
-                                    Dim xmlEdDiscId As ChangerDisc = addDisc
+                                    Dim objChangerDisc As ChangerDisc = addDisc
                                     Dim nodeDiscIdSideA As XmlNode = discNode.SelectSingleNode("DiscIdSideA")
                                     Dim nodeDiscIdSideB As XmlNode = discNode.SelectSingleNode("DiscIdSideB")
                                     Dim doubleSided As Boolean = False
@@ -406,17 +406,17 @@ Partial Public Class MyMovies_BackgroundServiceX
                                         doubleSided = CBool(discNode.SelectSingleNode("DoubleSided").InnerText)
                                     End If
 
-                                    If nodeDiscIdSideA.InnerText.ToUpper = xmlEdDiscId.DiscId.Replace("|", "-").ToUpper Then
-                                        WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc number " & CStr(xmlNumber1) & "'s Side A matches our changer disc. Setting this discs side A to location type 5, changer " & CStr(xmlEdDiscId.Changer) & ", slot " & CStr(xmlEdDiscId.Slot) & ".", 255, "log.txt")
+                                    If nodeDiscIdSideA.InnerText.ToUpper = objChangerDisc.DiscId.Replace("|", "-").ToUpper Then
+                                        WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc number " & CStr(intDiscNumber) & "'s Side A matches our changer disc. Setting this discs side A to location type 5, changer " & CStr(objChangerDisc.Changer) & ", slot " & CStr(objChangerDisc.Slot) & ".", 255, "log.txt")
 
-                                        locationSideA = CStr(xmlEdDiscId.Changer)
+                                        locationSideA = CStr(objChangerDisc.Changer)
                                         locationTypeSideA = "5"
                                         If doubleSided = True Then
-                                            WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc number " & CStr(xmlNumber1) & "'s Side B is set to locationtype 3 as the disc id double sided.", 255, "log.txt")
+                                            WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc number " & CStr(intDiscNumber) & "'s Side B is set to locationtype 3 as the disc id double sided.", 255, "log.txt")
                                             locationSideB = ""
                                             locationTypeSideB = "3"
                                         Else
-                                            WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc number " & CStr(xmlNumber1) & "'s Side B is set to locationtype -1 as the disc is not double sided.", 255, "log.txt")
+                                            WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc number " & CStr(intDiscNumber) & "'s Side B is set to locationtype -1 as the disc is not double sided.", 255, "log.txt")
                                             locationSideB = ""
                                             locationTypeSideB = "-1"
                                         End If
@@ -424,20 +424,20 @@ Partial Public Class MyMovies_BackgroundServiceX
                                         chosen = True
                                     End If
 
-                                    Dim nodeNumber2 As Integer = 0
+                                    Dim intSlotSide As Integer = 0
 
                                     'side B
                                     If doubleSided = True Then
                                         If nodeDiscIdSideB Is Nothing = False Then
-                                            If nodeDiscIdSideB.InnerText.ToUpper = xmlEdDiscId.DiscId.Replace("|", "-").ToUpper Then
-                                                WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc number " & CStr(xmlNumber1) & "'s Side B matches our changer disc. Setting this discs side B to location type 5, changer " & CStr(xmlEdDiscId.Changer) & ", slot " & CStr(xmlEdDiscId.Slot) & ".", 255, "log.txt")
+                                            If nodeDiscIdSideB.InnerText.ToUpper = objChangerDisc.DiscId.Replace("|", "-").ToUpper Then
+                                                WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc number " & CStr(intDiscNumber) & "'s Side B matches our changer disc. Setting this discs side B to location type 5, changer " & CStr(objChangerDisc.Changer) & ", slot " & CStr(objChangerDisc.Slot) & ".", 255, "log.txt")
 
-                                                WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc number " & CStr(xmlNumber1) & "'s Side A is set to locationtype 3 as the disc id double sided.", 255, "log.txt")
+                                                WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc number " & CStr(intDiscNumber) & "'s Side A is set to locationtype 3 as the disc id double sided.", 255, "log.txt")
 
-                                                nodeNumber2 = 1
+                                                intSlotSide = 1
                                                 locationSideA = ""
                                                 locationTypeSideA = "3"
-                                                locationSideB = CStr(xmlEdDiscId.Changer)
+                                                locationSideB = CStr(objChangerDisc.Changer)
                                                 locationTypeSideB = "5"
                                                 chosen = True
                                             End If
@@ -446,12 +446,12 @@ Partial Public Class MyMovies_BackgroundServiceX
 
                                     If chosen = True Then
                                         Dim slotElemSide As XmlElement = titleXMLDoc.CreateElement("Slot")
-                                        slotElemSide.InnerText = CStr(xmlEdDiscId.Slot)
+                                        slotElemSide.InnerText = CStr(objChangerDisc.Slot)
                                         discNode.AppendChild(slotElemSide)
                                     End If
                                     If chosen = True Then
                                         Dim slotSideElemSide As XmlElement = titleXMLDoc.CreateElement("SlotSide")
-                                        slotSideElemSide.InnerText = CStr(nodeNumber2)
+                                        slotSideElemSide.InnerText = CStr(intSlotSide)
                                         discNode.AppendChild(slotSideElemSide)
                                     End If
                                     If chosen = True Then
@@ -464,7 +464,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                                             DiscIdStoredElemSide = CType(discNode.SelectSingleNode("DiscIdStored"), XmlElement)
                                         End If
 
-                                        DiscIdStoredElemSide.InnerText = xmlEdDiscId.DiscId.Replace("|", "-").ToUpper()
+                                        DiscIdStoredElemSide.InnerText = objChangerDisc.DiscId.Replace("|", "-").ToUpper()
 
                                     End If
 
@@ -530,16 +530,16 @@ Partial Public Class MyMovies_BackgroundServiceX
                                     Dim locationSideBElem As XmlElement
                                     Dim locationTypeSideBElem As XmlElement
 
-                                    Dim xEd As ChangerDisc = addDisc
+                                    Dim objChangerDisc As ChangerDisc = addDisc
                                     Dim DiscIdStoredElem As XmlElement = titleXMLDoc.CreateElement("DiscIdStored")
-                                    DiscIdStoredElem.InnerText = xEd.DiscId.Replace("|", "-").ToUpper()
+                                    DiscIdStoredElem.InnerText = objChangerDisc.DiscId.Replace("|", "-").ToUpper()
                                     discElem.AppendChild(DiscIdStoredElem)
-                                    discIdSideAElem.InnerText = xEd.DiscId.Replace("|", "-").ToUpper()
+                                    discIdSideAElem.InnerText = objChangerDisc.DiscId.Replace("|", "-").ToUpper()
                                     locationSideAElem = titleXMLDoc.CreateElement("LocationSideA")
-                                    locationSideAElem.InnerText = CStr(xEd.Changer)
+                                    locationSideAElem.InnerText = CStr(objChangerDisc.Changer)
                                     locationTypeSideAElem.InnerText = "5"
                                     Dim slotElem As XmlElement = titleXMLDoc.CreateElement("Slot")
-                                    slotElem.InnerText = CStr(xEd.Slot)
+                                    slotElem.InnerText = CStr(objChangerDisc.Slot)
                                     discElem.AppendChild(slotElem)
                                     locationTypeSideBElem = titleXMLDoc.CreateElement("LocationTypeSideB")
                                     locationTypeSideBElem.InnerText = "-1"
@@ -735,7 +735,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                                 End If
 
                                 WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Adding title to database.", 255, "log.txt")
-                                Dim collectionType As Integer = GetNextCollectionNumber(Nothing)
+                                Dim intCollectionNumber As Integer = GetNextCollectionNumber(Nothing)
                                 titleId = SaveTitleToDatabase(titleXMLDoc, False, True, True, 4, Nothing, 0, True, GetNextCollectionNumber(Nothing), 0)
 
                                 CreateTitleEvent(titleId, 1, 4, 0, "", Nothing)

@@ -38,7 +38,7 @@ Partial Public Class MyMovies_BackgroundServiceX
     Private Shared intCopyDVDTotalSizeKB As Integer = -1
     Private Shared intCopyDVDTransferredKB As Integer = -1
     Private Shared intCopyDVDReturnStatus As Integer = -1
-    Private Shared intCopyDVDReturnMessage As String = ""
+    Private Shared strCopyDVDReturnMessage As String = ""
     Private Shared strCopyDVDMovieId As String = ""
     Private Shared strCopyDVDMovieTitle As String = ""
 
