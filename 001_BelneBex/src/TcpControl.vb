@@ -55,8 +55,7 @@ Public Class TcpControl
     Public Event WriteChangerLog(ByVal LogString As String)
 
     ''' <summary>
-    ''' Each request code equals the code of its reply in Response. The send methods write these
-    ''' codes as literals, so a change here must be matched there.
+    ''' Each request code equals the code of its reply in Response.
     ''' </summary>
     Private Enum RequestCommand As Integer
         CisCommandVersionReq = 128
@@ -122,10 +121,6 @@ Public Class TcpControl
         Group = 55
     End Enum
 
-    ''' <summary>
-    ''' The send methods write PowerSet (96), DiscDirectSet (74) and BroadCastModeSet (98) as
-    ''' literals rather than through this enum.
-    ''' </summary>
     Private Enum ParameterCommand As Integer
         SetupLockSet = 68
         DiscDirectSet = 74
@@ -271,7 +266,7 @@ Public Class TcpControl
                 Dim bm As BroadcastMode = BroadcastMode.OnAll
 
                 If BroadcastModeSet(bm) Then
-                    RaiseEvent WriteChangerLog("BDPCX7000ES.Open - BroadcastMode set to '" & CType(bm, BroadcastMode).ToString & "'")
+                    RaiseEvent WriteChangerLog("BDPCX7000ES.Open - BroadcastMode set to '" & bm.ToString & "'")
                 Else
                     RaiseEvent WriteChangerLog("BDPCX7000ES.Open - BroadcastMode could not be set. Device is powered off")
                 End If
@@ -479,14 +474,14 @@ Public Class TcpControl
                         RaiseEvent WriteChangerLog("BDPCX7000ES.ReadResponse - DiscIdData, Requesting Packet Number '" & intCounter & "'")
                         Dim bytPacketType() As Byte
                         If intType = DiscIdDataType.InformationAACS Then
-                            bytPacketType = {0, 0, 3, 0, intCounter}
+                            bytPacketType = {0, 0, DiscIdDataType.DataAACS, 0, intCounter}
                         Else
-                            bytPacketType = {0, 0, 2, 0, intCounter}
+                            bytPacketType = {0, 0, DiscIdDataType.DataGracenote, 0, intCounter}
                         End If
                         ' Packet numbers go in a single byte, so the conversion throws for a
                         ' packet count above 255.
                         Dim bytReqBuffer() As Byte = {2, 2 + bytPacketType.Length, GetDeviceId(intDeviceNumber), _
-                                206, bytPacketType(0), bytPacketType(1), _
+                                RequestCommand.IpDiscIdDataReq, bytPacketType(0), bytPacketType(1), _
                                 bytPacketType(2), bytPacketType(3), bytPacketType(4), 0}
                         bytReqBuffer(bytReqBuffer.Length - 1) = CalculateRadixChecksum(bytReqBuffer)
                         If SendRequest(bytReqBuffer) Then
@@ -638,7 +633,7 @@ Public Class TcpControl
         End If
 
         Dim bytBuffer() As Byte = {2, 2 + bytParameterBuffer.Length, GetDeviceId(intDeviceNumber), _
-              96, bytParameterBuffer(0), 0}
+              ParameterCommand.PowerSet, bytParameterBuffer(0), 0}
         bytBuffer(bytBuffer.Length - 1) = CalculateRadixChecksum(bytBuffer)
 
         bolRequestInProgress = True
@@ -722,7 +717,7 @@ Public Class TcpControl
         RaiseEvent WriteChangerLog("BDPCX7000ES.BroadcastModeSet")
 
         Dim bytBuffer() As Byte = {2, 3, GetDeviceId(intDeviceNumber), _
-            98, itmBroadcastMode, 0}
+            ParameterCommand.BroadCastModeSet, itmBroadcastMode, 0}
         bytBuffer(bytBuffer.Length - 1) = CalculateRadixChecksum(bytBuffer)
 
         bolRequestInProgress = True
@@ -793,7 +788,7 @@ Public Class TcpControl
                           intChapterHigh, intChapterLow, itmDiscDirectSetControl}
 
             Dim bytBuffer() As Byte = {2, 2 + bytParameter.Length, _
-                        GetDeviceId(intDeviceNumber), 74, _
+                        GetDeviceId(intDeviceNumber), ParameterCommand.DiscDirectSet, _
                         bytParameter(0), bytParameter(1), bytParameter(2), bytParameter(3), bytParameter(4), _
                         bytParameter(5), bytParameter(6), 0}
             bytBuffer(bytBuffer.Length - 1) = CalculateRadixChecksum(bytBuffer)
@@ -853,7 +848,7 @@ Public Class TcpControl
         RaiseEvent WriteChangerLog("BDPCX7000ES.StatusRequest")
 
         Dim bytBuffer() As Byte = {2, 2, GetDeviceId(intDeviceNumber), _
-                                   130, 0}
+                                   RequestCommand.StatusReq, 0}
         bytBuffer(bytBuffer.Length - 1) = CalculateRadixChecksum(bytBuffer)
 
         bolRequestInProgress = True
@@ -874,7 +869,7 @@ Public Class TcpControl
         RaiseEvent WriteChangerLog("BDPCX7000ES.DiscDataRequest")
 
         Dim bytBuffer() As Byte = {2, 2, GetDeviceId(intDeviceNumber), _
-                                   138, 0}
+                                   RequestCommand.DiscDataReq, 0}
         bytBuffer(bytBuffer.Length - 1) = CalculateRadixChecksum(bytBuffer)
 
         bolRequestInProgress = True
@@ -897,7 +892,7 @@ Public Class TcpControl
         Dim bytTypeBuffer() As Byte = {0, 0, itmDiscIdDataType, 0, 0}
 
         Dim bytBuffer() As Byte = {2, 2 + bytTypeBuffer.Length, GetDeviceId(intDeviceNumber), _
-                                   206, bytTypeBuffer(0), bytTypeBuffer(1), _
+                                   RequestCommand.IpDiscIdDataReq, bytTypeBuffer(0), bytTypeBuffer(1), _
                                    bytTypeBuffer(2), bytTypeBuffer(3), bytTypeBuffer(4), 0}
         bytBuffer(bytBuffer.Length - 1) = CalculateRadixChecksum(bytBuffer)
 
@@ -917,7 +912,7 @@ Public Class TcpControl
         RaiseEvent WriteChangerLog("BDPCX7000ES.ModelNameRequest")
 
         Dim bytBuffer() As Byte = {2, 2, GetDeviceId(intDeviceNumber), _
-                                   160, 0}
+                                   RequestCommand.ModelNameReq, 0}
         bytBuffer(bytBuffer.Length - 1) = CalculateRadixChecksum(bytBuffer)
 
         bolRequestInProgress = True
@@ -936,7 +931,7 @@ Public Class TcpControl
         RaiseEvent WriteChangerLog("BDPCX7000ES.CisCommandVersionRequest")
 
         Dim bytBuffer() As Byte = {2, 2, GetDeviceId(intDeviceNumber), _
-                                   128, 0}
+                                   RequestCommand.CisCommandVersionReq, 0}
         bytBuffer(bytBuffer.Length - 1) = CalculateRadixChecksum(bytBuffer)
 
         bolRequestInProgress = True
@@ -958,7 +953,7 @@ Public Class TcpControl
         ' leaves the slot list partial and raises no event.
         For intCounter As Integer = 0 To 4
             Dim bytBuffer() As Byte = {2, 3, GetDeviceId(intDeviceNumber), _
-                   204, intCounter, 0}
+                   RequestCommand.IpDiscExistBitReq, intCounter, 0}
             bytBuffer(bytBuffer.Length - 1) = CalculateRadixChecksum(bytBuffer)
 
             bolRequestInProgress = True
@@ -981,7 +976,7 @@ Public Class TcpControl
         Dim bytTypeBuffer() As Byte = {0, 0, 0}
 
         Dim bytBuffer() As Byte = {2, 2 + bytTypeBuffer.Length, 208, _
-                                   203, bytTypeBuffer(0), bytTypeBuffer(1), _
+                                   RequestCommand.IpTocDataReq, bytTypeBuffer(0), bytTypeBuffer(1), _
                                    bytTypeBuffer(2), 0}
         bytBuffer(bytBuffer.Length - 1) = CalculateRadixChecksum(bytBuffer)
 
@@ -1001,7 +996,7 @@ Public Class TcpControl
         RaiseEvent WriteChangerLog("BDPCX7000ES.DiscInformationRequest")
 
         Dim bytBuffer() As Byte = {2, 2, GetDeviceId(intDeviceNumber), _
-                                   141, 0}
+                                   RequestCommand.DiscInformationReq, 0}
         bytBuffer(bytBuffer.Length - 1) = CalculateRadixChecksum(bytBuffer)
 
         bolRequestInProgress = True

@@ -137,7 +137,7 @@ Public Class DVPCX777ES
                                             ' SwitchInput are resolved at run time. A switcher
                                             ' without them throws and falls to the catch,
                                             ' returning -5 after the disc has already been loaded.
-                                            Dim oSwitcher As Object = CType(hshInputSwitchers(strSwitcher), Object)
+                                            Dim oSwitcher As Object = hshInputSwitchers(strSwitcher)
                                             'Set config
                                             oSwitcher.IP = strSwitcherIP
                                             oSwitcher.Port = dwSwitcherCom
