@@ -228,7 +228,7 @@ Partial Public Class BelneBex_BackgroundService
                     ' 101 is the second button. Only that choice stops the warning; any other
                     ' result shows it again on the next start.
                     Dim intResult As Integer = objHost.MediaCenterEnvironment.Dialog(LocalizationString(22589), "BelneBex", arr, 0, True, GetInstallPath() & GrantedInstallerWindowsMediaCenterImage)
-                    If intResult = 101 Then SetUserConfiguration("ConfigurationWarning", 0, "Background Service")
+                    If intResult = DialogResult.CustomButton2 Then SetUserConfiguration("ConfigurationWarning", 0, "Background Service")
                 End If
 
                 Exit Sub
@@ -341,12 +341,12 @@ Partial Public Class BelneBex_BackgroundService
                                 ' Custom buttons report 100, 101, 102 in the order they were added
                                 ' to arr. Any other result, including closing the dialog, counts
                                 ' as "Ask me later".
-                                If intResult = 100 Then
+                                If intResult = DialogResult.CustomButton1 Then
                                     ' User wants to switch
                                     WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - User responded 'Remove' to question weather or not to keep discs in Media Changers.", Levels.Development)
                                     SetUserConfiguration("ChangerRemovedTitle", "Remove", "Background Service")
                                     intSupported = 1
-                                ElseIf intResult = 101 Then
+                                ElseIf intResult = DialogResult.CustomButton2 Then
                                     ' User wants to keep
                                     WriteLog("AddIn.Launch" & strUserName & "." & Thread.CurrentThread.Name & " - User responded 'Keep' to question weather or not to keep discs in Media Changers.", Levels.Development)
                                     SetUserConfiguration("ChangerRemovedTitle", "Keep", "Background Service")
@@ -647,7 +647,7 @@ Partial Public Class BelneBex_BackgroundService
                     ' stops this prompt for good. Any other result does nothing, so the prompt
                     ' returns next start.
                     Dim intResult As Integer = objHost.MediaCenterEnvironment.Dialog(LocalizationString(23288), "BelneBex", arr, 0, True, GetInstallPath() & GrantedInstallerWindowsMediaCenterImage)
-                    If intResult = 101 Then
+                    If intResult = DialogResult.CustomButton2 Then
 
                         ' The helper reads its task from this variable, so it must be written
                         ' before the process starts.
@@ -699,7 +699,7 @@ Partial Public Class BelneBex_BackgroundService
                         Else
                             objHost.MediaCenterEnvironment.Dialog(LocalizationString(23291), GrantedInstallerProductName, New Integer() {DialogButtons.Ok}, 0, True, GetInstallPath() & GrantedInstallerWindowsMediaCenterImage)
                         End If
-                    ElseIf intResult = 102 Then
+                    ElseIf intResult = DialogResult.CustomButton3 Then
                         SetUserConfiguration("IgnoreDisabledAutorun", 1, "Background Service")
 
                     End If

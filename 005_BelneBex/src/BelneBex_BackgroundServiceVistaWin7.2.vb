@@ -80,7 +80,7 @@ Partial Public Class BelneBex_BackgroundService
             ' reported as an error.
             If Not (e.Error Is Nothing) Then
                 Common.WriteLog("AddIn.bgwWorker_RunWorkerCompleted - The process ended with an error: '" + e.Error.Message + "'", 255, "log.txt")
-                objHost.MediaCenterEnvironment.Dialog(String.Format(Common.LocalizationString(22820, "", False), e.Error.Message), "BelneBex", New Integer() {1}, 0, True, Common.GetInstallPath() & "BelneBex.png", Nothing)
+                objHost.MediaCenterEnvironment.Dialog(String.Format(Common.LocalizationString(22820, "", False), e.Error.Message), "BelneBex", New Integer() {DialogButtons.Ok}, 0, True, Common.GetInstallPath() & "BelneBex.png", Nothing)
                 ' Removes the whole destination folder, with the partial copy and the marker file.
                 ' A failed delete is ignored so the status below is still set.
                 If (Not (strCopyDVDTargetFolder Is Nothing)) Then
@@ -101,7 +101,7 @@ Partial Public Class BelneBex_BackgroundService
                     Catch ex_1 As Exception
                     End Try
                 End If
-                objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(22821, "", False), "BelneBex", New Integer() {1}, 0, True, Common.GetInstallPath() & "BelneBex.png", Nothing)
+                objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(22821, "", False), "BelneBex", New Integer() {DialogButtons.Ok}, 0, True, Common.GetInstallPath() & "BelneBex.png", Nothing)
                 intCopyDVDReturnStatus = 0
             Else
                 Common.WriteLog("AddIn.bgwWorker_RunWorkerCompleted - The process finished successfully", 255, "log.txt")
@@ -115,9 +115,9 @@ Partial Public Class BelneBex_BackgroundService
 
                 ' The movie id takes precedence, and the title is used only when no id was given.
                 If strCopyDVDMovieId <> "" Then
-                    newTitle = New AddQueueItem(-2, strCopyDVDMovieId, "", "", "", "", "", strCopyDVDTargetFolder, "", "", 1, "Owned")
+                    newTitle = New AddQueueItem(-2, strCopyDVDMovieId, "", "", "", "", "", strCopyDVDTargetFolder, "", "", AddType.Folder, "Owned")
                 Else
-                    newTitle = New AddQueueItem(-2, "", "", "", strCopyDVDMovieTitle, "", "", strCopyDVDTargetFolder, "", "", 1, "Owned")
+                    newTitle = New AddQueueItem(-2, "", "", "", strCopyDVDMovieTitle, "", "", strCopyDVDTargetFolder, "", "", AddType.Folder, "Owned")
                 End If
                 Common.WriteLog("AddIn.bgwWorker_RunWorkerCompleted - Collecting Title XML.'", 255, "log.txt")
                 xmlDoc = New XmlDocument
@@ -133,7 +133,7 @@ Partial Public Class BelneBex_BackgroundService
                 Else
                     'Not Found
                     Common.WriteLog("AddIn.bgwWorker_RunWorkerCompleted - Title data could not be downloaded, alerting user", 255, "log.txt")
-                    objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(22858, "", False), "BelneBex", New Integer() {1}, 0, True, Common.GetInstallPath() & "BelneBex.png", Nothing)
+                    objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(22858, "", False), "BelneBex", New Integer() {DialogButtons.Ok}, 0, True, Common.GetInstallPath() & "BelneBex.png", Nothing)
                 End If
 
                 ' The marker created in CopyDVD_Start is removed only on success, even if the
@@ -145,7 +145,7 @@ Partial Public Class BelneBex_BackgroundService
                 End Try
 
                 ' The completion dialog appears even after the "not found" dialog above.
-                objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(22385, "", False), "BelneBex", New Integer() {1}, 0, True, Common.GetInstallPath() & "BelneBex.png", Nothing)
+                objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(22385, "", False), "BelneBex", New Integer() {DialogButtons.Ok}, 0, True, Common.GetInstallPath() & "BelneBex.png", Nothing)
                 intCopyDVDReturnStatus = 0
             End If
 

@@ -203,7 +203,7 @@ Partial Public Class BelneBex_BackgroundService
 					If bolInform = True Then
 						' The first dialog is shown before the slow add work. A second one follows
 						' after the adds, under the same condition.
-						objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(22451), Common.GrantedInstallerProductName(), New Integer() {1}, 0, True, Common.GetInstallPath & Common.GrantedInstallerWindowsMediaCenterImage, Nothing)
+						objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(22451), Common.GrantedInstallerProductName(), New Integer() {DialogButtons.Ok}, 0, True, Common.GetInstallPath & Common.GrantedInstallerWindowsMediaCenterImage, Nothing)
 					End If
 				End If
 
@@ -581,16 +581,16 @@ Partial Public Class BelneBex_BackgroundService
 
 											Common.WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - Disc number " & i4 & "'s Side A matches our changer disc. Setting this discs side A to location type 5, changer " & objChangerDisc.Changer & ", slot " & objChangerDisc.Slot & ".", 255, "log.txt")
 											strLocation = objChangerDisc.Changer
-											intLocationType = CType("5", Integer)
+											intLocationType = 5
 
 											If bolIsDoubleSided = True Then
 												Common.WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - Disc number " & i4 & "'s Side B is set to locationtype 3 as the disc id double sided.", 255, "log.txt")
 												strLocation2 = ""
-												intLocationType2 = CType("3", Integer)
+												intLocationType2 = 3
 											Else
 												Common.WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - Disc number " & i4 & "'s Side B is set to locationtype -1 as the disc is not double sided.", 255, "log.txt")
 												strLocation2 = ""
-												intLocationType2 = CType("-1", Integer)
+												intLocationType2 = -1
 											End If
 											bolDisc1 = True
 
@@ -615,10 +615,10 @@ Partial Public Class BelneBex_BackgroundService
 													Common.WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - Disc number " & i4 & "'s Side A is set to locationtype 3 as the disc id double sided.", 255, "log.txt")
 													intSlotSide = 1
 													strLocation = ""
-													intLocationType = CType("3", Integer)
+													intLocationType = 3
 
 													strLocation2 = objChangerDisc.Changer
-													intLocationType2 = CType("5", Integer)
+													intLocationType2 = 5
 													bolDisc2 = True
 
 												End If
@@ -985,7 +985,7 @@ Partial Public Class BelneBex_BackgroundService
 									Common.WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & System.Threading.Thread.CurrentThread.Name & " - Adding title to database.", 255, "log.txt")
 									Dim intNewCollectionNumber As Integer
 									intNewCollectionNumber = GetNextCollectionNumber()
-									intId2 = SaveTitleToDatabase(xmlTemp, False, True, True, 4, Nothing, 0, True, GetNextCollectionNumber(), 0, Nothing, -1, True, 0, 1)
+									intId2 = SaveTitleToDatabase(xmlTemp, False, True, True, AddType.Changer, Nothing, 0, True, GetNextCollectionNumber(), 0, Nothing, -1, True, 0, 1)
 									CreateTitleEvent(intId2, 1, 4) 'Add
 
 								Else
@@ -1006,7 +1006,7 @@ Partial Public Class BelneBex_BackgroundService
 				' gives the same result as the test above.
 				If objEmptyList.Count > 0 Or (intEmptySlots > intEmptySlotsTMP And intEmptySlots > 0 And intEmptySlotsTMP > -1) Then
 					If bolInform = True Then
-						objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(22452), Common.GrantedInstallerProductName(), New Integer() {1}, 0, True, Common.GetInstallPath & Common.GrantedInstallerWindowsMediaCenterImage, Nothing)
+						objHost.MediaCenterEnvironment.Dialog(Common.LocalizationString(22452), Common.GrantedInstallerProductName(), New Integer() {DialogButtons.Ok}, 0, True, Common.GetInstallPath & Common.GrantedInstallerWindowsMediaCenterImage, Nothing)
 					End If
 				End If
 				Finally

@@ -157,9 +157,9 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                     Dim objAddQueueItem As AddQueueItem
                     ' A movie id takes precedence over the title when both are set.
                     If strCopyDVDMovieId <> "" Then
-                        objAddQueueItem = New AddQueueItem(-2, strCopyDVDMovieId, "", "", "", "", "", strCopyDVDTargetFolder, "", "", 1, "Owned")
+                        objAddQueueItem = New AddQueueItem(-2, strCopyDVDMovieId, "", "", "", "", "", strCopyDVDTargetFolder, "", "", AddType.Folder, "Owned")
                     Else
-                        objAddQueueItem = New AddQueueItem(-2, "", "", "", strCopyDVDMovieTitle, "", "", strCopyDVDTargetFolder, "", "", 1, "Owned")
+                        objAddQueueItem = New AddQueueItem(-2, "", "", "", strCopyDVDMovieTitle, "", "", strCopyDVDTargetFolder, "", "", AddType.Folder, "Owned")
                     End If
 
                     WriteLog("AddIn.CopyDVD - Collecting Title XML.'", LogImportance.INFO, "log.txt")
@@ -177,7 +177,7 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
                         WriteLog("AddIn.CopyDVD - Title saved successfully.", LogImportance.INFO, "log.txt")
                     Else
                         WriteLog("AddIn.CopyDVD - Title data could not be downloaded, alerting user", LogImportance.INFO, "log.txt")
-                        objHost.MediaCenterEnvironment.Dialog(LocalizationString(22858, "", False), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
+                        objHost.MediaCenterEnvironment.Dialog(LocalizationString(22858, "", False), "My Movies", New Integer() {DialogButtons.Ok}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
                     End If
 
                     ' Delete ignore file
@@ -189,10 +189,10 @@ Partial Public Class MyMovies_BackgroundServiceVistaWin7
 
                     ' The success dialog is shown even when the title data could not be collected
                     ' above.
-                    objHost.MediaCenterEnvironment.Dialog(LocalizationString(22385, "", False), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
+                    objHost.MediaCenterEnvironment.Dialog(LocalizationString(22385, "", False), "My Movies", New Integer() {DialogButtons.Ok}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
                 End If
             Else
-                objHost.MediaCenterEnvironment.Dialog(LocalizationString(22386, "", False), "My Movies", New Integer() {1}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
+                objHost.MediaCenterEnvironment.Dialog(LocalizationString(22386, "", False), "My Movies", New Integer() {DialogButtons.Ok}, 0, True, GetInstallPath() & "MyMovies.png", Nothing)
             End If
 
             WriteLog("AddIn.CopyDVD - Ending with status '" & intCopyDVDReturnStatus & "', and message '" & strCopyDVDReturnMessage & "'", LogImportance.INFO, "log.txt")

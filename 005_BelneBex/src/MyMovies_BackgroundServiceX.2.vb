@@ -157,9 +157,9 @@ Partial Public Class MyMovies_BackgroundServiceX
                     ' The movie id takes precedence. The title is used for the lookup only when no
                     ' id was passed.
                     If strCopyDVDMovieId <> "" Then
-                        objAddQueueItem = New AddQueueItem(-2, strCopyDVDMovieId, "", "", "", "", "", strCopyDVDTargetFolder, "", "", 1, "Owned")
+                        objAddQueueItem = New AddQueueItem(-2, strCopyDVDMovieId, "", "", "", "", "", strCopyDVDTargetFolder, "", "", AddType.Folder, "Owned")
                     Else
-                        objAddQueueItem = New AddQueueItem(-2, "", "", "", strCopyDVDMovieTitle, "", "", strCopyDVDTargetFolder, "", "", 1, "Owned")
+                        objAddQueueItem = New AddQueueItem(-2, "", "", "", strCopyDVDMovieTitle, "", "", strCopyDVDTargetFolder, "", "", AddType.Folder, "Owned")
                     End If
 
                     Common.WriteLog("AddIn.bgwWorker_RunWorkerCompleted - Collecting Title XML.'", 255, "log.txt")

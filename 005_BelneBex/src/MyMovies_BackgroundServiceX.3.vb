@@ -167,9 +167,9 @@ Partial Public Class MyMovies_BackgroundServiceX
                     Dim objAddQueueItem As AddQueueItem
                     ' A known movie id takes priority; the title is only used when there is no id.
                     If strCopyDVDMovieId <> "" Then
-                        objAddQueueItem = New AddQueueItem(-2, strCopyDVDMovieId, "", "", "", "", "", strCopyDVDTargetFolder, "", "", 1, "Owned")
+                        objAddQueueItem = New AddQueueItem(-2, strCopyDVDMovieId, "", "", "", "", "", strCopyDVDTargetFolder, "", "", AddType.Folder, "Owned")
                     Else
-                        objAddQueueItem = New AddQueueItem(-2, "", "", "", strCopyDVDMovieTitle, "", "", strCopyDVDTargetFolder, "", "", 1, "Owned")
+                        objAddQueueItem = New AddQueueItem(-2, "", "", "", strCopyDVDMovieTitle, "", "", strCopyDVDTargetFolder, "", "", AddType.Folder, "Owned")
                     End If
 
                     'Get Title Data XML

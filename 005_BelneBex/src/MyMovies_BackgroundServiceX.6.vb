@@ -203,7 +203,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                     WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc with disc id's '" & nvcDiscIdSideA & "', '" & nvcDiscIdSideB & "', '" & nvcDiscIdStored & "' is no longer in a Media Changer.", 255, "log.txt")
 
 
-                    If (intAddType = 4) Then
+                    If (intAddType = AddType.Changer) Then
                         If (GetUserConfiguration("ChangerRemovedTitle", "Background Service", "Remove", Nothing) = "Keep") Then
                             WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Title with id '" & intTitleId & "' was originally added from a changer, user setting says to keep titles. Queing it to be kept.", 255, "log.txt")
                             If knownDiscIds.Contains(intTitleId) = False And toKeepCopies.Contains(intTitleId) = False Then
@@ -410,15 +410,15 @@ Partial Public Class MyMovies_BackgroundServiceX
                                         WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc number " & CStr(intDiscNumber) & "'s Side A matches our changer disc. Setting this discs side A to location type 5, changer " & CStr(objChangerDisc.Changer) & ", slot " & CStr(objChangerDisc.Slot) & ".", 255, "log.txt")
 
                                         locationSideA = CStr(objChangerDisc.Changer)
-                                        locationTypeSideA = "5"
+                                        locationTypeSideA = 5
                                         If doubleSided = True Then
                                             WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc number " & CStr(intDiscNumber) & "'s Side B is set to locationtype 3 as the disc id double sided.", 255, "log.txt")
                                             locationSideB = ""
-                                            locationTypeSideB = "3"
+                                            locationTypeSideB = 3
                                         Else
                                             WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Disc number " & CStr(intDiscNumber) & "'s Side B is set to locationtype -1 as the disc is not double sided.", 255, "log.txt")
                                             locationSideB = ""
-                                            locationTypeSideB = "-1"
+                                            locationTypeSideB = -1
                                         End If
 
                                         chosen = True
@@ -436,9 +436,9 @@ Partial Public Class MyMovies_BackgroundServiceX
 
                                                 intSlotSide = 1
                                                 locationSideA = ""
-                                                locationTypeSideA = "3"
+                                                locationTypeSideA = 3
                                                 locationSideB = CStr(objChangerDisc.Changer)
-                                                locationTypeSideB = "5"
+                                                locationTypeSideB = 5
                                                 chosen = True
                                             End If
                                         End If
@@ -477,7 +477,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                                     Else
                                         locationSideAElem = CType(discNode.SelectSingleNode("LocationSideA"), XmlElement)
                                     End If
-                                    locationSideAElem.InnerText = CStr(locationSideA)
+                                    locationSideAElem.InnerText = locationSideA
 
                                     Dim locationTypeSideAElem As XmlElement
                                     If discNode.SelectSingleNode("LocationTypeSideA") Is Nothing Then
@@ -496,7 +496,7 @@ Partial Public Class MyMovies_BackgroundServiceX
                                     Else
                                         locationSideBElem = CType(discNode.SelectSingleNode("LocationSideB"), XmlElement)
                                     End If
-                                    locationSideBElem.InnerText = CStr(locationSideB)
+                                    locationSideBElem.InnerText = locationSideB
 
                                     Dim locationTypeSideBElem As XmlElement
                                     If discNode.SelectSingleNode("LocationTypeSideB") Is Nothing Then
@@ -607,19 +607,19 @@ Partial Public Class MyMovies_BackgroundServiceX
                                     Dim webCountry As String = GetNodeAttribute(titleNode, "country", "")
                                     Dim webDataProvider As String = GetNodeAttribute(titleNode, "dataprovider", "")
                                     Dim webDataProviderId As String = GetNodeAttribute(titleNode, "dataproviderid", "")
-                                    queueItem = New AddQueueItem(-1, webID, "", "", webTitle, webRegion, webCountry, addDisc, webDataProvider, webDataProviderId, 4, "Owned")
+                                    queueItem = New AddQueueItem(-1, webID, "", "", webTitle, webRegion, webCountry, addDisc, webDataProvider, webDataProviderId, AddType.Changer, "Owned")
                                 ElseIf GetNodeAttribute(returnNode, "status", "") = "none" Then
                                     WriteLog("AddIn.MediaChangerFirewire_AddItems - No results found, adding without meta data but instead with volumnename '" & addDisc.VolumneLabel & "'.", 255, "log.txt")
                                     webServiceType = 3
                                     webServiceId = ""
                                     ' No results.
-                                    queueItem = New AddQueueItem(-1, "", "", "", addDisc.VolumneLabel, "", "", addDisc, "", "", 4, "Owned")
+                                    queueItem = New AddQueueItem(-1, "", "", "", addDisc.VolumneLabel, "", "", addDisc, "", "", AddType.Changer, "Owned")
                                 End If
                             Else
                                 WriteLog("AddIn.MediaChangerFirewire_AddItems - WebService responded in incorrect way, adding without meta data but instead with volumnename '" & addDisc.VolumneLabel & "'.", 255, "log.txt")
                                 webServiceType = 3
                                 webServiceId = ""
-                                queueItem = New AddQueueItem(-1, "", "", "", addDisc.VolumneLabel, "", "", addDisc, "", "", 4, "Owned")
+                                queueItem = New AddQueueItem(-1, "", "", "", addDisc.VolumneLabel, "", "", addDisc, "", "", AddType.Changer, "Owned")
                             End If
 
                         End If
@@ -736,7 +736,7 @@ Partial Public Class MyMovies_BackgroundServiceX
 
                                 WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Adding title to database.", 255, "log.txt")
                                 Dim intCollectionNumber As Integer = GetNextCollectionNumber(Nothing)
-                                titleId = SaveTitleToDatabase(titleXMLDoc, False, True, True, 4, Nothing, 0, True, GetNextCollectionNumber(Nothing), 0)
+                                titleId = SaveTitleToDatabase(titleXMLDoc, False, True, True, AddType.Changer, Nothing, 0, True, GetNextCollectionNumber(Nothing), 0)
 
                                 CreateTitleEvent(titleId, 1, 4, 0, "", Nothing)
 

@@ -66,7 +66,7 @@ Partial Public Class BelneBex_BackgroundService
 
                 ' The log text treats add type 4 as a title added from a changer. Only these
                 ' titles can be deleted here.
-                If intAddType = 4 Then
+                If intAddType = AddType.Changer Then
 
                     ' Without a disc id the lookup is skipped, so the whole title is deleted or
                     ' set offline.
