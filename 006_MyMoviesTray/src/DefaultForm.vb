@@ -336,17 +336,17 @@ Partial Public Class DefaultForm
 
         ' This only wires and starts the library timer; the checks themselves run on timer
         ' threads.
-        Dim tmrFolderMonitor As New Thread(AddressOf StartFolderMonitoring)
-        tmrFolderMonitor.Name = "FolderMonitorThread"
-        tmrFolderMonitor.Start()
+        Dim thrFolderMonitor As New Thread(AddressOf StartFolderMonitoring)
+        thrFolderMonitor.Name = "FolderMonitorThread"
+        thrFolderMonitor.Start()
 
         ' The update check runs on its own thread because it waits on the network.
         If tsmCheckForProgramUpdates.Checked Then
             ' Check for program updates
             ' 
-            Dim tmrCheckForUpdate As New Thread(AddressOf CheckForUpdate)
-            tmrCheckForUpdate.Name = "CheckForUpdateThread"
-            tmrCheckForUpdate.Start()
+            Dim thrCheckForUpdate As New Thread(AddressOf CheckForUpdate)
+            thrCheckForUpdate.Name = "CheckForUpdateThread"
+            thrCheckForUpdate.Start()
         End If
 
         ' Setup timer for notifications
@@ -1069,7 +1069,7 @@ Partial Public Class DefaultForm
             If Not irqInfoRequest.txtDiscName.Text = "" Then
                 strTitle += " (Disc '" & irqInfoRequest.txtDiscName.Text & "')"
             End If
-            wscCollectionManagement.SendDiscInfo(strWebServiceHandShake, GetMachineConfiguration("UserName", "WebService", ""), strDiscId, irqInfoRequest.txtBarcode.Text, strTitle, IIf(CType(irqInfoRequest.rbtOriginal, Windows.Forms.RadioButton).Checked, 1, 0), irqInfoRequest.txtDetails.Text, GetUserConfiguration("Language", , "1033"))
+            wscCollectionManagement.SendDiscInfo(strWebServiceHandShake, GetMachineConfiguration("UserName", "WebService", ""), strDiscId, irqInfoRequest.txtBarcode.Text, strTitle, IIf(irqInfoRequest.rbtOriginal.Checked, 1, 0), irqInfoRequest.txtDetails.Text, GetUserConfiguration("Language", , "1033"))
         End If
     End Sub
 

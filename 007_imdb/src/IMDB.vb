@@ -396,12 +396,12 @@ Public Class IMDB
                 Dim nodRating As XmlNode = xmlDoc.CreateElement("Rating")
                 nodRating.InnerText = "0"
                 nodTitle.AppendChild(nodRating)
-                Dim nodRatingType As XmlNode = xmlDoc.CreateElement("PersonalRating")
-                nodRatingType.InnerText = "0"
-                nodTitle.AppendChild(nodRatingType)
-                Dim nodVotes As XmlNode = xmlDoc.CreateElement("RatingBase")
-                nodVotes.InnerText = "0"
-                nodTitle.AppendChild(nodVotes)
+                Dim nodPersonalRating As XmlNode = xmlDoc.CreateElement("PersonalRating")
+                nodPersonalRating.InnerText = "0"
+                nodTitle.AppendChild(nodPersonalRating)
+                Dim nodRatingBase As XmlNode = xmlDoc.CreateElement("RatingBase")
+                nodRatingBase.InnerText = "0"
+                nodTitle.AppendChild(nodRatingBase)
 
                 Dim nodParentalRating As XmlNode = xmlDoc.CreateElement("ParentalRating")
                 Dim nodParentalRatingValue As XmlNode = xmlDoc.CreateElement("Value")
@@ -690,8 +690,7 @@ Public Class IMDB
                                     Dim imgToSave As Image = Image.FromStream(strmDownload)
                                     ' A new GUID per image keeps names unique, so repeated retrievals
                                     ' never overwrite each other's files.
-                                    Dim guiName As Guid = Guid.NewGuid()
-                                    Dim strGUIDName As String = guiName.ToString()
+                                    Dim strGUIDName As String = Guid.NewGuid().ToString()
                                     ' strTemporaryStorage is joined to the file name with no
                                     ' separator, so the path set through TemporaryStorage must end
                                     ' with a directory separator.
@@ -854,8 +853,7 @@ Public Class IMDB
                             Using strmDownload As Stream = Me.DownloadWebDataStream(strImageSource)
                                 If strmDownload IsNot Nothing Then
                                     Dim imgToSave As Image = Image.FromStream(strmDownload)
-                                    Dim guiName As Guid = Guid.NewGuid()
-                                    Dim strGUIDName As String = guiName.ToString()
+                                    Dim strGUIDName As String = Guid.NewGuid().ToString()
                                     Dim strImageName As String = strTemporaryStorage & strGUIDName & ".jpg"
                                     Try
                                         imgToSave.Save(strImageName, ImageFormat.Jpeg)
@@ -1023,8 +1021,7 @@ Public Class IMDB
             httpReq.Timeout = 10000
             Dim httpResp As WebResponse = httpReq.GetResponse()
             If httpResp IsNot Nothing Then
-                Dim strmResponse As Stream = httpResp.GetResponseStream()
-                Return strmResponse
+                Return httpResp.GetResponseStream()
             Else
                 Throw New Exception("Could not load data from URL: " & strUrl)
             End If
@@ -1103,7 +1100,7 @@ Public Class IMDB
             Dim strTabs As String = ChrW(9) & ChrW(9) & ChrW(9) & ChrW(9) & ChrW(9)
             ' Each pass shortens runs of CRs one longer than the previous pass, and does the same
             ' for tabs. By the end no more than two CRs or four tabs remain in a row.
-            For intLineCounter As Integer = 0 To CInt(strOutput.Length - 1)
+            For intLineCounter As Integer = 0 To strOutput.Length - 1
                 strOutput = strOutput.Replace(strBreaks, ChrW(13) & ChrW(13))
                 strOutput = strOutput.Replace(strTabs, ChrW(9) & ChrW(9) & ChrW(9) & ChrW(9))
                 strBreaks = strBreaks + ChrW(13)
