@@ -204,7 +204,7 @@ Public Class Application
 
     Public ReadOnly Property IsCoverProfileDefault() As Boolean
         Get
-            Return CStr(Common.GetServerConfiguration("CoverProfile", "Default")) = "Default"
+            Return Common.GetServerConfiguration("CoverProfile", "Default") = "Default"
         End Get
     End Property
 #End Region

@@ -51,23 +51,23 @@ Public Class AutomaticUpdate
 
             Dim intCurrentVersion As Integer = Integer.Parse(Assembly.GetExecutingAssembly().GetName().Version.ToString().Replace(".", ""))
             Dim FullVersion As String = ""
-            Dim temp As String = Assembly.GetExecutingAssembly().GetName().Version.ToString()
+            Dim strAssemblyVersion As String = Assembly.GetExecutingAssembly().GetName().Version.ToString()
 
             Dim Version As String
-            If Integer.Parse(temp.Split("."c)(3)) > 0 Then
-                Version = Integer.Parse(temp.Split("."c)(0)).ToString & "." & temp.Split("."c)(1) & Integer.Parse(temp.Split("."c)(2)).ToString
+            If Integer.Parse(strAssemblyVersion.Split("."c)(3)) > 0 Then
+                Version = Integer.Parse(strAssemblyVersion.Split("."c)(0)).ToString & "." & strAssemblyVersion.Split("."c)(1) & Integer.Parse(strAssemblyVersion.Split("."c)(2)).ToString
                 FullVersion = Version
             Else
-                If Integer.Parse(temp.Split("."c)(2)) > 0 Then
-                    Version = Integer.Parse(temp.Split("."c)(0)).ToString & "." & temp.Split("."c)(1) & (Integer.Parse(temp.Split("."c)(2)) - 1).ToString
+                If Integer.Parse(strAssemblyVersion.Split("."c)(2)) > 0 Then
+                    Version = Integer.Parse(strAssemblyVersion.Split("."c)(0)).ToString & "." & strAssemblyVersion.Split("."c)(1) & (Integer.Parse(strAssemblyVersion.Split("."c)(2)) - 1).ToString
                     FullVersion = Version
                 Else
-                    Version = Integer.Parse(temp.Split("."c)(0)).ToString & "." & (Integer.Parse(temp.Split("."c)(1)) - 1).ToString & (Integer.Parse(temp.Split("."c)(2)) + 9).ToString
+                    Version = Integer.Parse(strAssemblyVersion.Split("."c)(0)).ToString & "." & (Integer.Parse(strAssemblyVersion.Split("."c)(1)) - 1).ToString & (Integer.Parse(strAssemblyVersion.Split("."c)(2)) + 9).ToString
                     FullVersion = Version
                 End If
             End If
 
-            If Integer.Parse(temp.Split("."c)(3)) > 0 Then FullVersion &= " (Pre Release " & temp.Split("."c)(3) & ")"
+            If Integer.Parse(strAssemblyVersion.Split("."c)(3)) > 0 Then FullVersion &= " (Pre Release " & strAssemblyVersion.Split("."c)(3) & ")"
 
             If intCurrentVersion < 10000 Then intCurrentVersion = intCurrentVersion * 10
 

@@ -144,9 +144,7 @@ Public Class CategoryCollection
     Public ReadOnly Property FullScreenImageSize() As Size
         Get
             ' A new Size is returned on each read, so callers never share one instance.
-            Dim sz As New Size(200, 200)
-
-            Return sz
+            Return New Size(200, 200)
         End Get
     End Property
 

@@ -220,8 +220,7 @@ Partial Public Class MovieCollection
   Public ReadOnly Property CoverRowsCoversFullScreen() As Integer
     Get
       ' Integer.Parse throws on a setting that is not numeric.
-      Dim intCoverRows As Integer = Integer.Parse(GetUserConfiguration("CoverRows-CoversFullScreen", "MCML Interface", "3").ToString())
-      Return intCoverRows
+      Return Integer.Parse(GetUserConfiguration("CoverRows-CoversFullScreen", "MCML Interface", "3").ToString())
     End Get
   End Property
 
@@ -243,8 +242,7 @@ Partial Public Class MovieCollection
 
   Public ReadOnly Property CoverRowsCoversAndDetails() As Integer
     Get
-      Dim intCoverRows As Integer = Integer.Parse(GetUserConfiguration("CoverRows-CoversAndDetails", "MCML Interface", "3").ToString())
-      Return intCoverRows
+      Return Integer.Parse(GetUserConfiguration("CoverRows-CoversAndDetails", "MCML Interface", "3").ToString())
     End Get
   End Property
 
@@ -304,8 +302,7 @@ Partial Public Class MovieCollection
 
   Public ReadOnly Property CoverRowsCoverStrip() As Integer
     Get
-      Dim intCoverRows As Integer = Integer.Parse(GetUserConfiguration("CoverRows-CoverStrip", "MCML Interface", "2").ToString())
-      Return intCoverRows
+      Return Integer.Parse(GetUserConfiguration("CoverRows-CoverStrip", "MCML Interface", "2").ToString())
     End Get
   End Property
 
@@ -928,7 +925,7 @@ Partial Public Class MovieCollection
   ''' </summary>
   Private Sub LoadTitles()
 
-    Dim i As Integer
+    Dim intIncludeUnrated As Integer
     Dim intIncludeSeries As Integer
 
     WriteLog("MCML.MovieCollection.LoadTitles - Parental Level '" & intParentalLevel.ToString() & "', Block Unrated '" & bolBlockUnrated.ToString() & "', Category Restriction '" & intParentalCategoryRestrict.ToString() & "', Category Exclude '" & intParentalCategoryExclude.ToString() & "', Category Include '" & intParentalCategoryInclude.ToString() & "'")
@@ -951,11 +948,11 @@ Partial Public Class MovieCollection
         End If
       End If
 
-      i = 1
-      ' i is the unrated flag for the parental functions. It is 1 unless BlockUnrated is set, in
+      intIncludeUnrated = 1
+      ' intIncludeUnrated is the unrated flag for the parental functions. It is 1 unless BlockUnrated is set, in
       ' which case it is 0.
       If bolBlockUnrated Then
-        i = 0
+        intIncludeUnrated = 0
       End If
 
       WriteLog("MCML.MovieCollection.LoadTitles - Creating VirtualList")
@@ -1128,7 +1125,7 @@ Partial Public Class MovieCollection
         sqlComm = sqlConn.CreateCommand
         ' Every branch below must return the same 24 columns in the same order, because the reader
         ' loop further down reads them by position. The parental function arguments are always
-        ' given in this order: 1, movie level, TV level, the unrated flag i, category restrict,
+        ' given in this order: 1, movie level, TV level, the unrated flag intIncludeUnrated, category restrict,
         ' category exclude, category include, and then the series flag.
         Select Case enuFilter
           Case FilterType.Category
@@ -1157,7 +1154,7 @@ Partial Public Class MovieCollection
               "tblTitles.nvcWebServiceId, " &
               "tblTitlePersonal.nvcLentTo, " &
               "tblTitles.bit3D " &
-              "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & i & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
+              "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & intIncludeUnrated & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
               "WHERE tblTitles.intId = tblTitlePersonal.intTitle AND tblTitles.intId = tblGetTitles.intTitle " &
               "AND tblTitles.intId IN (SELECT intTitle FROM tblTitleCategory WHERE intCategory = " & CInt(objFilterValue) & ") " &
               "ORDER BY " & strOrder & " " & strSort
@@ -1186,7 +1183,7 @@ Partial Public Class MovieCollection
               "tblTitles.nvcWebServiceId, " &
               "tblTitlePersonal.nvcLentTo, " &
               "tblTitles.bit3D " &
-              "FROM tblTitles, fnGetFilteredTitles(" & CInt(objFilterValue).ToString() & ", 1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & i & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetFilteredTitles, tblTitlePersonal " &
+              "FROM tblTitles, fnGetFilteredTitles(" & CInt(objFilterValue).ToString() & ", 1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & intIncludeUnrated & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetFilteredTitles, tblTitlePersonal " &
               "WHERE tblTitles.intId = tblTitlePersonal.intTitle AND tblTitles.intId = tblGetFilteredTitles.intTitle " &
               "ORDER BY " & strOrder & " " & strSort
 
@@ -1214,7 +1211,7 @@ Partial Public Class MovieCollection
               "tblTitles.nvcWebServiceId, " &
               "tblTitlePersonal.nvcLentTo, " &
               "tblTitles.bit3D " &
-              "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & i & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
+              "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & intIncludeUnrated & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
               "WHERE tblTitles.intId = tblTitlePersonal.intTitle AND tblTitles.intId = tblGetTitles.intTitle " &
               "AND tblTitles.intId IN (SELECT intTitle FROM tblTitleGenre WHERE intGenre = " & CInt(objFilterValue) & ") " &
               "ORDER BY " & strOrder & " " & strSort
@@ -1244,7 +1241,7 @@ Partial Public Class MovieCollection
               "tblTitles.nvcWebServiceId, " &
               "tblTitlePersonal.nvcLentTo, " &
               "tblTitles.bit3D " &
-              "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & i & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
+              "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & intIncludeUnrated & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
               "WHERE tblTitles.intId = tblTitlePersonal.intTitle AND tblTitles.intId = tblGetTitles.intTitle " &
               "AND tblTitlePersonal.bitWatched = 0 " &
               "ORDER BY " & strOrder & " " & strSort
@@ -1275,7 +1272,7 @@ Partial Public Class MovieCollection
               "tblTitles.nvcWebServiceId, " &
               "tblTitlePersonal.nvcLentTo, " &
               "tblTitles.bit3D " &
-              "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & i & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
+              "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & intIncludeUnrated & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
               "WHERE tblTitles.intId = tblTitlePersonal.intTitle AND tblTitles.intId = tblGetTitles.intTitle " &
               "AND tblTitles.intId IN (SELECT intTitle FROM tblDiscs WHERE tblDiscs.intLocation = 1 OR tblDiscs.intLocation = 2) " &
               "ORDER BY " & strOrder & " " & strSort
@@ -1305,7 +1302,7 @@ Partial Public Class MovieCollection
               "tblTitles.nvcWebServiceId, " &
               "tblTitlePersonal.nvcLentTo, " &
               "tblTitles.bit3D " &
-              "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & i & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
+              "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & intIncludeUnrated & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
               "WHERE tblTitles.intId = tblTitlePersonal.intTitle AND tblTitles.intId = tblGetTitles.intTitle " &
               "AND tblTitles.intId NOT IN (SELECT intTitle FROM tblDiscs WHERE tblDiscs.intLocation = 1 OR tblDiscs.intLocation = 2) " &
               "ORDER BY " & strOrder & " " & strSort
@@ -1337,7 +1334,7 @@ Partial Public Class MovieCollection
                 "tblTitles.nvcWebServiceId, " &
                 "tblTitlePersonal.nvcLentTo, " &
                 "tblTitles.bit3D " &
-                "FROM tblTitles, tblTitlePerson, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & i & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
+                "FROM tblTitles, tblTitlePerson, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & intIncludeUnrated & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
                 "WHERE tblTitles.intId = tblTitlePersonal.intTitle " &
                 "AND tblTitlePerson.intTitle = tblTitles.intId " &
                 "AND tblTitles.intId = tblGetTitles.intTitle " &
@@ -1368,7 +1365,7 @@ Partial Public Class MovieCollection
                 "tblTitles.nvcWebServiceId, " &
                 "tblTitlePersonal.nvcLentTo, " &
                 "tblTitles.bit3D " &
-                "FROM tblTitles, tblTitlePerson, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & i & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
+                "FROM tblTitles, tblTitlePerson, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & intIncludeUnrated & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
                 "WHERE tblTitles.intId = tblTitlePersonal.intTitle " &
                 "AND tblTitlePerson.intTitle = tblTitles.intId " &
                 "AND tblTitles.intId = tblGetTitles.intTitle " &
@@ -1403,7 +1400,7 @@ Partial Public Class MovieCollection
                 "tblTitles.nvcWebServiceId, " &
                 "tblTitlePersonal.nvcLentTo, " &
                 "tblTitles.bit3D " &
-                "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & i & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", 0) tblGetTitles, tblTitlePersonal " &
+                "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & intIncludeUnrated & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", 0) tblGetTitles, tblTitlePersonal " &
                 "WHERE tblTitles.intId = tblTitlePersonal.intTitle " &
                 "AND tblTitles.intId = tblGetTitles.intTitle " &
                 "AND tblTitles.intId IN (SELECT intTitle FROM tblTitleSeries) ORDER BY " & strOrder & " " & strSort
@@ -1434,7 +1431,7 @@ Partial Public Class MovieCollection
                 "tblTitles.nvcWebServiceId, " &
                 "tblTitlePersonal.nvcLentTo, " &
                 "tblTitles.bit3D " &
-                "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & i & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", 0) tblGetTitles, tblTitlePersonal " &
+                "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & intIncludeUnrated & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", 0) tblGetTitles, tblTitlePersonal " &
                 "WHERE tblTitles.intId = tblTitlePersonal.intTitle AND tblTitles.intId = tblGetTitles.intTitle " &
                 "AND tblTitles.intId IN ((SELECT intTitleSerie FROM tblTitleSeries WHERE intTitle = " & CInt(FilterValue) & ") UNION ALL (SELECT TOP (1) CASE WHEN bitExcludeHolder = 1 THEN NULL ELSE intTitle END FROM tblTitleSeries WHERE intTitle = " & CInt(FilterValue) & ")) " &
                 "ORDER BY " & strOrder & " " & strSort
@@ -1466,7 +1463,7 @@ Partial Public Class MovieCollection
               "tblTitles.nvcWebServiceId, " &
               "tblTitlePersonal.nvcLentTo, " &
               "tblTitles.bit3D " &
-              "FROM tblTitles, fnGetSimilarTitles(" & CInt(FilterValue) & ", 1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & i & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
+              "FROM tblTitles, fnGetSimilarTitles(" & CInt(FilterValue) & ", 1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & intIncludeUnrated & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
               "WHERE tblTitles.intId = tblTitlePersonal.intTitle " &
               "AND tblTitles.intId = tblGetTitles.intTitle AND tblGetTitles.intPoints > 0 " &
           "ORDER BY intPoints DESC"
@@ -1503,7 +1500,7 @@ Partial Public Class MovieCollection
             "tblTitles.bit3D " &
             "FROM tblTitles, tblTitlePersonal " &
             "WHERE tblTitlePersonal.intTitle = tblTitles.intId " &
-            "AND tblTitles.intId IN (SELECT " & strTopTitles & "intId FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & i & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
+            "AND tblTitles.intId IN (SELECT " & strTopTitles & "intId FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & intIncludeUnrated & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
             "WHERE tblTitles.intId = tblTitlePersonal.intTitle AND tblTitles.intId = tblGetTitles.intTitle " &
             "ORDER BY tblTitlePersonal.datAdded DESC) " &
             "ORDER BY " & strOrder & " " & strSort
@@ -1534,7 +1531,7 @@ Partial Public Class MovieCollection
             "tblTitles.nvcWebServiceId, " &
             "tblTitlePersonal.nvcLentTo, " &
             "tblTitles.bit3D " &
-            "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & i & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
+            "FROM tblTitles, fnGetTitles(1, " & intParentalLevel & ", " & intParentalTVLevel & ", " & intIncludeUnrated & ", " & intParentalCategoryRestrict & ", " & intParentalCategoryExclude & ", " & intParentalCategoryInclude & ", " & intIncludeSeries & ") tblGetTitles, tblTitlePersonal " &
             "WHERE tblTitles.intId = tblTitlePersonal.intTitle AND tblTitles.intId = tblGetTitles.intTitle " &
             "ORDER BY " & strOrder & " " & strSort
 

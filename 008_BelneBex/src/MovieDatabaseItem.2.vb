@@ -30,7 +30,7 @@ Partial Public Class MovieDatabaseItem     'those items which are generally read
                                 ' list entry itself. Owner must be a MenuItem whose Value is a
                                 ' PlayItem, or the DirectCast throws, and this getter has no
                                 ' handler.
-                                itmClickCommand = DirectCast(mndPlayOptions.UniqueItems.Item(0), MenuItem).Command
+                                itmClickCommand = mndPlayOptions.UniqueItems.Item(0).Command
                                 itmMenuItem = DirectCast(itmClickCommand.Owner, MenuItem)
                                 itmPlayItem = DirectCast(itmMenuItem.Value, PlayItem)
 
@@ -721,7 +721,7 @@ Partial Public Class MovieDatabaseItem     'those items which are generally read
                     If bolNewWatched Then intNewWatched = 1
 
                     cmd = objConn.CreateCommand
-                    cmd.CommandText = "UPDATE tblTitlePersonal SET bitWatched = " & CInt(intNewWatched) & " WHERE intTitle = " & CInt(objId)
+                    cmd.CommandText = "UPDATE tblTitlePersonal SET bitWatched = " & intNewWatched & " WHERE intTitle = " & CInt(objId)
                     Common.WriteLog(cmd.CommandText, 255, "log.txt")
                     Database.ExecuteNonQuery(cmd)
 

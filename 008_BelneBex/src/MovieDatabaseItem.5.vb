@@ -215,7 +215,7 @@ Partial Public Class MovieDatabaseItem
                 Common.WriteLog("MCML.MovieDatabaseItem.Play - 1 Item", 255, "log.txt")
                 Dim cmdPlay As Microsoft.MediaCenter.UI.Command
                 ' Reads the value through the command's owner, the same way a menu click does.
-                cmdPlay = CType(mndPlayOptions.UniqueItems.Item(0), MenuItem).Command
+                cmdPlay = mndPlayOptions.UniqueItems.Item(0).Command
                 Dim mniItem As MenuItem = CType(cmdPlay.Owner, MenuItem)
                 Common.WriteLog("Play - Setting itmPlay", 255, "log.txt")
                 itmPlay = mniItem.Value
@@ -249,7 +249,7 @@ Partial Public Class MovieDatabaseItem
                 'Play that disc or file
                 Common.WriteLog("MCML.MovieDatabaseItem.Play - One or more discs", 255, "log.txt")
                 Dim cmdPlay As Microsoft.MediaCenter.UI.Command
-                cmdPlay = CType(mndPlayOptions.UniqueItems.Item(0), MenuItem).Command
+                cmdPlay = mndPlayOptions.UniqueItems.Item(0).Command
                 Dim mniItem As MenuItem = CType(cmdPlay.Owner, MenuItem)
                 Common.WriteLog("Play - Setting itmPlay", 255, "log.txt")
                 itmPlay = mniItem.Value
@@ -301,12 +301,12 @@ Partial Public Class MovieDatabaseItem
         mpbPlayback.PlayRequestItem = itmPlay
 
         ' A non-numeric objId is passed to playback as 0 instead of failing.
-        Dim mNumber As Integer = 0
+        Dim intTitle As Integer = 0
         If IsNumeric(objId) Then
-            mNumber = CInt(objId)
+            intTitle = CInt(objId)
         End If
 
-        mpbPlayback.PerformPlay(mNumber, intCollectionNumber, strTitle)
+        mpbPlayback.PerformPlay(intTitle, intCollectionNumber, strTitle)
     End Sub
     Private Sub DelegatedShowCursor()
         Application.Current.DisplayWaitCursor = True

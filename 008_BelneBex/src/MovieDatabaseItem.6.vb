@@ -7,7 +7,7 @@ Imports System.Xml
 Imports Microsoft.MediaCenter
 Imports Microsoft.MediaCenter.UI
 Imports Microsoft.Win32
-Imports System.runtime.interopServices
+Imports System.Runtime.InteropServices
 
 
 Partial Public Class MovieDatabaseItem
@@ -314,7 +314,7 @@ Partial Public Class MovieDatabaseItem
                     ' Ids are added in descending points order, and that order is what
                     ' LoadByTitleIds receives.
                     Do While objDataReader.Read
-                        intId = CInt(objDataReader.GetInt32(0))
+                        intId = objDataReader.GetInt32(0)
                         arySimilarTitles.Add(intId)
                     Loop
 

@@ -29,7 +29,7 @@ Partial Public Class MovieDatabaseItem
                 If IsValidHDDVD(strMDSDriveLetter) = 0 Then strMDSType = "HD DVD" Else If IsValidBluRay(strMDSDriveLetter) = 0 Then strMDSType = "Blu-ray" Else If IsValidDVD(strMDSDriveLetter) = 0 Then strMDSType = "DVD" Else WriteLog("MCML.MovieDatabaseItem.CompleteTitle - Disc is neither a valid DVD, HD-DVD or Blu-ray, ignoring disc.", 255, "log.txt")
 
                 If strMDSType <> "" Then
-                    Dim strMovieId As String = GetDiscId(strMDSDriveLetter, strMDSType)
+                    Dim strDiscId As String = GetDiscId(strMDSDriveLetter, strMDSType)
 
                     Dim strOnlineId As String = ""
 
@@ -55,16 +55,16 @@ Partial Public Class MovieDatabaseItem
                     ' The cache is filled only when no folder exists yet for this disc id. An
                     ' existing folder is never refreshed here. A failure in the first save is
                     ' ignored; the outcome of the second save is logged.
-                    If Not Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strMovieId) Then
+                    If Not Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strDiscId) Then
                         Try
-                            SaveDiscToCache(strMovieId, strMDSDriveLetter, strOnlineId, strMDSType, Nothing)
+                            SaveDiscToCache(strDiscId, strMDSDriveLetter, strOnlineId, strMDSType, Nothing)
 
                         Catch ex As Exception
 
                         End Try
 
                         Try
-                            SaveDiscToCache(strMovieId, strMDSDriveLetter, strOnlineId, strMDSType, Nothing)
+                            SaveDiscToCache(strDiscId, strMDSDriveLetter, strOnlineId, strMDSType, Nothing)
                             WriteLog("MCML.MovieDatabaseItem.Complete - Disc saved to cache", 255, "log.txt")
 
                         Catch ex As Exception
@@ -74,14 +74,14 @@ Partial Public Class MovieDatabaseItem
 
                     ' This runs whether or not saving succeeded. Without mymovies.xml, the item
                     ' keeps its current details.
-                    If IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strMovieId & "\mymovies.xml") Then
+                    If IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strDiscId & "\mymovies.xml") Then
                         WriteLog("MCML.MovieDatabaseItem.CompleteTitle - Disc exists in info cache.", 255, "log.txt")
 
                         Dim objDocument As New XmlDocument
                         ' With no resolver, DTDs and external entities are not fetched while
                         ' loading the cache file.
                         objDocument.XmlResolver = Nothing
-                        objDocument.Load(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strMovieId & "\mymovies.xml")
+                        objDocument.Load(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strDiscId & "\mymovies.xml")
                         ' The XmlNodeList indexer returns Nothing when there is no match, so
                         ' unencrypted files are read as they are.
                         If Not objDocument.GetElementsByTagName("EncryptedData")(0) Is Nothing Then
@@ -108,7 +108,7 @@ Partial Public Class MovieDatabaseItem
                         End If
 
                         If Not objDocument.DocumentElement Is Nothing Then
-                            WriteLog("MCML.MovieDatabaseItem.CompleteTitle - XML document exists for disc with disc id '" & strMovieId & "'.", 255, "log.txt")
+                            WriteLog("MCML.MovieDatabaseItem.CompleteTitle - XML document exists for disc with disc id '" & strDiscId & "'.", 255, "log.txt")
 
                             If Not objDocument.SelectSingleNode("Title/LocalTitle") Is Nothing Then
                                 If objDocument.SelectSingleNode("Title/LocalTitle").InnerText <> "" Then
@@ -188,10 +188,10 @@ Partial Public Class MovieDatabaseItem
                                             ' example, Front "cover.jpg" tries
                                             ' "<id>\medcover.png", then "<id>\medcover.jpg".
                                             ' Replace changes every ".jpg" in the name.
-                                            If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strMovieId & "\med" & strCoverFile.Replace(".jpg", ".png")) Then
-                                                Image = New Microsoft.MediaCenter.UI.Image("file://" & (Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strMovieId & "\med" & strCoverFile.Replace(".jpg", ".png")).Replace("\", "/"))
-                                            ElseIf File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strMovieId & "\med" & strCoverFile) Then
-                                                Image = New Microsoft.MediaCenter.UI.Image("file://" & (Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strMovieId & "\med" & strCoverFile).Replace("\", "/"))
+                                            If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strDiscId & "\med" & strCoverFile.Replace(".jpg", ".png")) Then
+                                                Image = New Microsoft.MediaCenter.UI.Image("file://" & (Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strDiscId & "\med" & strCoverFile.Replace(".jpg", ".png")).Replace("\", "/"))
+                                            ElseIf File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strDiscId & "\med" & strCoverFile) Then
+                                                Image = New Microsoft.MediaCenter.UI.Image("file://" & (Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\My Movies\DvdInfoCache\" & strDiscId & "\med" & strCoverFile).Replace("\", "/"))
                                             End If
                                         Catch ex As Exception
                                             WriteLog("MCML.MovieCollection.LoadCover - Loading cover from file '" & ImageFile & "' failed", 255, "log.txt")

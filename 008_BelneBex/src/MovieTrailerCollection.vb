@@ -324,8 +324,8 @@ Public Class MovieTrailerCollection
                 End If
             End If
 
-            Dim bolIncludeUnrated As Integer = 1
-            If bolBlockUnrated Then bolIncludeUnrated = 0
+            Dim intIncludeUnrated As Integer = 1
+            If bolBlockUnrated Then intIncludeUnrated = 0
 
             Common.WriteLog("MCML.MovieTrailerCollection.LoadTitles - Creating VirtualList")
             ' A new list replaces the old one on every load. The view only sees it after "Items"
@@ -458,14 +458,14 @@ Public Class MovieTrailerCollection
 
     Private Sub ViewInvoked(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            Dim objItem As Command, objMenuItem As MenuItem, intValue As ViewValue
+            Dim objItem As Command, objMenuItem As MenuItem, enuValue As ViewValue
 
             objItem = CType(sender, Command)
             objMenuItem = CType(objItem.Owner, MenuItem)
             ' The menu item's value is the enum stored as Object. It is converted through CInt
             ' back to the enum.
-            intValue = CInt(objMenuItem.Value)
-            Select Case intValue
+            enuValue = CInt(objMenuItem.Value)
+            Select Case enuValue
                 Case ViewValue.CoversFullScreen
             End Select
         Catch ex As Exception
@@ -475,14 +475,14 @@ Public Class MovieTrailerCollection
 
     Private Sub SortInvoked(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            Dim objItem As Command, objMenuItem As MenuItem, intValue As SortOrderValue
+            Dim objItem As Command, objMenuItem As MenuItem, enuValue As SortOrderValue
 
             objItem = CType(sender, Command)
             objMenuItem = CType(objItem.Owner, MenuItem)
-            intValue = CInt(objMenuItem.Value)
+            enuValue = CInt(objMenuItem.Value)
             ' The setter flags a reload only on change, but LoadTitles is called here anyway, so
             ' choosing the current sort also refetches.
-            SortOrder = intValue
+            SortOrder = enuValue
             ShowSort = False
             LoadTitles()
         Catch ex As Exception

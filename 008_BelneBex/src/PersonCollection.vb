@@ -740,30 +740,30 @@ Public Class PersonCollection
                                     strSubtitle = strTitle & " " & strAs & " " & strPersonName
                                     Exit Select
                                 Case Else
-                                    Dim intTitles As Integer = 0
-                                    If Not dtrPersons.IsDBNull(10) Then intTitles = dtrPersons.GetInt32(10)
-                                    Dim intSimilar As Integer = 0
-                                    If Not dtrPersons.IsDBNull(11) Then intSimilar = dtrPersons.GetInt32(11)
+                                    Dim intStarringIn As Integer = 0
+                                    If Not dtrPersons.IsDBNull(10) Then intStarringIn = dtrPersons.GetInt32(10)
+                                    Dim intDirecting As Integer = 0
+                                    If Not dtrPersons.IsDBNull(11) Then intDirecting = dtrPersons.GetInt32(11)
                                     ' Example: 3 acting rows and 1 directing row give
                                     ' Format(strStarringInMultiple, 3) followed by ", " & strAnd &
                                     ' " 1". With no acting rows, the directing text is used alone.
-                                    If (intTitles + intSimilar) > 0 Then
-                                        If intTitles > 1 Then
-                                            strSubtitle = String.Format(strStarringInMultiple, intTitles)
-                                        ElseIf intTitles > 0 Then
-                                            strSubtitle = String.Format(strStarringInOneTitle, intTitles)
+                                    If (intStarringIn + intDirecting) > 0 Then
+                                        If intStarringIn > 1 Then
+                                            strSubtitle = String.Format(strStarringInMultiple, intStarringIn)
+                                        ElseIf intStarringIn > 0 Then
+                                            strSubtitle = String.Format(strStarringInOneTitle, intStarringIn)
                                         End If
-                                        If intSimilar > 1 Then
+                                        If intDirecting > 1 Then
                                             If strSubtitle = "" Then
-                                                strSubtitle = String.Format(strDirectedMultiple, intSimilar)
+                                                strSubtitle = String.Format(strDirectedMultiple, intDirecting)
                                             Else
-                                                strSubtitle = strSubtitle & ", " & strAnd & " " & intSimilar
+                                                strSubtitle = strSubtitle & ", " & strAnd & " " & intDirecting
                                             End If
-                                        ElseIf intSimilar > 0 Then
+                                        ElseIf intDirecting > 0 Then
                                             If strSubtitle = "" Then
-                                                strSubtitle = String.Format(strDirectedOne, intSimilar)
+                                                strSubtitle = String.Format(strDirectedOne, intDirecting)
                                             Else
-                                                strSubtitle = strSubtitle & ", " & strAnd & " " & intSimilar
+                                                strSubtitle = strSubtitle & ", " & strAnd & " " & intDirecting
                                             End If
                                         End If
                                     End If

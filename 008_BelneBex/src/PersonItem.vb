@@ -325,14 +325,14 @@ Public Class PersonItem
 										Dim xmlPersonNode As XmlNode = xmlPerson.SelectSingleNode("Person")
 										If Not xmlPersonNode Is Nothing Then
 											' Create a culture info so we can parse the US dates from the web service
-											Dim UKCulture As New CultureInfo("en-US")
+											Dim usCulture As New CultureInfo("en-US")
 
 											' Dates are parsed with en-US rules whatever the
 											' machine culture is. A missing node or bad date jumps
 											' to the outer handler, and UpdateCheck is not
 											' stamped.
-											Dim datDataChanged As DateTime = DateTime.Parse(xmlPerson.SelectSingleNode("Person/DataChanged").InnerText, UKCulture.DateTimeFormat)
-											Dim datPhotoChanged As DateTime = DateTime.Parse(xmlPerson.SelectSingleNode("Person/PhotoChanged").InnerText, UKCulture.DateTimeFormat)
+											Dim datDataChanged As DateTime = DateTime.Parse(xmlPerson.SelectSingleNode("Person/DataChanged").InnerText, usCulture.DateTimeFormat)
+											Dim datPhotoChanged As DateTime = DateTime.Parse(xmlPerson.SelectSingleNode("Person/PhotoChanged").InnerText, usCulture.DateTimeFormat)
 											' One part that is newer and unlocked is enough to
 											' request the full profile update.
 											If (datDataChanged > Me.DataChanged And Me.DataLocked = False) Or (datPhotoChanged > Me.PhotoChanged And Me.PhotoLocked = False) Then
