@@ -328,9 +328,9 @@ Public Class TrayTests
         End Try
     End Sub
 
-    ''' <summary>What the disc-insert message does: DiscInsertedOnDrive on a thread of its own, handed the drive.</summary>
+    ''' <summary>What the disc-insert message does: DiscInserted on a thread of its own, handed the drive.</summary>
     Private Shared Sub InsertDisc(ByVal strDrive As String)
-        Dim thrInserted As New Thread(Sub() typForm.GetMethod("DiscInsertedOnDrive", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(OpenWindows().OfType(Of DefaultForm)().First(), {strDrive}))
+        Dim thrInserted As New Thread(Sub() typForm.GetMethod("DiscInserted", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(OpenWindows().OfType(Of DefaultForm)().First(), {strDrive}))
         thrInserted.Start()
     End Sub
 

@@ -1023,10 +1023,10 @@ Partial Public Class DefaultForm
     ''' Runs on its own thread for each arrival. The disc data download runs whatever the checks
     ''' find; only a recognised DVD, HD DVD or Blu-ray stamps datDiscInserted.
     ''' </summary>
-    Private Sub DiscInserted()
+    Private Sub DiscInserted(ByVal objDrive As Object)
         WriteLog("Tray.DiscInserted")
 
-        Dim strDrive As String = strDiscInserted
+        Dim strDrive As String = CStr(objDrive)
         ' A zero result from a check counts as a match. HD DVD is tried before Blu-ray, and
         ' Blu-ray before DVD.
         If IsValidHDDVD(strDrive) = 0 Then
@@ -1317,15 +1317,15 @@ Partial Public Class DefaultForm
                                   msg.LParam, _
                                   GetType(DEV_BROADCAST_VOLUME)), _
                                   DEV_BROADCAST_VOLUME)
-                    ' Set before the thread starts; the value is handed to the new thread, where
-                    ' DiscInserted reads the drive from this field, for example "E:\".
-                    strDiscInserted = Chr(Me.FirstDriveFromMask(dbch_volume.dbcv_unitmask)) & ":\"
+                    ' The drive, for example "E:\", is handed to the new thread, so a second arrival
+                    ' before the thread starts cannot change it.
+                    Dim strDrive As String = Chr(Me.FirstDriveFromMask(dbch_volume.dbcv_unitmask)) & ":\"
 
                     ' The lookup runs off the UI thread so the window keeps pumping messages while
                     ' the disc is read and the web service answers.
-                    Dim thrNewThread As New Threading.Thread(AddressOf DiscInsertedOnDrive)
-                    thrNewThread.Name = "DiscInserted-" & strDiscInserted & "-" & Guid.NewGuid.ToString
-                    thrNewThread.Start(strDiscInserted)
+                    Dim thrNewThread As New Threading.Thread(AddressOf DiscInserted)
+                    thrNewThread.Name = "DiscInserted-" & strDrive & "-" & Guid.NewGuid.ToString
+                    thrNewThread.Start(strDrive)
                 Else
                     WriteLog("Tray.OnDeviceChange - Prior event handled '" & CStr(intSecondsSinceLastEvent) & "' seconds ago.")
                 End If
@@ -1333,13 +1333,6 @@ Partial Public Class DefaultForm
         Else
             WriteLog("Tray.OnDeviceChange - Parameter was '" & wParam.ToString & "', which is not a device arrival")
         End If
-    End Sub
-
-    <ThreadStatic()> Private Shared strDiscInserted As String
-
-    Private Sub DiscInsertedOnDrive(ByVal objDrive As Object)
-        strDiscInserted = CStr(objDrive)
-        DiscInserted()
     End Sub
 
     ''' <summary>
