@@ -646,8 +646,10 @@ Public Class IMDB
                             End If
 
                             'Get the next star
-                            If InStr(intStartPosition, strFullCreditsHTML, "<td class=""nm"">") > 0 AndAlso InStr(InStr(intStartPosition, strFullCreditsHTML, "<td class=""nm"">"), strFullCreditsHTML, "</tr>") > 0 Then
-                                intStartPosition = InStr(InStr(intStartPosition, strFullCreditsHTML, "<td class=""nm"">"), strFullCreditsHTML, "</tr>") + 5
+                            Dim intNextStar As Integer = InStr(intStartPosition, strFullCreditsHTML, "<td class=""nm"">")
+                            Dim intRowEnd As Integer = If(intNextStar > 0, InStr(intNextStar, strFullCreditsHTML, "</tr>"), 0)
+                            If intRowEnd > 0 Then
+                                intStartPosition = intRowEnd + 5
                             Else
                                 intStartPosition = -1
                             End If
