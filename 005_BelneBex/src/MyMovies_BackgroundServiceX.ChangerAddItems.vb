@@ -758,9 +758,7 @@ Partial Public Class MyMovies_BackgroundServiceX
             End If
 
             Finally
-                If objConnNew.State <> System.Data.ConnectionState.Closed Then
-                    BelneBex.Database.CloseConn(objConnNew)
-                End If
+                BelneBex.Database.CloseConn(objConnNew)
             End Try
 
             WriteLog("AddIn.MediaChangerFirewire_AddItems." & strUserName & "." & Thread.CurrentThread.Name & " - Finished updating changers.", 255, "log.txt")

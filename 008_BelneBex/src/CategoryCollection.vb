@@ -361,7 +361,7 @@ Public Class CategoryCollection
                     bolLoad = False
                 End If
             Finally
-                If cnn.State <> ConnectionState.Closed Then Database.CloseConn(cnn)
+                Database.CloseConn(cnn)
             End Try
         Catch ex As Exception
             Application.Current.CaughtException(ex)

@@ -908,7 +908,7 @@ Partial Public Class MovieCollection
           bolLoadRequired = False
         Finally
           If dtrDB IsNot Nothing AndAlso Not dtrDB.IsClosed Then dtrDB.Close()
-          If connDB.State = ConnectionState.Open Then CloseConn(connDB)
+          CloseConn(connDB)
         End Try
       End If
     Catch ex As Exception
@@ -1668,7 +1668,7 @@ Partial Public Class MovieCollection
         bolLoadRequired = False
       Finally
         If sqlDR IsNot Nothing AndAlso Not sqlDR.IsClosed Then sqlDR.Close()
-        If sqlConn.State = ConnectionState.Open Then CloseConn(sqlConn)
+        CloseConn(sqlConn)
       End Try
     End If
     Catch ex As Exception
@@ -1923,7 +1923,7 @@ Partial Public Class MovieCollection
           CloseConn(connDB)
         Finally
           If dtrDB IsNot Nothing AndAlso Not dtrDB.IsClosed Then dtrDB.Close()
-          If connDB.State = ConnectionState.Open Then CloseConn(connDB)
+          CloseConn(connDB)
         End Try
 
         mndOptions = New MenuData
