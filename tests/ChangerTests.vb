@@ -1,3 +1,5 @@
+Imports System.CodeDom.Compiler
+Imports System.IO
 Imports Microsoft.Win32
 Imports MyMoviesChangerInterface
 Imports Xunit
@@ -24,15 +26,56 @@ Public Class ChangerTests
         Dim objHandler As Changer = New BelneBex.BDPCX7000ES()
         Assert.Equal(0, objHandler.Initialize("Living Room"))
         Try
+            ' A load is refused while a broadcast is unread; once the handler has read it, a load plays.
+            objDevices.Changer.StopPlayback()
+            objHandler.LoadDisc("10")
+            Threading.Thread.Sleep(1500)
             Assert.Equal(0, objHandler.LoadDisc("10"))
             Assert.Equal(10, objDevices.Changer.CurrentSlot)
             Assert.Equal(DeviceStandIns.SonyChanger.DeviceStatus.Play, objDevices.Changer.Status)
             Assert.True(objDevices.WaitForInput("DVD"))
+            ' A play status that arrives in two pieces is read whole, and leaves the input as it is.
+            objDevices.Changer.StartPlayback()
+            Threading.Thread.Sleep(1000)
+            SyncLock objDevices.Receiver.Inputs
+                Assert.Equal("DVD", objDevices.Receiver.Inputs.Last())
+            End SyncLock
             objDevices.Changer.StopPlayback()
             Assert.True(objDevices.WaitForInput("HDP"))
         Finally
             objHandler.Close()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub LoadDiscReportsTheLoadedDiscWhenTheSwitcherFails()
+        ' A switcher without the members the handlers set: it has only its name.
+        Dim strSwitcher As String = Path.Combine(Path.GetTempPath(), "FailingSwitcher.dll")
+        Using objCompiler As New Microsoft.CSharp.CSharpCodeProvider()
+            Dim objResults As CompilerResults = objCompiler.CompileAssemblyFromSource(New CompilerParameters() With {.OutputAssembly = strSwitcher},
+                "public class FailingSwitcher { public string Name { get { return ""Failing""; } } }")
+            Assert.Empty(objResults.Errors)
+        End Using
+        For Each objChanger As Changer In {New BelneBex.BDPCX7000ES(), New BelneBex.DVPCX777ES()}
+            Dim strProduct As String = If(TypeOf objChanger Is BelneBex.BDPCX7000ES, "BelneBex", "My Movies")
+            Dim strCopy As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), strProduct, "FileStorage", "User Customization", "Input Switchers", "FailingSwitcher.dll")
+            File.Copy(strSwitcher, strCopy, True)
+            Using regChanger As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\" & strProduct & "\DVD Changers\Failing Switcher")
+                regChanger.SetValue("Type", objChanger.HandlerName)
+                regChanger.SetValue("COM", 1)
+                regChanger.SetValue("IP", "127.0.0.1")
+                regChanger.SetValue("Switcher", "Failing")
+                regChanger.SetValue("ChangerInput", "DVD")
+            End Using
+            Try
+                Assert.Equal(0, objChanger.Initialize("Failing Switcher"))
+                Assert.Equal(0, objChanger.LoadDisc("2"))
+            Finally
+                objChanger.Close()
+                Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\" & strProduct & "\DVD Changers\Failing Switcher")
+                File.Delete(strCopy)
+            End Try
+        Next
     End Sub
 
     <Fact>

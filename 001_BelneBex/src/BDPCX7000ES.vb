@@ -276,14 +276,18 @@ Public Class BDPCX7000ES
                             Dim InputSwitcherObject As Object = hshInputSwitchers.Item(strSwitcher)
                             ' The switcher is late-bound through Object. IP, Port and SwitchInput
                             ' are looked up at run time, so a loaded class without them throws
-                            ' here. The exception is not caught in this class and leaves LoadDisc
-                            ' after the disc has already been loaded.
-                            InputSwitcherObject.IP = strSwitcherIP
-                            InputSwitcherObject.Port = intSwitcherCom
-                            Common.WriteLog("BDPCX7000ES.PlayInvoked - Sending request to switcher to switch to input '" & strChangerInput & "'", 255, "log.txt")
-                            InputSwitcherObject.SwitchInput(strChangerInput)
-                            bolStopInvoked = False
-                            bolPlayInvoked = True
+                            ' here. The exception is only logged, as the disc has already been
+                            ' loaded.
+                            Try
+                                InputSwitcherObject.IP = strSwitcherIP
+                                InputSwitcherObject.Port = intSwitcherCom
+                                Common.WriteLog("BDPCX7000ES.PlayInvoked - Sending request to switcher to switch to input '" & strChangerInput & "'", 255, "log.txt")
+                                InputSwitcherObject.SwitchInput(strChangerInput)
+                                bolStopInvoked = False
+                                bolPlayInvoked = True
+                            Catch ex As Exception
+                                Common.WriteLog(ex.Message & ex.StackTrace, 255, "log.txt")
+                            End Try
                         Else
                             Common.WriteLog("BDPCX7000ES.PlayInvoked - Swicher not found in handlers", 255, "log.txt")
                         End If
@@ -331,12 +335,16 @@ Public Class BDPCX7000ES
                         If hshInputSwitchers.ContainsKey(strSwitcher) Then
                             Common.WriteLog("BDPCX7000ES.StopInvoked - Swicher found in handlers", 255, "log.txt")
                             Dim InputSwitcherObject As Object = hshInputSwitchers.Item(strSwitcher)
-                            InputSwitcherObject.IP = strSwitcherIP
-                            InputSwitcherObject.Port = intSwitcherCom
-                            Common.WriteLog("BDPCX7000ES.StopInvoked - Sending request to switcher to switch to input '" & strPCInput & "'", 255, "log.txt")
-                            InputSwitcherObject.SwitchInput(strPCInput)
-                            bolStopInvoked = True
-                            bolPlayInvoked = False
+                            Try
+                                InputSwitcherObject.IP = strSwitcherIP
+                                InputSwitcherObject.Port = intSwitcherCom
+                                Common.WriteLog("BDPCX7000ES.StopInvoked - Sending request to switcher to switch to input '" & strPCInput & "'", 255, "log.txt")
+                                InputSwitcherObject.SwitchInput(strPCInput)
+                                bolStopInvoked = True
+                                bolPlayInvoked = False
+                            Catch ex As Exception
+                                Common.WriteLog(ex.Message & ex.StackTrace, 255, "log.txt")
+                            End Try
                         Else
                             Common.WriteLog("BDPCX7000ES.StopInvoked - Swicher not found in handlers", 255, "log.txt")
                         End If

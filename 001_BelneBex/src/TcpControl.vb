@@ -158,7 +158,7 @@ Public Class TcpControl
         Play = 0
         Pause = 1
         PlayMusicFileInDataMedia = 16
-        PauseMusicFileInDataMedia = 16
+        PauseMusicFileInDataMedia = 17
         PlayPhotoFileInDataMedia = 32
         PausePhotoFileInDataMedia = 33
     End Enum
@@ -231,23 +231,25 @@ Public Class TcpControl
     ''' <summary>
     ''' System.Timers.Timer raises Elapsed on a thread-pool thread. A broadcast read here therefore
     ''' raises this class's events on that thread, and UI handlers must marshal to their own thread.
-    ''' The timer is stopped while handling so ticks do not overlap. Data is read only when no
-    ''' request is waiting for its own reply.
+    ''' The timer is stopped while handling so ticks do not overlap, and started again even when
+    ''' the read fails. Data is read only when no request is waiting for its own reply.
     ''' </summary>
     Private Sub CheckBroadcastTimer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
         tmrCheckBroadcast.Enabled = False
 
-        If Not bolRequestInProgress Then
-            If stmClientReader IsNot Nothing Then
-                If stmClientReader.DataAvailable Then
-                    RaiseEvent WriteChangerLog("BDPCX7000ES.CheckBroadcastTimer_Elapsed - Data In Buffer. Reading Broadcast Response.")
-                    ReadResponse()
+        Try
+            If Not bolRequestInProgress Then
+                If stmClientReader IsNot Nothing Then
+                    If stmClientReader.DataAvailable Then
+                        RaiseEvent WriteChangerLog("BDPCX7000ES.CheckBroadcastTimer_Elapsed - Data In Buffer. Reading Broadcast Response.")
+                        ReadResponse()
+                    End If
                 End If
             End If
-        End If
-
-        tmrCheckBroadcast.Interval = 1000
-        tmrCheckBroadcast.Enabled = True
+        Finally
+            tmrCheckBroadcast.Interval = 1000
+            tmrCheckBroadcast.Enabled = True
+        End Try
     End Sub
 
     Public Function Open() As Boolean
@@ -298,7 +300,7 @@ Public Class TcpControl
 
         Dim bytCommandBuffer() As Byte = New Byte(3) {}
         ' The header is version, packet length, device ID and response code, in that order.
-        stmClientReader.Read(bytCommandBuffer, 0, 4)
+        ReadBytes(bytCommandBuffer, 4)
 
         Dim bytVersionNumber As Byte = bytCommandBuffer(0)
         Dim bytPacketLength As Byte = bytCommandBuffer(1)
@@ -314,7 +316,7 @@ Public Class TcpControl
         ' hence length-2 as the bound. A StatusData length of 9 gives 8 bytes, 7 parameters and
         ' the checksum. Max turns a length of 0 or 1 into an empty array.
         Dim bytParameterBuffer() As Byte = New Byte(Math.Max(bytPacketLength - 2, -1)) {}
-        stmClientReader.Read(bytParameterBuffer, 0, bytParameterBuffer.Length)
+        ReadBytes(bytParameterBuffer, bytParameterBuffer.Length)
         RaiseEvent WriteChangerLog("BDPCX7000ES.ReadResponse - Packet Follows:")
         DisplayReceiveBuffer(bytParameterBuffer)
 
@@ -486,7 +488,7 @@ Public Class TcpControl
                         bytReqBuffer(bytReqBuffer.Length - 1) = CalculateRadixChecksum(bytReqBuffer)
                         If SendRequest(bytReqBuffer) Then
                             Dim bytBuffer2() As Byte = New Byte(3) {}
-                            stmClientReader.Read(bytBuffer2, 0, 4)
+                            ReadBytes(bytBuffer2, 4)
 
                             Dim bytVersionNumber2 As Byte = bytBuffer2(0)
                             Dim bytPacketLength2 As Byte = bytBuffer2(1)
@@ -498,7 +500,7 @@ Public Class TcpControl
                             DisplayReceiveBuffer(bytBuffer2)
 
                             Dim bytReceivedBuffer2() As Byte = New Byte(Math.Max(bytPacketLength2 - 2, -1)) {}
-                            stmClientReader.Read(bytReceivedBuffer2, 0, bytReceivedBuffer2.Length)
+                            ReadBytes(bytReceivedBuffer2, bytReceivedBuffer2.Length)
                             RaiseEvent WriteChangerLog("BDPCX7000ES.ReadResponse - Packet Follows:")
                             DisplayReceiveBuffer(bytReceivedBuffer2)
 
@@ -573,6 +575,19 @@ Public Class TcpControl
         End Select
 
         RaiseEvent WriteChangerLog("BDPCX7000ES.ReadResponse - Command Read: " & enumResponseReceived.ToString)
+    End Sub
+
+    ''' <summary>
+    ''' A packet can arrive in more than one segment, so reading goes on until intCount bytes are
+    ''' in. If the stream ends first, the rest of the buffer stays 0.
+    ''' </summary>
+    Private Sub ReadBytes(ByVal bytBuffer() As Byte, ByVal intCount As Integer)
+        Dim intRead As Integer = 0
+        Do While intRead < intCount
+            Dim intReceived As Integer = stmClientReader.Read(bytBuffer, intRead, intCount - intRead)
+            If intReceived = 0 Then Exit Do
+            intRead += intReceived
+        Loop
     End Sub
 
     Private Function SendRequest(ByVal bytBuffer() As Byte) As Boolean
@@ -709,6 +724,7 @@ Public Class TcpControl
             End If
         Else
             RaiseEvent WriteChangerLog("BDPCX7000ES.PowerSet - Request not sent. Returning False")
+            bolRequestInProgress = False
             Return False
         End If
     End Function
@@ -741,6 +757,7 @@ Public Class TcpControl
             End If
         Else
             RaiseEvent WriteChangerLog("BDPCX7000ES.BroadcastModeSet - Request not sent. Returning False")
+            bolRequestInProgress = False
             Return False
         End If
 
@@ -815,7 +832,7 @@ Public Class TcpControl
                         End Try
                         If intNrOfData > 2 Then
                             Dim bytBuffer2() As Byte = New Byte(intNrOfData - 2) {}
-                            stmClientReader.Read(bytBuffer2, 0, intNrOfData - 1)
+                            ReadBytes(bytBuffer2, intNrOfData - 1)
                             RaiseEvent WriteChangerLog("BDPCX7000ES.DirectDiscSet - Received Packet Follows:")
                             DisplayReceiveBuffer(bytBuffer2)
                         Else
@@ -832,10 +849,12 @@ Public Class TcpControl
                     End If
                 Else
                     RaiseEvent WriteChangerLog("BDPCX7000ES.DirectDiscSet - ACK not received. Returning False")
+                    bolRequestInProgress = False
                     Return False
                 End If
             Else
                 RaiseEvent WriteChangerLog("BDPCX7000ES.DirectDiscSet - Request not sent. Returning False")
+                bolRequestInProgress = False
                 Return False
             End If
         Else

@@ -109,8 +109,7 @@ Public Class DVPCX777ES
                     If iCom > 0 Then
                         ' Anything thrown inside this block returns -5. That includes
                         ' Integer.Parse on a slot that isn't numeric, errors from the control
-                        ' library, DLL load failures in LoadInputSwitchers, and late-bound calls
-                        ' on a switcher.
+                        ' library and DLL load failures in LoadInputSwitchers.
                         Try
                             'Create instance
                             Dim Changer As New Sony777ESControl.Sony777ES
@@ -135,15 +134,19 @@ Public Class DVPCX777ES
                                             Common.WriteLog("DVPCX777ES.LoadDisc - Swicher found in handlers", 255, "log.txt")
                                             ' The switcher is late bound, so IP, Port and
                                             ' SwitchInput are resolved at run time. A switcher
-                                            ' without them throws and falls to the catch,
-                                            ' returning -5 after the disc has already been loaded.
+                                            ' without them throws, which is only logged, as the
+                                            ' disc has already been loaded.
                                             Dim oSwitcher As Object = hshInputSwitchers(strSwitcher)
-                                            'Set config
-                                            oSwitcher.IP = strSwitcherIP
-                                            oSwitcher.Port = dwSwitcherCom
-                                            'Get movie selector input
-                                            Common.WriteLog("DVPCX777ES.LoadDisc - Sending request to switcher to switch to input '" & strChangerInput & "'", 255, "log.txt")
-                                            oSwitcher.SwitchInput(strChangerInput)
+                                            Try
+                                                'Set config
+                                                oSwitcher.IP = strSwitcherIP
+                                                oSwitcher.Port = dwSwitcherCom
+                                                'Get movie selector input
+                                                Common.WriteLog("DVPCX777ES.LoadDisc - Sending request to switcher to switch to input '" & strChangerInput & "'", 255, "log.txt")
+                                                oSwitcher.SwitchInput(strChangerInput)
+                                            Catch ex As Exception
+                                                Common.WriteLog(ex.Message & ex.StackTrace, 255, "log.txt")
+                                            End Try
                                         Else
                                             Common.WriteLog("DVPCX777ES.LoadDisc - Swicher not found in handlers", 255, "log.txt")
                                         End If

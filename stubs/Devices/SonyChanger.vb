@@ -4,8 +4,8 @@
 ' &HFD (acknowledged) or &HFE (not executed: powered off or no disc in the slot); a direct disc set that
 ' is acknowledged is followed, once the disc is loaded, by a packet of the status it came to: its length
 ' (parameters + 2), the parameters and the checksum.
-' StopPlayback and AnnounceDiscId play what the device does by itself: they broadcast a status or a
-' disc id announcement when the broadcast mode is on.
+' StartPlayback, StopPlayback and AnnounceDiscId play what the device does by itself: they broadcast a
+' status or a disc id announcement when the broadcast mode is on.
 Imports System.Net
 Imports System.Net.Sockets
 
@@ -56,6 +56,19 @@ Public Class SonyChanger
     Public Sub StopPlayback()
         Status = DeviceStatus.Stop
         If BroadcastMode <> 0 Then Send(StatusPacket())
+    End Sub
+
+    ''' <summary>
+    ''' Playback starts at the device, as when its play button is pressed. The status broadcast
+    ''' reaches the network in two segments 1.5 s apart, the second starting inside the parameters.
+    ''' </summary>
+    Public Sub StartPlayback()
+        Status = DeviceStatus.Play
+        If BroadcastMode = 0 Then Return
+        Dim bytStatus() As Byte = StatusPacket()
+        Send(bytStatus.Take(6).ToArray())
+        Threading.Thread.Sleep(1500)
+        Send(bytStatus.Skip(6).ToArray())
     End Sub
 
     ''' <summary>The device announces the AACS disc id of the disc in a slot.</summary>
