@@ -75,8 +75,8 @@ Partial Public Class BelneBex_BackgroundService
                     If strDiscId <> "" Then
 
                         Dim objCmd2 As Object = objUpdateConn.CreateCommand
-                        objCmd2.CommandText = "SELECT tblDiscs.intId, tblTitles.intId As intTitleId, tblTitles.intAddType FROM tblTitles, tblDiscs WHERE tblTitles.intId = tblDiscs.intTitle AND (tblDiscs.intLocation = 5 OR tblDiscs.intLocationSideB = 5) AND (tblDiscs.nvcDiscIdSideA = @DiscId OR tblDiscs.nvcDiscIdSideB = @DiscId OR tblDiscs.nvcDiscIdStored = @DiscId) AND tblDiscs.intId = " & intDiscId
-                        objCmd2.Parameters.AddWithValue("@DiscId", strDiscId)
+                        objCmd2.CommandText = "SELECT tblDiscs.intId, tblTitles.intId As intTitleId, tblTitles.intAddType FROM tblTitles, tblDiscs WHERE tblTitles.intId = tblDiscs.intTitle AND (tblDiscs.intLocation = 5 OR tblDiscs.intLocationSideB = 5) AND tblTitles.intId = @TitleId AND tblDiscs.intId <> " & intDiscId
+                        objCmd2.Parameters.AddWithValue("@TitleId", intTitleId)
                         Dim objDataReader2 As Object = objCmd2.ExecuteReader
                         If objDataReader2.Read Then
                             'More than one disc added from a changer, so stop looking for any of them and leave it in peace.
