@@ -32,7 +32,11 @@ Public Class DirectoryTreeNode
 
 	Public Overrides Sub GetChildNodes()
 		If Not String.IsNullOrEmpty(FullPath) Then
-			' Cleared first so that expanding the same node again does not duplicate children.
+			' Cleared first so that expanding the same node again does not duplicate children. The
+			' cleared nodes stop listening to the tree.
+			For Each node As DirectoryTreeNode In ChildNodes
+				node.StopListening()
+			Next
 			ChildNodes.Clear()
 
 			' An error listing this folder itself is not caught here; only failures on
@@ -42,7 +46,6 @@ Public Class DirectoryTreeNode
 					Dim node As New DirectoryTreeNode(Path.GetFileName(dir), dir, TreeView)
 					node.Level = Level + 1
 					node.TreeView = TreeView
-					AddHandler TreeView.CheckedNodeChanged, AddressOf TreeView_OnCheckedNodeChanged
 					node.HasChildNodes = (Directory.GetDirectories(node.FullPath).Length > 0)
 					ChildNodes.Add(node)
                    Catch excErr As UnauthorizedAccessException
@@ -62,6 +65,13 @@ Public Class DirectoryTreeNode
 	Public Overrides Function ToString() As String
 		Return FullPath
 	End Function
+
+	Private Sub StopListening()
+		RemoveHandler TreeView.CheckedNodeChanged, AddressOf TreeView_OnCheckedNodeChanged
+		For Each node As DirectoryTreeNode In ChildNodes
+			node.StopListening()
+		Next
+	End Sub
 
 	Private Sub TreeView_OnCheckedNodeChanged(ByVal sender As Object, ByVal e As TreeNodeEventArgs)
 		' Checks this node only when it is the one that changed, and unchecks every other
