@@ -179,8 +179,33 @@ Public Class BackgroundServiceTests
             Assert.True(objServer.CopyDVD_Start(Path.Combine(strFolder, "Disc") & "/", Path.Combine(strFolder, "Movies"), "", "Cancelled"))
             ' A second copy asked for meanwhile is refused, and leaves the running one as it was.
             Assert.False(objServer.CopyDVD_Start(Path.Combine(strFolder, "Disc") & "/", Path.Combine(strFolder, "Movies"), "", "Second"))
-            Assert.True(objServer.CopyDVD_Cancel())
-            Assert.True(SpinWait.SpinUntil(Function() Not objServer.CopyDVD_InProgress(), 30000))
+            ' 008's copy page, opened meanwhile by a signed-in user with the points, follows the copy until the service reports its end.
+            Common.SetMachineConfiguration("DiscDrives", Path.Combine(strFolder, "Disc"))
+            Common.SetMachineConfiguration("UserName", "demo", "WebService")
+            Common.SetMachineConfiguration("Password", "demo", "WebService")
+            Common.SetUserConfiguration("AutomaticReleaseUpdates", 0, "MCML Interface")
+            Using wbcClient As New WebClient()
+                wbcClient.DownloadString("http://127.0.0.1:8481/test/points?user=demo&contribution=2000&purchased=1000")
+            End Using
+            Try
+                Using objPage As New AddInTests.Host("CopyDisc")
+                    objPage.WaitFor("[Page] resx://MyMovies/MyMovies.Resources/CopyDisc")
+                    Assert.True(objServer.CopyDVD_Cancel())
+                    Assert.True(SpinWait.SpinUntil(Function() Not objServer.CopyDVD_InProgress(), 30000))
+                    ' The page asks every two seconds.
+                    Thread.Sleep(3000)
+                    objPage.Type("CopyDisc.IsCopyInProgress", "CopyDisc.IsCopyDone")
+                    objPage.WaitFor("False" & vbLf & "True" & vbLf)
+                End Using
+            Finally
+                Using wbcClient As New WebClient()
+                    wbcClient.DownloadString("http://127.0.0.1:8481/test/points?user=demo&contribution=0&purchased=0")
+                End Using
+                For Each strSetting As String In {"DiscDrives", "UserName", "Password", "ContributionPoints", "PurchasedPoints"}
+                    Common.SetMachineConfiguration(strSetting, Nothing, If(strSetting = "DiscDrives", "", "WebService"))
+                Next
+                Common.SetUserConfiguration("AutomaticReleaseUpdates", Nothing, "MCML Interface")
+            End Try
             Assert.Contains("[Dialog] BelneBex: " & Text(22821), objService.Output)
             Assert.True(objServer.CopyDVD_Start(Path.Combine(strFolder, "NoDisc") & "/", Path.Combine(strFolder, "Movies"), "", "Failed"))
             Assert.True(SpinWait.SpinUntil(Function() Not objServer.CopyDVD_InProgress(), 30000))

@@ -635,7 +635,7 @@ Public Class CopyDisc
                 ' see no copy in progress and exit at once. IsCopyDone is cleared first, so a
                 ' finished state from an earlier copy never shows alongside the new one.
                 IsCopyInProgress = True
-                If objUpdateCopyProgressThread Is Nothing Then
+                If objUpdateCopyProgressThread Is Nothing OrElse Not objUpdateCopyProgressThread.IsAlive Then
                     objUpdateCopyProgressThread = New Thread(AddressOf UpdateCopyProgress)
                     objUpdateCopyProgressThread.Name = "UpdateProgress"
                     objUpdateCopyProgressThread.Start()
@@ -683,8 +683,8 @@ Public Class CopyDisc
 
         Try
             ' The loop runs only while IsCopyInProgress is True, polling every two seconds.
-            ' Reaching 100 percent sets IsCopyDone but does not end the loop; only
-            ' IsCopyInProgress turning False does.
+            ' The service reports 100 percent once the copy has ended, which sets IsCopyDone and
+            ' clears IsCopyInProgress, so the loop ends.
             Do Until Not IsCopyInProgress
                 If Not objServer Is Nothing Then
                     Try
@@ -725,6 +725,7 @@ Public Class CopyDisc
                 End If
                 If intPercentComplete = 100 Then
                     IsCopyDone = True
+                    IsCopyInProgress = False
                 End If
                 FireProgressChanged()
                 Threading.Thread.Sleep(2000)
