@@ -287,6 +287,8 @@ Public Class TcpControl
 
     Public Sub Close()
         RaiseEvent WriteChangerLog("BDPCX7000ES.Close")
+        ' The broadcast timer, which a failed read no longer stops, ends with the connection.
+        tmrCheckBroadcast.Dispose()
         Try
             ' Errors on close are ignored.
             objClient.Close()
