@@ -201,8 +201,9 @@ Public Class BackgroundServiceTests
                 Using wbcClient As New WebClient()
                     wbcClient.DownloadString("http://127.0.0.1:8481/test/points?user=demo&contribution=0&purchased=0")
                 End Using
-                For Each strSetting As String In {"DiscDrives", "UserName", "Password", "ContributionPoints", "PurchasedPoints"}
-                    Common.SetMachineConfiguration(strSetting, Nothing, If(strSetting = "DiscDrives", "", "WebService"))
+                Common.SetMachineConfiguration("DiscDrives", Nothing)
+                For Each strSetting As String In {"UserName", "Password", "ContributionPoints", "PurchasedPoints"}
+                    Common.SetMachineConfiguration(strSetting, Nothing, "WebService")
                 Next
                 Common.SetUserConfiguration("AutomaticReleaseUpdates", Nothing, "MCML Interface")
             End Try
